@@ -1,0 +1,54 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SS_North As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SS_East As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents menu_File As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Edit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_View As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_COGO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Solver As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_Main As System.Windows.Forms.ToolStrip
+    Friend WithEvents TB_New As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Open As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip_COGO As System.Windows.Forms.ToolStrip
+    Friend WithEvents TB_Inverse As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Point_Line As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents Button_to_Focus As System.Windows.Forms.Button
+    Friend WithEvents menu_New As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_SaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Import As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Export As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_PageSetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Preview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Print As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Exit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents menu_NextNumber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Renumber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Move As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_FastComputer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MousetoPointinpixelsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Mouse_to_Point As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents menu_Inverse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Point_Line As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Point_Plane As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Area As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Angle As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents menu_Intersection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Parallel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Point_2_Points As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Point As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Curve As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Transverse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Rotate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Curve_Solver As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Triangle_Solver As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Plane_Solver As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Angle_Solver As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_TextView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_AerialView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_ProfileView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_Navigate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_TreeView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_JobEditor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_FeatureEditor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TB_Save As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_PrintPreview As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Print As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Import As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Export As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_TreeView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Navigate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_TextView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_AerialView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_ProfileView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_JobEditor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_FeatureEditor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Point_Plane As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Area As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Angle As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TB_Intersection As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Parallel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Point_2_Points As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Point As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Transverse As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_Curve As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    Friend WithEvents ToolStrip_Navigate As System.Windows.Forms.ToolStrip
+End Class

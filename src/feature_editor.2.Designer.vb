@@ -1,0 +1,56 @@
+Partial Class Feature_Editor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CB_Closed_Boundry As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents CB_LineWidth As System.Windows.Forms.ComboBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Button_Edit_Default As System.Windows.Forms.Button
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents Tab_TIN As System.Windows.Forms.TabPage
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents ListView_TIN As System.Windows.Forms.ListView
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Button_new_TIN As System.Windows.Forms.Button
+    Friend WithEvents Button_delete_TIN As System.Windows.Forms.Button
+    Friend WithEvents ListView_TIN_source As System.Windows.Forms.ListView
+    Friend WithEvents ListView_TIN_destination As System.Windows.Forms.ListView
+    Friend WithEvents RB_TIN_box As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_TIN_selected As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_TIN_all As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button_Filter As System.Windows.Forms.Button
+    Friend WithEvents Button_TIN_del As System.Windows.Forms.Button
+    Friend WithEvents Button_TIN_add As System.Windows.Forms.Button
+    Friend WithEvents Button_TIN_del_all As System.Windows.Forms.Button
+    Friend WithEvents Button_TIN_add_all As System.Windows.Forms.Button
+    Friend WithEvents Button_TIN_color As System.Windows.Forms.Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents CB_TIN_linewidth As System.Windows.Forms.ComboBox
+    Friend WithEvents Button_Rules As System.Windows.Forms.Button
+    Friend WithEvents RB_start_destination As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_start_all As System.Windows.Forms.RadioButton
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Button_clear_Rules As System.Windows.Forms.Button
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents RB_remove As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_append As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button_TIN_Default As System.Windows.Forms.Button
+    Friend WithEvents RB_clear_append As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_start_bounded As System.Windows.Forms.RadioButton
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+End Class
