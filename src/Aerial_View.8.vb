@@ -167,7 +167,7 @@ Partial Public Class Aerial_View
                                     Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
                             ' The sample line runs from 1.5 to 2.5 inches right of the name, 0.1
                             ' inch down.
-                            p.DrawLine(pn, x + p.DpiX * 1.5, y + p.DpiY * 0.1, x + 2.5 * p.DpiX, y + p.DpiY * 0.1)
+                            p.DrawLine(pn, x + p.DpiX * 1.5F, y + p.DpiY * 0.1F, x + 2.5F * p.DpiX, y + p.DpiY * 0.1F)
                         Else
                             h_brush = New Drawing2D.HatchBrush(CType(Globals.feature_array(s_f)(s_s)(s_b).hatch, Drawing2D.HatchStyle), _
                                                         Globals.feature_array(s_f)(s_s)(s_b).color, Color.Transparent)
@@ -191,7 +191,7 @@ Partial Public Class Aerial_View
 
                         pn = New Pen(Globals.feature_array(s_f)(s_s)(s_b).color, _
                                     Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
-                        p.DrawLine(pn, x + p.DpiX * 1.5, y + p.DpiY * 0.1, x + 2.5 * p.DpiX, y + p.DpiY * 0.1)
+                        p.DrawLine(pn, x + p.DpiX * 1.5F, y + p.DpiY * 0.1F, x + 2.5F * p.DpiX, y + p.DpiY * 0.1F)
 
                     End If
                     ' Rows are 0.15 inch apart. Walking from UBound down to 0 while moving up
@@ -289,7 +289,7 @@ Partial Public Class Aerial_View
                         If Globals.feature_array(s_f)(s_s)(s_b).hatch = -1 Then
                             pn = New Pen(Globals.feature_array(s_f)(s_s)(s_b).color, _
                                 Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
-                            p.DrawLine(pn, x, y + p.DpiY * 0.2, x + 1 * p.DpiX, y + p.DpiY * 0.2)
+                            p.DrawLine(pn, x, y + p.DpiY * 0.2F, x + 1 * p.DpiX, y + p.DpiY * 0.2F)
                         Else
                             h_brush = New Drawing2D.HatchBrush(CType(Globals.feature_array(s_f)(s_s)(s_b).hatch, Drawing2D.HatchStyle), _
                                                         Globals.feature_array(s_f)(s_s)(s_b).color, Color.Transparent)
@@ -311,7 +311,7 @@ Partial Public Class Aerial_View
 
                         pn = New Pen(Globals.feature_array(s_f)(s_s)(s_b).color, _
                                     Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
-                        p.DrawLine(pn, x, y + p.DpiY * 0.2, x + 1 * p.DpiX, y + p.DpiY * 0.2)
+                        p.DrawLine(pn, x, y + p.DpiY * 0.2F, x + 1 * p.DpiX, y + p.DpiY * 0.2F)
 
                     End If
                     y = y + CInt(p.DpiY * 0.25)

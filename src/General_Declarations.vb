@@ -49,6 +49,11 @@ Public Class c_boundry
     End Property
     Private c_point() As c_line_descripter
     Private upperbound As Integer = -1
+    Public ReadOnly Property p(ByVal index As Integer) As c_line_descripter
+        Get
+            Return point(index)
+        End Get
+    End Property
 End Class
 
 Public Class c_section
@@ -158,22 +163,18 @@ Public Class c_feature
             End If
         End Set
     End Property
-    Public Property boundry_name(ByVal index As Integer) As String
-        Get
-            Return c_boundry_name(index)
-        End Get
-        Set(ByVal value As String)
+    Public Function get_boundry_name(ByVal index As Integer) As String
+        Return c_boundry_name(index)
+    End Function
+    Public Sub set_boundry_name(ByVal index As Integer, ByVal value As String)
         c_boundry_name(index) = value
-        End Set
-    End Property
-    Public Property boundry_type(ByVal index As Integer) As e_boundry_type
-        Get
-            Return c_boundry_type(index)
-        End Get
-        Set(ByVal value As e_boundry_type)
+    End Sub
+    Public Function get_boundry_type(ByVal index As Integer) As e_boundry_type
+        Return c_boundry_type(index)
+    End Function
+    Public Sub set_boundry_type(ByVal index As Integer, ByVal value As e_boundry_type)
         c_boundry_type(index) = value
-        End Set
-    End Property
+    End Sub
     Public Property UBound_boundrys() As Integer
         Get
             Return upperbound_boundrys
@@ -322,6 +323,14 @@ Public Class c_TIN
             c_point(index) = value
         End Set
     End Property
+    Public Property tin_index(ByVal index As Integer) As Integer
+        Get
+            Return c_point(index)
+        End Get
+        Set(ByVal value As Integer)
+            c_point(index) = value
+        End Set
+    End Property
     Private c_point() As Integer
     Private c_ub As Integer = -1
 End Class
@@ -446,22 +455,18 @@ Public Class c_TIN_info
             edge_array(index) = value
         End Set
     End Property
-    Public Property default_edge_points(ByVal index As Integer) As Integer
-        Get
-            Return def_edge_array(index)
-        End Get
-        Set(ByVal value As Integer)
-            def_edge_array(index) = value
-        End Set
-    End Property
-    Public Property triangle(ByVal index As Integer) As c_triangle
-        Get
-            Return triangle_array(index)
-        End Get
-        Set(ByVal value As c_triangle)
-            triangle_array(index) = value
-        End Set
-    End Property
+    Public Function get_default_edge_points(ByVal index As Integer) As Integer
+        Return def_edge_array(index)
+    End Function
+    Public Sub set_default_edge_points(ByVal index As Integer, ByVal value As Integer)
+        def_edge_array(index) = value
+    End Sub
+    Public Function triangle(ByVal index As Integer) As c_triangle
+        Return triangle_array(index)
+    End Function
+    Public Function get_triangle(ByVal index As Integer) As c_triangle
+        Return triangle_array(index)
+    End Function
     Private triangle_array() As c_triangle
     Private edge_array() As Integer
     Private def_edge_array() As Integer

@@ -279,6 +279,7 @@ Partial Public Class Main
                 set_North_Arrow_properties()
         End Select
         COGO_set_help()
+        set_COGO_and_navigate()
 
         'restore cogo box and text boxes
         If COGO <> e_cogo.inverse Then

@@ -942,10 +942,10 @@ Partial Public Class Main
 
     '--------------------------------------------------------------------------------
     Partial Class parallel_aerial
-        Private p1 As Integer  'array position of first point selectingparallel aerial line
-        Private p2 As Integer  'array position of second point selectingparallel aerial line
-        Private s As e_side    ' side to draw parrallel line
-        Private d As Double    ' angle of PA line in radians
+        Protected p1 As Integer  'array position of first point selectingparallel aerial line
+        Protected p2 As Integer  'array position of second point selectingparallel aerial line
+        Protected s As e_side    ' side to draw parrallel line
+        Protected d As Double    ' angle of PA line in radians
 
         ''' <summary>
         ''' p1 and p2 are reset to -1 meaning no points, and d goes to 0. The side s keeps its

@@ -275,7 +275,7 @@ Public Class c_array_point
             End If
         End Set
     End Property
-    Public Property point(ByVal index As Integer) As c_point
+    Default Public Property point(ByVal index As Integer) As c_point
         Get
             Return pt(index)
         End Get
@@ -425,7 +425,7 @@ Public Class c_array_line
             End If
         End Set
     End Property
-    Public Property line(ByVal index As Integer) As c_line
+    Default Public Property line(ByVal index As Integer) As c_line
         Get
             Return line_array(index)
         End Get
@@ -562,7 +562,7 @@ Public Class c_array_line_at_dir
             End If
         End Set
     End Property
-    Public Property line(ByVal index As Integer) As c_line_dir
+    Default Public Property line(ByVal index As Integer) As c_line_dir
         Get
             Return line_array(index)
         End Get

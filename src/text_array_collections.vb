@@ -129,3 +129,47 @@ Public Class c_array_text_at_position
         End Set
     End Property
 End Class
+
+''' <summary>
+''' Contour elevations that carry labels, each with the positions of its labels so far.
+''' </summary>
+Public Class c_array_text_spacing
+    Private ub As Integer = -1
+    Private elev() As Double
+    Private text_points() As c_array_text_spacing_points
+
+    Property UBound() As Integer
+        Get
+            Return ub
+        End Get
+        Set(ByVal UB_value As Integer)
+            If UB_value <= -1 Then
+                elev = Nothing
+                text_points = Nothing
+                ub = -1
+            Else
+                ReDim Preserve elev(UB_value)
+                ReDim Preserve text_points(UB_value)
+                For idx As Integer = ub + 1 To UB_value
+                    text_points(idx) = New c_array_text_spacing_points
+                Next
+                ub = UB_value
+            End If
+        End Set
+    End Property
+
+    Default Public Property item(ByVal index As Integer) As Double
+        Get
+            Return elev(index)
+        End Get
+        Set(ByVal value As Double)
+            elev(index) = value
+        End Set
+    End Property
+
+    Public ReadOnly Property get_text_points(ByVal index As Integer) As c_array_text_spacing_points
+        Get
+            Return text_points(index)
+        End Get
+    End Property
+End Class

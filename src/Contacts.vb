@@ -1,0 +1,3 @@
+Public Class Contacts
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class Import
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class New_type
+    Inherits System.Windows.Forms.Form
+End Class

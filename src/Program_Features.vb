@@ -1,0 +1,3 @@
+Public Class Program_Features
+    Inherits System.Windows.Forms.Form
+End Class
