@@ -287,4 +287,10 @@ Module ASCII_File_IO
         Return padding_string + str
 
     End Function
+    ''' <summary>
+    ''' Brings the points read into dc_array into the job, as import_action says.
+    ''' </summary>
+    Public Sub load_CS_array()
+    End Sub
+
 End Module

@@ -16,7 +16,4 @@ Module job_file
     Public Sub notify_forms_to_save()
         If job_editor_form IsNot Nothing Then job_editor_form.save_job_pages()
     End Sub
-
-    Public Sub load_CS_array()
-    End Sub
 End Module
