@@ -1,3 +1,25 @@
+''' <summary>
+''' What the current activation level gives, in the words of the Activate dialog.
+''' </summary>
 Public Class Program_Features
-    Inherits System.Windows.Forms.Form
+
+    Private Sub Program_Features_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim saving As Boolean = job.Activation_Level <> e_activation.demo
+        Select Case job.Activation_Level
+            Case e_activation.full
+                Label1.Text = "Activation level = Full features no Contours"
+            Case e_activation.homeowner
+                Label1.Text = "Activation level = Homeowner Version"
+            Case e_activation.contour
+                Label1.Text = "Activation level = Full features plus Contours"
+            Case Else
+                Label1.Text = "Activation level = Demo"
+        End Select
+        ListBox1.Items.Clear()
+        ListBox1.Items.Add("Open, view, COGO and print unchanged jobs: Yes")
+        ListBox1.Items.Add("Save and Save As: " & If(saving, "Yes", "No"))
+        ListBox1.Items.Add("Export, print and preview of changed jobs: " & If(saving, "Yes", "No"))
+        ListBox1.Items.Add("TINs, contours and volumes: " & If(contour_ver, "Yes", "No"))
+    End Sub
+
 End Class

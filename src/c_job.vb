@@ -26,8 +26,8 @@ Public Class c_job
     ''' Pick radius in pixels, 1 to 6.
     ''' </summary>
     Public Property mouse_sensitivity() As Integer = 3
-    Public Property sound() As Boolean = True
-    Public Property update_while_resizing() As Boolean = True
+    Public Property sound() As Boolean = False
+    Public Property update_while_resizing() As Boolean = False
     Public Property color() As New c_color
 
     Public Property Activation_Level() As e_activation = e_activation.no_eula

@@ -20,4 +20,27 @@ Public Class StartTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Activation_refuses_every_code_and_keeps_OK_off()
+        globals.job.Activation_Level = e_activation.demo
+        Dim act As New Activate()
+        act.Show()
+        Try
+            Assert.False(act.OK_Button.Enabled)
+            For Each code As String In New String() {"ABCDEFGHIJKLMNOP", "0000000000000000", "1234-5678-9ABC-D"}
+                act.TextBox1.Text = code.Substring(0, 4)
+                act.TextBox2.Text = code.Substring(4, 4)
+                act.TextBox3.Text = code.Substring(8, 4)
+                act.TextBox4.Text = code.Substring(12, 4)
+                Assert.False(act.OK_Button.Enabled)
+                Assert.True(act.Cancel_Button.Enabled)
+            Next
+            Assert.Equal(e_activation.demo, globals.job.Activation_Level)
+            Assert.False(globals.contour_ver)
+        Finally
+            act.Close()
+            act.Dispose()
+        End Try
+    End Sub
 End Class
