@@ -51,9 +51,9 @@ Partial Public Class Main
             End Select
 
             ' Background play returns at once. Any failure, such as a missing file, is ignored so
-            ' that click handling goes on.
+            ' that click handling goes on; Mono loads the file on a pool thread, out of this Try.
             Try
-                My.Computer.Audio.Play(sound_file, AudioPlayMode.Background)
+                If My.Computer.FileSystem.FileExists(sound_file) Then My.Computer.Audio.Play(sound_file, AudioPlayMode.Background)
             Catch ex As Exception
             End Try
         End If

@@ -36,7 +36,7 @@ Partial Public Class Main
             Case 5
                 station_interval = 10.0
             Case 6
-                station_interval = 30.0
+                station_interval = 20.0
             Case 7
                 station_interval = 50.0
             Case 8

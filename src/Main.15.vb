@@ -718,6 +718,8 @@ Partial Public Class Main
     ''' True when focus is on any traverse input or button.
     ''' </summary>
     Private Function check_focus_transverse() As Boolean
+        ' Mono raises LostFocus before the next control is Focused; its container already has it.
+        If SplitContainer1.ActiveControl Is t_Button_for_focus Then Return True
         If Angletextbox_bs.Focused Then Return True
         If Angletextbox_fs.Focused Then Return True
         If TextBox11.Focused Then Return True

@@ -180,7 +180,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub Angletextbox_Rotate_Lost_Focus()
+    Private Sub Angletextbox_Rotate_Lost_Focus() Handles Angletextbox_Rotate.Lost_Focus
         ' Focus moves on to Save unless the user is switching entry mode.
         If RB_enter_degrees.Focused Or RB_enter_line.Focused Then Exit Sub
         Save_Button.Focus()

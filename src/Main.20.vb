@@ -218,7 +218,7 @@ Partial Public Class Main
     ''' </summary>
     Private Shared Function save_one(ByVal src As c_point, ByVal origion As origion_type) As Boolean
         Dim index As Integer
-        Select Case My.Forms.Main.ok_to_save_point(job.next_number)
+        Select Case main_form.ok_to_save_point(job.next_number)
             Case e_save_action.fail
                 Return False
             Case e_save_action.save
