@@ -252,6 +252,8 @@ Partial Public Class Main
 
         If button = MouseButtons.Right Then
             COGO_clear()
+            ' COGO_clear leaves mouse mode; the chosen source stays.
+            allow_temp_mouse_points = RB_Mouse_M.Checked
             '# a right-click will reset the distances
             GroupBox30.Left = 13
             GroupBox30.Top = 37
@@ -447,6 +449,7 @@ Partial Public Class Main
 
         If button = MouseButtons.Right Then
             COGO_clear()
+            allow_temp_mouse_points = RB_Mouse.Checked
             boundry_closed = False
             '# a right-click will reset the distances
             GroupBox6.Left = 13
