@@ -349,11 +349,11 @@ Partial Public Class Main
         Set(ByVal value As Boolean)
             Const c_valid As Boolean = True
             If value = c_valid Then
-
-            Else
                 t_e = True
 
                 calculate_distance()
+            Else
+                t_e = False
             End If
         End Set
     End Property

@@ -176,18 +176,18 @@ Public Class CogoTests
     End Sub
 
     <Fact>
-    Public Sub Transverse_turns_the_angle_from_the_backsight_and_advances()
+    Public Sub Transverse_turns_the_angle_from_the_backsight_levels_the_slope_and_advances()
         m.COGO = Main.e_cogo.transverse
         pick(0, 3)
         m.Angletextbox_fs.degree = 90
         m.Activate()
-        m.TextBox11.Focus()
+        m.CB_Distance.Text = "Slope"
         m.TextBox11.Text = "50"
         m.t_Button_for_focus.Focus()
-        m.TextBox12.Text = "101"
+        m.TextBox12.Text = "130"
         m.t_Button_for_focus.Focus()
         m.t_Save_Advance.PerformClick()
-        assert_point(5, 6, 1000, 1050, 101)
+        assert_point(5, 6, 1000, 1040, 130)
         Assert.Equal("Direction 270.00" & Chr(176), m.Label98.Text)
     End Sub
 
