@@ -350,11 +350,10 @@ Partial Public Class Main
             Const c_valid As Boolean = True
             If value = c_valid Then
                 t_e = True
-
-                calculate_distance()
             Else
                 t_e = False
             End If
+            calculate_distance()
         End Set
     End Property
     Private Property t_point_valid() As Boolean

@@ -189,6 +189,7 @@ Public Class CogoTests
         m.t_Save_Advance.PerformClick()
         assert_point(5, 6, 1000, 1040, 130)
         Assert.Equal("Direction 270.00" & Chr(176), m.Label98.Text)
+        Assert.False(m.t_Save_Advance.Visible)
     End Sub
 
     <Fact>
