@@ -349,12 +349,11 @@ Partial Public Class Main
         Set(ByVal value As Boolean)
             Const c_valid As Boolean = True
             If value = c_valid Then
-
-            Else
                 t_e = True
-
-                calculate_distance()
+            Else
+                t_e = False
             End If
+            calculate_distance()
         End Set
     End Property
     Private Property t_point_valid() As Boolean
@@ -718,6 +717,8 @@ Partial Public Class Main
     ''' True when focus is on any traverse input or button.
     ''' </summary>
     Private Function check_focus_transverse() As Boolean
+        ' Mono raises LostFocus before the next control is Focused; its container already has it.
+        If SplitContainer1.ActiveControl Is t_Button_for_focus Then Return True
         If Angletextbox_bs.Focused Then Return True
         If Angletextbox_fs.Focused Then Return True
         If TextBox11.Focused Then Return True
