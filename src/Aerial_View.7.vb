@@ -93,6 +93,8 @@ Partial Public Class Aerial_View
 
     Public Sub print()
         PrintDocument1.DocumentName = "Aerial View"
+        ' Mono's preview leaves its own controller on the document, which would print nothing.
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         ' Recomputed on every print because the view or its extents may have changed since the
         ' last one.
         get_print_oriention()

@@ -299,10 +299,8 @@ Partial Public Class Aerial_View
             ToolStrip1.BackColor = Color.LightBlue
         End If
         ' Margins are in hundredths of an inch, so 50 is half an inch on each side.
-        PrintDocument1.DefaultPageSettings.Margins.Left = 50
-        PrintDocument1.DefaultPageSettings.Margins.Top = 50
-        PrintDocument1.DefaultPageSettings.Margins.Right = 50
-        PrintDocument1.DefaultPageSettings.Margins.Bottom = 50
+        ' Set as a whole: reading Margins throws where no printer is installed.
+        PrintDocument1.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(50, 50, 50, 50)
         My.Forms.Main.refresh_views()
     End Sub
     Public ReadOnly Property scale_factor_all() As Double

@@ -152,10 +152,8 @@ Public Class Contour_View
         End If
 
         ' Margins are in hundredths of an inch, so 50 is half an inch on every side.
-        PrintDocument1.DefaultPageSettings.Margins.Left = 50
-        PrintDocument1.DefaultPageSettings.Margins.Top = 50
-        PrintDocument1.DefaultPageSettings.Margins.Right = 50
-        PrintDocument1.DefaultPageSettings.Margins.Bottom = 50
+        ' Set as a whole: reading Margins throws where no printer is installed.
+        PrintDocument1.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(50, 50, 50, 50)
 
         loading = False
 
@@ -1553,6 +1551,8 @@ Public Class Contour_View
     End Sub
     Public Sub print()
         PrintDocument1.DocumentName = "Contour View"
+        ' Mono's preview leaves its own controller on the document, which would print nothing.
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         get_print_oriention()
         PrintDocument1.Print()
     End Sub

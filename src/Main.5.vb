@@ -192,6 +192,9 @@ Partial Public Class Main
         If job.Activation_Level = e_activation.demo And file_status = e_file_status.open_dirty Then
             Exit Sub
         End If
+        ' Printing with no printer installed would end the program; preview and page setup say so
+        ' themselves.
+        If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then MsgBox("No printers are installed.") : Exit Sub
         called_from_click = True
         If ActiveMdiChild Is profile_view_form Then profile_view_form.print()
         If ActiveMdiChild Is aerial_view_form Then aerial_view_form.print()

@@ -437,6 +437,8 @@ Public Class Text_View
     Sub print()
 
         PrintDocument1.DocumentName = "ASCII View"
+        ' Mono's preview leaves its own controller on the document, which would print nothing.
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         PrintDocument1.DefaultPageSettings.Landscape = False
 
         PrintDocument1.Print()
