@@ -1677,6 +1677,8 @@ Public Class Contour_View
 
         p = e.Graphics
         p.PageUnit = GraphicsUnit.Pixel
+        ' Printed line widths are DpiX / job.pen_width per unit of width, as in the aerial view.
+        pen_divisor = job.pen_width
         path = New System.Drawing.Drawing2D.GraphicsPath
 
         ' Get margins

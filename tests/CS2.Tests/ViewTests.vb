@@ -1,0 +1,119 @@
+''' <summary>
+''' The views follow the change flags through Main.refresh_views, and the navigate box picks the
+''' points the views show.
+''' </summary>
+Public Class ViewTests
+    ''' <summary>
+    ''' The program's main form with the EULA timer stopped, holding a grid of rows x cols points
+    ''' 10 units apart from 1000 N, 5000 E.
+    ''' </summary>
+    Private Shared Function main_with_grid(ByVal rows As Integer, ByVal cols As Integer) As Main
+        Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
+        frm.Show()
+        frm.Timer3.Stop()
+        clear_job_variables()
+        cs_array.UBound = rows * cols - 1
+        For i As Integer = 0 To cs_array.UBound
+            cs_array(i).number = i + 1
+            cs_array(i).north = 1000 + 10 * (i \ cols)
+            cs_array(i).east = 5000 + 10 * (i Mod cols)
+            cs_array(i).comment = CStr(i + 1)
+        Next
+        point_changed = True
+        frm.refresh_views()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub Refresh_clears_the_flags_and_redraws_each_open_view()
+        Dim frm As Main = main_with_grid(2, 2)
+        Try
+            frm.menu_AerialView.PerformClick()
+            frm.menu_TextView.PerformClick()
+            Dim sf_before As Double = aerial_view_form.scale_factor_all
+            Assert.Equal(4, text_view_form.ListView1.Items.Count)
+
+            ' A point added far off, as COGO or an import would, with every flag raised.
+            cs_array.UBound = 4
+            cs_array(4).number = 5 : cs_array(4).north = 1400 : cs_array(4).east = 5400
+            cs_array(4).comment = "5"
+            point_changed = True : highlight_changed = True : feature_clicked = True
+            box_changed = True : terrain_changed = True : job_changed = True
+            TIN_changed = True : TIN_selected_changed = True : terrain_feature_clicked = True
+            frm.refresh_views()
+
+            Assert.False(point_changed Or highlight_changed Or feature_clicked Or box_changed Or _
+                terrain_changed Or job_changed Or TIN_changed Or TIN_selected_changed Or terrain_feature_clicked)
+            Assert.Equal(400.0, north_range)
+            Assert.Equal(5, text_view_form.ListView1.Items.Count)
+            Assert.True(aerial_view_form.scale_factor_all < sf_before / 10)
+            Assert.Equal(" 5 Points", frm.TreeView1.Nodes(0).Nodes(3).Text)
+            Assert.Equal(5, frm.TreeView1.Nodes(1).Nodes.Count)
+        Finally
+            frm.Close()
+        End Try
+        Assert.Null(aerial_view_form)
+        Assert.Null(text_view_form)
+    End Sub
+
+    <Fact>
+    Public Sub Navigate_box_picks_exactly_the_points_inside_it()
+        Dim frm As Main = main_with_grid(5, 5)
+        Try
+            Dim w As Double = frm.Panel1.Width, h As Double = frm.Panel1.Height
+            Dim nav_sf As Double = Math.Min((h - 20) / 40, (w - 20) / 40)
+            ' A mouse box starts at 1/8 of the panel's width each side of its centre; it is moved
+            ' onto the grid's middle point in ground units.
+            frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
+            center_box_north = 1020 : center_box_east = 5020
+            frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
+            Dim inside_first As Integer = check_box(w, h, nav_sf, 0.125)
+
+            For k As Integer = 1 To 3
+                frm.draw_navigate_panel_box(Main.e_ba.zoom_plus)
+            Next
+            Assert.True(check_box(w, h, nav_sf, 0.125 * 1.1 ^ 3) > inside_first)
+
+            frm.draw_navigate_panel_box(Main.e_ba.no_box)
+            Assert.Null(points_in_box)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The box is centred on 1020 N, 5020 E within a panel pixel and sized by npz; every point
+    ''' is flagged exactly when it lies within the box bounds. Returns the number inside.
+    ''' </summary>
+    Private Shared Function check_box(ByVal w As Double, ByVal h As Double, ByVal nav_sf As Double, ByVal npz As Double) As Integer
+        Dim half_east As Double = npz * w / nav_sf
+        Dim half_north As Double = half_east * h / w
+        Assert.Equal(5020.0, (box_east_min + box_east_max) / 2, 1 / nav_sf)
+        Assert.Equal(1020.0, (box_north_min + box_north_max) / 2, 1 / nav_sf)
+        Assert.Equal(2 * half_east, box_east_max - box_east_min, 6)
+        Assert.Equal(2 * half_north, box_north_max - box_north_min, 6)
+        Dim inside As Integer = 0
+        For i As Integer = 0 To cs_array.UBound
+            Dim expected As Boolean = cs_array(i).north >= box_north_min And cs_array(i).north <= box_north_max And _
+                cs_array(i).east >= box_east_min And cs_array(i).east <= box_east_max
+            Assert.Equal(expected, points_in_box(i))
+            If expected Then inside += 1
+        Next
+        Assert.True(points_in_box(12))
+        Assert.False(points_in_box(0))
+        Return inside
+    End Function
+
+    <Fact>
+    Public Sub A_point_shared_with_a_shown_terrain_stays_visible()
+        clear_job_variables()
+        cs_array.UBound = 3
+        terrain_array.UBound = 1
+        terrain_array(0).UBound_points = 1 : terrain_array(0)(0) = 0 : terrain_array(0)(1) = 1
+        terrain_array(1).UBound_points = 1 : terrain_array(1)(0) = 1 : terrain_array(1)(1) = 2
+        selected_terrains = New Boolean() {True, False}
+        calc_terrain_array()
+        Assert.Equal(New Boolean() {False, True, True, True}, terrain_points)
+        clear_job_variables()
+    End Sub
+End Class
