@@ -63,9 +63,9 @@ Public Class ViewTests
             Dim w As Double = frm.Panel1.Width, h As Double = frm.Panel1.Height
             Dim nav_sf As Double = Math.Min((h - 20) / 40, (w - 20) / 40)
             ' A mouse box starts at 1/8 of the panel's width each side of its centre; it is moved
-            ' onto the grid's middle point in ground units.
+            ' onto point 9 (1010 N, 5030 E) in ground units.
             frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
-            center_box_north = 1020 : center_box_east = 5020
+            center_box_north = 1010 : center_box_east = 5030
             frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
             Dim inside_first As Integer = check_box(w, h, nav_sf, 0.125)
 
@@ -82,14 +82,14 @@ Public Class ViewTests
     End Sub
 
     ''' <summary>
-    ''' The box is centred on 1020 N, 5020 E within a panel pixel and sized by npz; every point
+    ''' The box is centred on 1010 N, 5030 E within a panel pixel and sized by npz; every point
     ''' is flagged exactly when it lies within the box bounds. Returns the number inside.
     ''' </summary>
     Private Shared Function check_box(ByVal w As Double, ByVal h As Double, ByVal nav_sf As Double, ByVal npz As Double) As Integer
         Dim half_east As Double = npz * w / nav_sf
         Dim half_north As Double = half_east * h / w
-        Assert.Equal(5020.0, (box_east_min + box_east_max) / 2, 1 / nav_sf)
-        Assert.Equal(1020.0, (box_north_min + box_north_max) / 2, 1 / nav_sf)
+        Assert.Equal(5030.0, (box_east_min + box_east_max) / 2, 1 / nav_sf)
+        Assert.Equal(1010.0, (box_north_min + box_north_max) / 2, 1 / nav_sf)
         Assert.Equal(2 * half_east, box_east_max - box_east_min, 6)
         Assert.Equal(2 * half_north, box_north_max - box_north_min, 6)
         Dim inside As Integer = 0
@@ -99,7 +99,7 @@ Public Class ViewTests
             Assert.Equal(expected, points_in_box(i))
             If expected Then inside += 1
         Next
-        Assert.True(points_in_box(12))
+        Assert.True(points_in_box(8))
         Assert.False(points_in_box(0))
         Return inside
     End Function
