@@ -259,6 +259,8 @@ Partial Public Class Aerial_View
         ' This one-shot flag forces the all-points drawing once and is then cleared.
         If show_all_after_click = True Then
             current_points = e_points.box
+            ' With no box, Box stays disabled: a box view of no box would divide by zero.
+            If points_in_box Is Nothing Then current_points = e_points.no_box
             draw_all_points()
             show_all_after_click = False
         Else
