@@ -13,7 +13,7 @@ Public Class CogoTests
     Private ReadOnly aerial As Aerial_View
 
     Public Sub New()
-        m = New Main()
+        m = Global.CS2.My.MyProject.Forms.Main
         m.Show()
         job.Activation_Level = e_activation.eula
         clear_job_variables()

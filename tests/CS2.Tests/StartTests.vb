@@ -6,7 +6,7 @@
 Public Class StartTests
     <Fact>
     Public Sub Main_form_loads_an_empty_job_behind_the_activation_check()
-        Dim frm As New Main()
+        Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
         frm.Show()
         Try
             Assert.Same(frm, globals.main_form)
