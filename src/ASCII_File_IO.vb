@@ -28,9 +28,10 @@ Module ASCII_File_IO
                 ' An empty file gives UBound -1 and the loop below does not run.
                 dc_array.UBound = num_lines - 1
                 ' The For limit is evaluated once, so every line is parsed even though parse_line
-                ' lowers UBound for each rejected line.
+                ' lowers UBound for each rejected line. Each point goes to the slot after those
+                ' already stored: the line number less the lines rejected so far.
                 For line_number = 0 To dc_array.UBound
-                    parse_line(sr.ReadLine(), line_number)
+                    parse_line(sr.ReadLine(), line_number - (num_lines - 1 - dc_array.UBound))
                 Next
 
                 sr.Close()
@@ -288,9 +289,62 @@ Module ASCII_File_IO
 
     End Function
     ''' <summary>
-    ''' Brings the points read into dc_array into the job, as import_action says.
+    ''' Brings the points read into dc_array into the job, as import_action says. A new job takes
+    ''' every point; added points whose number the job already uses overwrite the old point, are
+    ''' left out, or are renumbered from the next free number.
     ''' </summary>
     Public Sub load_CS_array()
+        Dim index As Integer
+        Dim number As Integer
+        Dim adding As Boolean = import_action <> e_import_action.no_old_file And import_action <> e_import_action.close_old_start_new
+
+        ' Renumbered points start past every number in the job and in the file.
+        number = job.next_number - 1
+        For i As Integer = 0 To cs_array.UBound
+            number = Math.Max(number, cs_array(i).number)
+        Next
+        For i As Integer = 0 To dc_array.UBound
+            number = Math.Max(number, dc_array(i).number)
+        Next
+        job.next_number = number + 1
+
+        For i As Integer = 0 To dc_array.UBound
+            number = dc_array(i).number
+            index = -1
+            If adding Then
+                For j As Integer = 0 To cs_array.UBound
+                    If cs_array(j).number = number Then
+                        index = j
+                        Exit For
+                    End If
+                Next
+            End If
+            If index <> -1 And import_action = e_import_action.leave_old Then Continue For
+            If index <> -1 And import_action = e_import_action.renumber_append Then
+                number = job.next_number
+                job.next_number += 1
+                index = -1
+            End If
+            If index = -1 Then
+                cs_array.UBound += 1
+                index = cs_array.UBound
+            End If
+            ' Copied, not shared: the next import refills the same dc_array points.
+            cs_array(index).number = number
+            cs_array(index).north = dc_array(i).north
+            cs_array(index).east = dc_array(i).east
+            cs_array(index).elevation = dc_array(i).elevation
+            cs_array(index).comment = dc_array(i).comment
+            cs_array(index).origion = dc_array(i).origion
+        Next
+
+        If selected_points IsNot Nothing Then ReDim Preserve selected_points(cs_array.UBound)
+        If high_light_points IsNot Nothing Then ReDim Preserve high_light_points(cs_array.UBound)
+        If points_in_box IsNot Nothing Then ReDim Preserve points_in_box(cs_array.UBound)
+        calc_CS_bounds()
+        main_form.load_job()
+        main_form.load_points()
+        file_status = e_file_status.open_dirty
     End Sub
 
 End Module

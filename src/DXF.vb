@@ -324,6 +324,8 @@ Public Class DXF
         ReDim selected_points(cs_array.UBound)
         ReDim high_light_points(cs_array.UBound)
         point_changed = True
+        ' The kept points change the job, as an ASCII import does.
+        file_status = e_file_status.open_dirty
         main_form.load_features()
         main_form.load_curves()
         main_form.load_TINs()

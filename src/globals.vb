@@ -203,11 +203,11 @@ Module globals
 
     ''' <summary>
     ''' Empties the job's model for a new, opened or imported job. The activation and the user's
-    ''' settings are kept.
+    ''' settings are kept, and so is dc_array: an import that starts a new job reads its file into
+    ''' dc_array before this call.
     ''' </summary>
     Public Sub clear_job_variables()
         cs_array.UBound = -1
-        dc_array.UBound = -1
         feature_array.UBound = -1
         terrain_array.UBound = -1
         TIN_array.UBound = -1
