@@ -5,8 +5,8 @@
 Public Class ImportTests
 
     ''' <summary>
-    ''' Answers each modal dialog: a file dialog gets path, the Import dialog choice, the export
-    ''' dialog Save, and a message box OK (counted in messages).
+    ''' Answers each modal dialog: Mono's file dialog gets path in its name box, the Import dialog
+    ''' choice, the export dialog Save, and a message box OK (counted in messages).
     ''' </summary>
     Private Class user
         Private WithEvents t As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
@@ -192,6 +192,8 @@ Public Class ImportTests
             IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "ImportSample.dxf"), IO.Path.Combine(folder, "site.dxf"))
             click(frm, frm.menu_Import_DXF, u, "site.dxf")
             Dim dxf As DXF = dxf_form
+            ' Activating the child set highlight_changed.
+            frm.refresh_views()
             dxf.Button_Open.PerformClick()
             Assert.Equal(2, dxf.ListView_Layer.Items.Count)
 
