@@ -43,7 +43,7 @@ Public Class ImportTests
     Private Function start_main() As Main
         folder = IO.Path.Combine(IO.Path.GetTempPath(), "cs2_import_" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
-        Dim frm As New Main()
+        Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
         frm.Show()
         ' The EULA message of the first tick is not these tests' business.
         frm.Timer3.Stop()
