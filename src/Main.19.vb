@@ -326,8 +326,8 @@ Partial Public Class Main
                         If d_index_array.Length <> 0 Then
                             index = d_index_array(CB_Text.SelectedIndex)
                         End If
-                        dim_array(index).north = profile_temp_array(profile_temp_array.UBound).north
-                        dim_array(index).east = profile_temp_array(profile_temp_array.UBound).east
+                        dim_array(index).north = profile_view_form.new_north
+                        dim_array(index).east = profile_view_form.new_east
                         dim_array(index).elev = profile_temp_array(profile_temp_array.UBound).elevation
                         Save_Button.Top = Clear_Button.Top
                         Save_Button.Left = 110
