@@ -413,6 +413,8 @@ Partial Public Class Main
 
         End If
 
+        ' The navigate panel may repaint before the next refresh, so the bounds follow the new points now.
+        calc_CS_bounds()
         init_treeview()
         main_form.load_job()
 

@@ -297,6 +297,7 @@ Public Class JobFileTests
                 Assert.Equal(4, globals.cs_array(3).number)
                 Assert.Equal(globals.job.default_north + 100, globals.cs_array(3).north)
                 Assert.Equal(globals.job.default_east + 250, globals.cs_array(3).east)
+                Assert.Equal(250.0, globals.east_range)
             End If
             If kind = e_new_job.one_point Then Assert.Equal("1 Point", frm.TreeView1.Nodes(0).Nodes(3).Text)
         Finally
