@@ -398,8 +398,8 @@ Module job_file
     End Sub
 
     ''' <summary>
-    ''' Writes one line. Numbers are written so they read back exactly in any culture; tabs and line
-    ''' breaks in text are escaped.
+    ''' Writes one line. Numbers are written so they read back exactly in any culture ("R" does not
+    ''' always do so under Mono, G17 does); tabs and line breaks in text are escaped.
     ''' </summary>
     Private Sub put(ByVal ParamArray values() As Object)
         Dim text(values.Length - 1) As String
@@ -408,7 +408,7 @@ Module job_file
             If v Is Nothing OrElse TypeOf v Is String Then
                 text(i) = CStr(v).Replace("\", "\\").Replace(vbTab, "\t").Replace(vbCr, "\r").Replace(vbLf, "\n")
             ElseIf TypeOf v Is Double OrElse TypeOf v Is Single Then
-                text(i) = CDbl(v).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
+                text(i) = CDbl(v).ToString("G17", System.Globalization.CultureInfo.InvariantCulture)
             ElseIf TypeOf v Is Color Then
                 text(i) = CType(v, Color).ToArgb.ToString(System.Globalization.CultureInfo.InvariantCulture)
             ElseIf TypeOf v Is [Enum] Then

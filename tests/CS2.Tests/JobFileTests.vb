@@ -78,7 +78,7 @@ Public Class JobFileTests
             .project_name = "Lot 7" : .project_owner = "A. Owner" : .notes = "line one" & vbCrLf & "tab" & vbTab & "\n"
             .data_collector_file = "dc.raw" : .ASCII_full_fn = "C:\jobs\lot7.asc" : .units = e_unittype.Meters
             .dec_place = 4 : .angle_type = e_directiontype.Bearing : .next_number = 23
-            .default_north = 1001.5 : .default_east = 5002.5 : .default_elev = 99.5 : .contour_interval = 0.5
+            .default_north = 1001.5 : .default_east = 5131.8682381566005 : .default_elev = 99.5 : .contour_interval = 0.5
             .pen_width = 150 : .mouse_sensitivity = 5
             .color.job = Drawing.Color.Teal : .color.selected = Drawing.Color.Orange : .color.highlight = Drawing.Color.Gold
             .color.foresight = Drawing.Color.Pink : .color.backsight = Drawing.Color.Navy : .color.temp = Drawing.Color.Silver
@@ -158,7 +158,7 @@ Public Class JobFileTests
             Assert.Equal("line one" & vbCrLf & "tab" & vbTab & "\n", .notes) : Assert.Equal("dc.raw", .data_collector_file)
             Assert.Equal("C:\jobs\lot7.asc", .ASCII_full_fn) : Assert.Equal(e_unittype.Meters, .units)
             Assert.Equal(4, .dec_place) : Assert.Equal(e_directiontype.Bearing, .angle_type) : Assert.Equal(23, .next_number)
-            Assert.Equal(1001.5, .default_north) : Assert.Equal(5002.5, .default_east) : Assert.Equal(99.5, .default_elev)
+            Assert.Equal(1001.5, .default_north) : Assert.Equal(5131.8682381566005, .default_east) : Assert.Equal(99.5, .default_elev)
             Assert.Equal(0.5, .contour_interval) : Assert.Equal(150, .pen_width) : Assert.Equal(5, .mouse_sensitivity)
             Assert.Equal(New Integer() {Drawing.Color.Teal.ToArgb, Drawing.Color.Orange.ToArgb, Drawing.Color.Gold.ToArgb, Drawing.Color.Pink.ToArgb, Drawing.Color.Navy.ToArgb, Drawing.Color.Silver.ToArgb, Drawing.Color.FromArgb(128, 1, 2, 3).ToArgb},
                          New Integer() { .color.job.ToArgb, .color.selected.ToArgb, .color.highlight.ToArgb, .color.foresight.ToArgb, .color.backsight.ToArgb, .color.temp.ToArgb, .color.aerial_back.ToArgb})
