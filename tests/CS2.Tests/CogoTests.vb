@@ -13,8 +13,7 @@ Public Class CogoTests
     Private ReadOnly aerial As Aerial_View
 
     Public Sub New()
-        m = Global.CS2.My.MyProject.Forms.Main
-        m.Show()
+        m = show_main()
         job.Activation_Level = e_activation.eula
         clear_job_variables()
         Dim p(,) As Double = {{1000, 1000, 100}, {1000, 1100, 100}, {1050, 1100, 100}, {1050, 1000, 100}, {1100, 1100, 120}}
@@ -34,8 +33,7 @@ Public Class CogoTests
         file_status = e_file_status.none
         aerial_view_form = Nothing
         aerial.Dispose()
-        m.Close()
-        m.Dispose()
+        close_main(m)
     End Sub
 
     Private Sub pick(ByVal ParamArray pts() As Integer)

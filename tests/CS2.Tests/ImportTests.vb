@@ -43,10 +43,8 @@ Public Class ImportTests
     Private Function start_main() As Main
         folder = IO.Path.Combine(IO.Path.GetTempPath(), "cs2_import_" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
-        Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
-        frm.Show()
-        ' The EULA message of the first tick is not these tests' business.
-        frm.Timer3.Stop()
+        Dim frm As Main = show_main()
+        stop_answering()
         Return frm
     End Function
 
@@ -55,9 +53,7 @@ Public Class ImportTests
     ''' </summary>
     Private Sub close_main(ByVal frm As Main, ByVal u As user)
         u.done()
-        file_status = e_file_status.none
-        frm.Close()
-        frm.Dispose()
+        TestMain.close_main(frm)
         IO.Directory.Delete(folder, True)
     End Sub
 

@@ -5,58 +5,9 @@
 Public Class JobFileTests
     Private Shared ReadOnly folder As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "cs2_jobfile_tests")
 
-    Private Shared dialogs As Windows.Forms.Timer
-    Private Shared ReadOnly pending As New Queue(Of Action(Of Windows.Forms.Form))
-    Private Shared ReadOnly seen As New List(Of String)
-
-    ''' <summary>
-    ''' Shows the main form as the program starts. Main_Load takes the test host's own command line
-    ''' for a job file, and its message is closed; Timer3 may tick inside Show and bring up the EULA,
-    ''' which is accepted (Cancel would end the process).
-    ''' </summary>
-    Private Shared Function start_main(ByVal level As e_activation) As Main
+    Shared Sub New()
         System.IO.Directory.CreateDirectory(folder)
-        pending.Clear()
-        dialogs = New Windows.Forms.Timer With {.Interval = 50}
-        AddHandler dialogs.Tick, AddressOf answer_dialog
-        dialogs.Start()
-        Dim frm As New Main()
-        frm.Show()
-        frm.Timer3.Stop()
-        seen.Clear()
-        globals.job.Activation_Level = level
-        frm.menu_ClearFileList.PerformClick()
-        Return frm
-    End Function
-
-    Private Shared Sub close_main(ByVal frm As Main)
-        dialogs.Dispose()
-        globals.file_status = e_file_status.none
-        ' Main's refresh timer outlives the form: with the navigate panel off it draws nothing there.
-        frm.menu_Navigate.Checked = False
-        frm.Close()
-        frm.Dispose()
-        globals.main_form = Nothing
     End Sub
-
-    ''' <summary>
-    ''' The timer ticks inside a modal dialog's message loop: the dialog on top gets the next action
-    ''' queued, or is closed when none is left.
-    ''' </summary>
-    Private Shared Sub answer_dialog(ByVal sender As Object, ByVal e As EventArgs)
-        Dim dlg As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().LastOrDefault(Function(f) f.Modal)
-        If dlg Is Nothing Then Exit Sub
-        If dlg.Text = "EULA" Then
-            click("OK")(dlg)
-            Exit Sub
-        End If
-        seen.Add(dlg.Text)
-        If pending.Count > 0 Then pending.Dequeue()(dlg) Else dlg.Close()
-    End Sub
-
-    Private Shared Function click(ByVal button As String) As Action(Of Windows.Forms.Form)
-        Return Sub(f) f.Controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = button).PerformClick()
-    End Function
 
     Private Shared Function choose(ByVal kind As e_new_job, ByVal height As String, ByVal width As String) As Action(Of Windows.Forms.Form)
         Return Sub(f)
@@ -139,6 +90,7 @@ Public Class JobFileTests
             d.font = If(i = 0, New Drawing.Font("Arial Narrow", 16, Drawing.FontStyle.Bold, Drawing.GraphicsUnit.Point, CType(1, Byte)), Nothing)
             globals.comments(i) = "Comment " & i & " C:\x"
         Next
+        calc_CS_bounds()
     End Sub
 
     Private Shared Sub fill_point(ByVal p As c_point, ByVal i As Integer)

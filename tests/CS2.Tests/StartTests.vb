@@ -6,18 +6,21 @@
 Public Class StartTests
     <Fact>
     Public Sub Main_form_loads_an_empty_job_behind_the_activation_check()
-        Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
-        frm.Show()
+        Dim frm As Main = show_main()
         Try
             Assert.Same(frm, globals.main_form)
             Assert.Equal(-1, globals.cs_array.UBound)
-            ' No registry entry here, so the EULA has not been accepted and no level is granted.
-            Assert.Equal(e_activation.no_eula, globals.job.Activation_Level)
+            ' No registry entry here, so the EULA is due; accepting it gives the demo level only.
+            If level_at_eula.HasValue Then
+                Assert.Equal(e_activation.no_eula, level_at_eula.Value)
+                Assert.Equal(e_activation.demo, globals.job.Activation_Level)
+            Else
+                Assert.Equal(e_activation.no_eula, globals.job.Activation_Level)
+            End If
             Assert.False(globals.contour_ver)
             Assert.Equal(8, frm.TreeView1.Nodes.Count)
         Finally
-            frm.Close()
-            frm.Dispose()
+            close_main(frm)
         End Try
     End Sub
 

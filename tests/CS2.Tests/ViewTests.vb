@@ -8,9 +8,7 @@ Public Class ViewTests
     ''' 10 units apart from 1000 N, 5000 E.
     ''' </summary>
     Private Shared Function main_with_grid(ByVal rows As Integer, ByVal cols As Integer) As Main
-        Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
-        frm.Show()
-        frm.Timer3.Stop()
+        Dim frm As Main = show_main()
         clear_job_variables()
         cs_array.UBound = rows * cols - 1
         For i As Integer = 0 To cs_array.UBound
@@ -50,7 +48,7 @@ Public Class ViewTests
             Assert.Equal(" 5 Points", frm.TreeView1.Nodes(0).Nodes(3).Text)
             Assert.Equal(5, frm.TreeView1.Nodes(1).Nodes.Count)
         Finally
-            frm.Close()
+            close_main(frm)
         End Try
         Assert.Null(aerial_view_form)
         Assert.Null(text_view_form)
@@ -77,7 +75,7 @@ Public Class ViewTests
             frm.draw_navigate_panel_box(Main.e_ba.no_box)
             Assert.Null(points_in_box)
         Finally
-            frm.Close()
+            close_main(frm)
         End Try
     End Sub
 
