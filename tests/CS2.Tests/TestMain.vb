@@ -23,6 +23,8 @@ Friend Module TestMain
         dialogs = New Timer With {.Interval = 50}
         AddHandler dialogs.Tick, AddressOf answer_dialog
         dialogs.Start()
+        ' A fresh job's settings, as the program has at its start.
+        globals.job = New c_job
         Dim frm As Main = Global.CS2.My.MyProject.Forms.Main
         frm.Show()
         frm.Timer3.Stop()
