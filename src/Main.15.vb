@@ -981,14 +981,14 @@ Partial Public Class Main
                             c_acute = Abs(start - acute)
 
 
+                            ' Brings a case like 470 back to 110.
+                            If c_acute > 360 Then c_acute = c_acute - 360
                             If Curve_PI.Checked Then
                                 c_da = c_acute
                             Else
                                 ' The outside case takes the other side, so 60 becomes 300.
                                 c_da = 360 - c_acute
                             End If
-                            ' Brings a case like 470 back to 110.
-                            If c_da > 360 Then c_da = c_da - 360
                             ' now fix this by reduncancy CS0
                             c_managing = True
                             ' angle_type is switched away from Bearing only for this one
@@ -1056,9 +1056,9 @@ Partial Public Class Main
 
         Me.Angletextbox_Start.Visible = False
         Me.TextBox14.Clear() 'radius
-        Me.TextBox15.Clear() 'Length
-        Me.TextBox16.Clear() 'tangent 
-        Me.TextBox17.Clear() 'external
+        Me.TextBox15.Clear() 'tangent
+        Me.TextBox16.Clear() 'Length
+        Me.TextBox17.Clear() 'chord
         Me.CB_Degrees.SelectedIndex = 0
         Me.CB_Center.Checked = False
         Me.CB_PI.Checked = False

@@ -676,6 +676,9 @@ Partial Public Class Main
                 End If
 
                 If Save_Button.Focused Then
+                    If Save_Button.Left = 600 Then
+                        Exit Sub
+                    End If
                     curve_save()
                 Else
                     SendKeys.Send("{tab}")
