@@ -196,7 +196,7 @@ Partial Public Class Main
                 GroupBox22.Left = 13
                 GroupBox22.Top = 37
                 GroupBox22.Text = "Curve"
-                GroupBox22.Height = 550
+                GroupBox22.Height = GroupBox27.Top + GroupBox27.Height + 6 ' the Name box is the last
                 GroupBox22.Visible = True
                 Clear_Button.Top = GroupBox22.Top + GroupBox22.Height + 5
             Case e_cogo.rotate

@@ -164,10 +164,15 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Previews the curve of temp_curves_array(0): its tangents, and in aerial_temp_array the points
-    ''' Save adds (CB_Degrees from the PC to the PT, then CB_PI and CB_Center).
+    ''' Marks the picks and previews the curve of temp_curves_array(0): its tangents, and in
+    ''' aerial_temp_array the points Save adds (CB_Degrees from the PC to the PT, then CB_PI and
+    ''' CB_Center).
     ''' </summary>
     Private Sub draw_curve()
+        ReDim selected_points(cs_array.UBound)
+        For Each p As Integer In New Integer() {c_vertex, c_point1, c_point2}
+            If p <> -1 Then selected_points(p) = True
+        Next
         sel_line_from_coordinates.UBound = -1
         aerial_temp_array.UBound = -1
         If c_curve_valid Then
@@ -179,10 +184,13 @@ Partial Public Class Main
             If CB_Degrees.SelectedIndex > 0 Then
                 Dim bs As Double = xy_xy_to_angle(c.center.east, c.center.north, c.pc.east, c.pc.north)
                 Dim n As Integer = CInt(Math.Ceiling(c.degree / steps(CB_Degrees.SelectedIndex) - 0.000001))
+                ' A left curve is stored from its end, so its PT comes first.
+                Dim ends() As String = {" PC", " PT"}
+                If Curve_Left.Checked Then ends = New String() {" PT", " PC"}
                 For k As Integer = 0 To n
                     Dim cm As String = curve_name
-                    If k = 0 Then cm = curve_name & " PC"
-                    If k = n Then cm = curve_name & " PT"
+                    If k = 0 Then cm = curve_name & ends(0)
+                    If k = n Then cm = curve_name & ends(1)
                     curve_temp_point(c.center, bs + Math.Min(k * steps(CB_Degrees.SelectedIndex), c.degree), c_radius, cm)
                 Next
             End If
@@ -233,7 +241,8 @@ Partial Public Class Main
         Next
         ReDim Preserve selected_points(cs_array.UBound)
         ReDim Preserve high_light_points(cs_array.UBound)
-        ReDim Preserve points_in_box(cs_array.UBound)
+        ' Nothing means no navigate box to the views.
+        If points_in_box IsNot Nothing Then ReDim Preserve points_in_box(cs_array.UBound)
         sync_pointnumbers()
         ' Clearing the curve tool puts this status back (COGO_clear).
         c_old_file_dirty = e_file_status.open_dirty

@@ -138,6 +138,8 @@ Public Class CurveTests
                 Assert.Equal(origion_type.curve, p.origion)
             Next
             Assert.Equal(9, globals.job.next_number)
+            ' No navigate box before, none after: the views keep drawing all points.
+            Assert.Null(globals.points_in_box)
 
             ' The panel is cleared for the next curve; the same name is refused.
             Assert.Equal("Curve2", frm.TextBox18.Text)
