@@ -8,9 +8,8 @@ Public Class CurveTests
     ''' Main in curve mode on a job of the given points (north, east pairs), numbered from 1.
     ''' </summary>
     Private Shared Function curve_main(ByVal ParamArray ne() As Double) As Main
+        Dim frm As Main = show_main()
         globals.clear_job_variables()
-        Dim frm As New Main()
-        frm.Show()
         globals.cs_array.UBound = ne.Length \ 2 - 1
         For i As Integer = 0 To globals.cs_array.UBound
             globals.cs_array(i).number = i + 1
@@ -22,13 +21,6 @@ Public Class CurveTests
         frm.COGO = Main.e_cogo.curve
         Return frm
     End Function
-
-    Private Shared Sub close(ByVal frm As Main)
-        ' A changed job would ask to be saved.
-        globals.file_status = e_file_status.none
-        frm.Close()
-        frm.Dispose()
-    End Sub
 
     Private Shared Sub pick(ByVal frm As Main, ByVal ParamArray pts() As Integer)
         For Each p As Integer In pts
@@ -60,7 +52,7 @@ Public Class CurveTests
             Assert.Equal(1000.0, c.pi.north, 6) : Assert.Equal(1000.0, c.pi.east, 6)
             Assert.Equal(110, frm.Save_Button.Left)
         Finally
-            close(frm)
+            close_main(frm)
         End Try
     End Sub
 
@@ -92,7 +84,7 @@ Public Class CurveTests
             Assert.Equal(60.0, globals.temp_curves_array(0).degree, 5)
             Assert.Equal(100.0, Val(frm.Label116.Text))
         Finally
-            close(frm)
+            close_main(frm)
         End Try
     End Sub
 
@@ -106,7 +98,7 @@ Public Class CurveTests
             frm.TextBox14.Text = "10"
             Assert.Equal(330.0, globals.temp_curves_array(0).degree, 6)
         Finally
-            close(frm)
+            close_main(frm)
         End Try
     End Sub
 
@@ -155,7 +147,7 @@ Public Class CurveTests
             frm.Save_Button.PerformClick()
             Assert.Equal(0, globals.cs_curves_array.UBound)
         Finally
-            close(frm)
+            close_main(frm)
         End Try
     End Sub
 
@@ -180,7 +172,7 @@ Public Class CurveTests
             pick(frm, 0, 1)
             Assert.Equal("", frm.Label101.Text)
         Finally
-            close(frm)
+            close_main(frm)
         End Try
     End Sub
 End Class
