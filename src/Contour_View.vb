@@ -40,7 +40,7 @@ Public Class Contour_View
     ''' </summary>
     Dim density As Double
     Dim colors As c_contour_color
-    Dim increment As Integer
+    Dim increment As Integer = 2
 
     Dim g As Graphics
     Dim b As Graphics
@@ -76,10 +76,10 @@ Public Class Contour_View
     Dim p_s_TIN As Integer
     Dim interval_changed As Boolean
     Dim label_every_line As Boolean
-    Dim text_spacing_array As c_array_text_spacing
-    Dim p_text_spacing_array As c_array_text_spacing
-    Dim contour_text_array As c_array_text_at_position
-    Dim TIN_text_array As c_array_text_at_position
+    Dim text_spacing_array As New c_array_text_spacing
+    Dim p_text_spacing_array As New c_array_text_spacing
+    Dim contour_text_array As New c_array_text_at_position
+    Dim TIN_text_array As New c_array_text_at_position
 
     ''' <summary>
     ''' Set once the user confirms print setup; from then on, orientation is no longer chosen
@@ -104,7 +104,7 @@ Public Class Contour_View
         Dim vv2 As Integer           ' Triangle vertex 3
     End Structure
     Public Triangle() As dTriangle
-    Public c_Vertex() As dVertex
+    Public c_Vertex(2) As dVertex
 
     ''' <summary>
     ''' Height over width of the drawable area below the toolbar, inside border on each side.
@@ -188,10 +188,13 @@ Public Class Contour_View
                 edit_contour_dialog.Top = y + 50 + Me.Top + main_form.ToolStripContainer1.Height + ToolStripContainer1.Height
             End If
             edit_contour_dialog.StartPosition = FormStartPosition.Manual
+            edit_contour_dialog.north = n_min + n_range - ((y - ToolStrip1.Height - border) / sf)
+            edit_contour_dialog.east = e_min + ((x - border) / sf)
+            If main_form.SS_Elev.Visible Then edit_contour_dialog.elevation = Val(main_form.SS_Elev.Text)
             edit_contour_dialog.ShowDialog()
 
             If edit_contour_dialog.DialogResult = Windows.Forms.DialogResult.OK Then
-
+                edit_contour_dialog.save_point()
             End If
         End If
     End Sub

@@ -588,7 +588,7 @@ Partial Public Class Main
     ''' Tests a cs_array point against the boundary ring of TIN tin, whose edge entries are cs_array
     ''' indices, with the even-odd rule.
     ''' </summary>
-    Private Function point_inside_boundary(ByVal index As Integer, ByVal tin As Integer) As Boolean
+    Friend Shared Function point_inside_boundary(ByVal index As Integer, ByVal tin As Integer) As Boolean
         Dim counter As Integer
         Dim counter1 As Integer
         Dim Usides As Integer
@@ -911,7 +911,7 @@ Partial Public Class Main
     ''' Example: triangle (0,0), (3,0), (0,3) is tested at (1,1). A triangle straddling the boundary
     ''' counts by its centroid alone.
     ''' </summary>
-    Private Function triangle_inside_boundary(ByVal s_tin As Integer, ByVal d_tin As Integer, ByVal index As Integer) As Boolean
+    Friend Shared Function triangle_inside_boundary(ByVal s_tin As Integer, ByVal d_tin As Integer, ByVal index As Integer) As Boolean
         'This function will preform the same operation as point_inside_polygon except that it will test the point to see if it is inside of the polygon.
 
 

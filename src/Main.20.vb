@@ -216,7 +216,7 @@ Partial Public Class Main
     ''' Stores a computed point under job.next_number as ok_to_save_point decides; False when the
     ''' user refused.
     ''' </summary>
-    Private Shared Function save_one(ByVal src As c_point, ByVal origion As origion_type) As Boolean
+    Friend Shared Function save_one(ByVal src As c_point, ByVal origion As origion_type) As Boolean
         Dim index As Integer
         Select Case My.Forms.Main.ok_to_save_point(job.next_number)
             Case e_save_action.fail

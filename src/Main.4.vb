@@ -143,6 +143,7 @@ Partial Public Class Main
         clear_job_variables()   'clear job variables that depend on model
 
         COGO_menu()
+        set_menu_and_buttons()  ' TINs and contours only at the contour level
 
         COGO_clear()
 

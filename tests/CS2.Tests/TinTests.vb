@@ -1,0 +1,269 @@
+''' <summary>
+''' TINs, reached behind the licence check at the contour level: triangulation, trimming to a
+''' boundary and the volume between two TINs. Also the feature editor's hatch and curve tab.
+''' </summary>
+Public Class TinTests
+
+    Private Shared Sub add_point(ByVal north As Double, ByVal east As Double, ByVal elevation As Double)
+        cs_array.UBound += 1
+        With cs_array(cs_array.UBound)
+            .number = cs_array.UBound + 1
+            .north = north
+            .east = east
+            .elevation = elevation
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' A TIN of the cs points first to last, triangulated as the rotate command does it: on an
+    ''' editor that is never shown.
+    ''' </summary>
+    Private Shared Sub add_TIN(ByVal name As String, ByVal first As Integer, ByVal last As Integer)
+        TIN_array.UBound += 1
+        TIN_info_array.UBound = TIN_array.UBound
+        TIN_array(TIN_array.UBound).name = name
+        TIN_array(TIN_array.UBound).U_bound_points = last - first
+        For i As Integer = first To last
+            TIN_array(TIN_array.UBound)(i - first) = i
+        Next
+        Using fe As New Feature_Editor
+            fe.setup_and_retriangulate(TIN_array.UBound)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The program's main form at the contour level, with an empty job. Timer3 is stopped so no
+    ''' EULA prompt blocks while a test pumps messages.
+    ''' </summary>
+    Private Shared Function start_main() As Main
+        Dim frm As Main = CS2.My.MyProject.Forms.Main
+        frm.Show()
+        frm.Timer3.Stop()
+        job.Activation_Level = e_activation.contour
+        frm.init_treeview()
+        frm.set_menu_and_buttons()
+        clear_job_variables()
+        job.next_number = 100
+        Return frm
+    End Function
+
+    Private Shared Sub close_all(ByVal fe As System.Windows.Forms.Form, ByVal frm As Main)
+        If fe IsNot Nothing Then fe.Close()
+        file_status = e_file_status.none
+        frm.Close()
+        job.Activation_Level = e_activation.no_eula
+    End Sub
+
+    <Fact>
+    Public Sub Triangulation_is_Delaunay_clockwise_and_ringed_by_its_hull()
+        clear_job_variables()
+        Dim pts(,) As Double = {{0, 0}, {0, 100}, {100, 100}, {100, 0}, {20, 30}, {35, 70}, {60, 45}, {75, 20}, {20, 30}}
+        For i As Integer = 0 To 8
+            add_point(pts(i, 0), pts(i, 1), 100 + i)
+        Next
+        add_TIN("TIN1", 0, 8)
+
+        ' 8 distinct points, 4 on the hull: 2 * 8 - 4 - 2 triangles; the repeated point is left out.
+        Dim info As c_TIN_info = TIN_info_array(0)
+        Assert.Equal(9, info.Ubound_triangle)
+        For k As Integer = 0 To info.Ubound_triangle
+            Dim a As c_point = cs_array(TIN_array(0)(info.triangle(k).vertex_0))
+            Dim b As c_point = cs_array(TIN_array(0)(info.triangle(k).vertex_1))
+            Dim c As c_point = cs_array(TIN_array(0)(info.triangle(k).vertex_2))
+            Assert.True(info.triangle(k).needed)
+            ' Clockwise in east/north, as the contour view's point test needs.
+            Assert.True((b.east - a.east) * (c.north - a.north) - (c.east - a.east) * (b.north - a.north) < 0)
+            Dim d As Double = 2 * (a.east * (b.north - c.north) + b.east * (c.north - a.north) + c.east * (a.north - b.north))
+            Dim ce As Double = ((a.east ^ 2 + a.north ^ 2) * (b.north - c.north) + (b.east ^ 2 + b.north ^ 2) * (c.north - a.north) + (c.east ^ 2 + c.north ^ 2) * (a.north - b.north)) / d
+            Dim cn As Double = ((a.east ^ 2 + a.north ^ 2) * (c.east - b.east) + (b.east ^ 2 + b.north ^ 2) * (a.east - c.east) + (c.east ^ 2 + c.north ^ 2) * (b.east - a.east)) / d
+            Dim r As Double = Math.Sqrt((a.east - ce) ^ 2 + (a.north - cn) ^ 2)
+            For p As Integer = 0 To cs_array.UBound
+                Assert.True(Math.Sqrt((cs_array(p).east - ce) ^ 2 + (cs_array(p).north - cn) ^ 2) > r - 0.000001)
+            Next
+        Next
+        Dim ring As New System.Collections.Generic.List(Of Integer)
+        For i As Integer = 0 To info.Ubound_edge_points
+            ring.Add(info(i))
+            Assert.Equal(info(i), info.get_default_edge_points(i))
+        Next
+        ring.Sort()
+        Assert.Equal(New Integer() {0, 1, 2, 3}, ring.ToArray)
+        Assert.Equal(108.0, info.elev_max)
+        Assert.Equal(100.0, info.elev_min)
+    End Sub
+
+    <Fact>
+    Public Sub Trimming_keeps_the_triangles_inside_the_edited_boundary()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            ' A 20 x 20 square with its centre: four triangles about the centre.
+            add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100) : add_point(20, 0, 100) : add_point(10, 10, 104)
+            add_TIN("TIN1", 0, 4)
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 3
+            fe.ListView_TIN.Items(0).Selected = True
+            fe.Button_Boundary_Points.PerformClick()
+            Assert.Equal(4, fe.ListView_TIN_destination.Items.Count)
+
+            ' Cutting the corner at north 20, east 20 leaves the triangle (0,0), (0,20), (20,0).
+            For Each item As System.Windows.Forms.ListViewItem In fe.ListView_TIN_destination.Items
+                item.Selected = (CInt(item.SubItems(1).Text) = 2)
+            Next
+            fe.Button_TIN_del.PerformClick()
+            Assert.True(fe.Button_trim.Enabled)
+            fe.Button_trim.PerformClick()
+            Dim needed As Integer = 0
+            For k As Integer = 0 To TIN_info_array(0).Ubound_triangle
+                If TIN_info_array(0).triangle(k).needed Then needed += 1
+            Next
+            Assert.Equal(2, needed)
+            Assert.Equal(2, TIN_info_array(0).Ubound_edge_points)
+            Assert.Equal(3, TIN_info_array(0).Ubound_default_edge_points)
+
+            ' Two points close no boundary.
+            fe.Button_Boundary_Points.PerformClick()
+            fe.ListView_TIN_destination.Items(0).Selected = True
+            fe.Button_TIN_del.PerformClick()
+            Assert.False(fe.Button_trim.Enabled)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TIN_volume_between_two_planes_over_a_square()
+        Dim frm As Main = start_main()
+        Try
+            ' Base flat at 100; design rising 0.2 per unit east from 101: 2 higher on average over
+            ' 100 square units.
+            Dim pts(,) As Double = {{0, 0}, {0, 10}, {10, 10}, {10, 0}, {5, 5}}
+            For i As Integer = 0 To 4
+                add_point(pts(i, 0), pts(i, 1), 100)
+            Next
+            For i As Integer = 0 To 4
+                add_point(pts(i, 0), pts(i, 1), 101 + 0.2 * pts(i, 1))
+            Next
+            add_TIN("Base", 0, 4)
+            add_TIN("Design", 5, 9)
+            frm.set_menu_and_buttons()
+
+            frm.menu_TIN_Volume.PerformClick()
+            frm.RB_two_TIN.Checked = True
+            frm.CB_Base_TIN.SelectedIndex = 0
+            frm.CB_diff_TIN.SelectedIndex = 0
+            ' Timer3 would run the comparison next; it is run here instead.
+            frm.Timer3.Stop()
+            frm.two_TIN_calc()
+            Assert.Equal(200.0, Val(frm.Label170.Text), 2)
+            Assert.Equal(0.0, Val(frm.Label168.Text))
+        Finally
+            frm.menu_TIN_Volume.PerformClick()
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next HatchDialog: notes the row it opened on, picks a row and closes it.
+    ''' </summary>
+    Private Shared Sub answer_hatch(ByVal row As Integer, ByVal ok As Boolean, ByVal opened_on As System.Collections.Generic.List(Of Integer))
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                   Dim hd As HatchDialog = TryCast(f, HatchDialog)
+                                   If hd Is Nothing OrElse Not hd.Visible Then Continue For
+                                   t.Stop()
+                                   opened_on.Add(hd.ListBox1.SelectedIndex)
+                                   hd.ListBox1.SelectedIndex = row
+                                   If ok Then hd.OK_Button.PerformClick() Else hd.Cancel_Button.PerformClick()
+                                   Exit For
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Fact>
+    Public Sub A_hatch_chosen_is_kept_by_the_boundary_in_every_section()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100) : add_point(20, 0, 100)
+            feature_array.UBound = 0
+            feature_array(0).name = "Lot"
+            feature_array(0).type = e_feature_type.aerial
+            feature_array(0).UBound_sections = 0
+            feature_array(0).UBound_boundrys = 0
+            feature_array(0).set_boundry_name(0, "Boundry1")
+            feature_array(0).set_boundry_type(0, e_boundry_type.line_curve)
+            feature_array(0)(0)(0).closed_boundry = True
+            feature_array(0)(0)(0).UBound_points = 3
+            For i As Integer = 0 To 3
+                feature_array(0)(0)(0)(i).index = i
+            Next
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            Assert.True(fe.Button_Hatch.Enabled)
+
+            ' Rows: "None", then the HatchStyle values from 0.
+            ' The dialog pumps messages: no change flag may be left for the refresh timers of
+            ' main forms that earlier tests closed.
+            frm.refresh_views()
+            Dim opened_on As New System.Collections.Generic.List(Of Integer)
+            answer_hatch(System.Drawing.Drawing2D.HatchStyle.Cross + 1, True, opened_on)
+            fe.Button_Hatch.PerformClick()
+            Assert.Equal(CInt(System.Drawing.Drawing2D.HatchStyle.Cross), feature_array(0)(0)(0).hatch)
+
+            ' Opened again it shows the kept hatch; Cancel changes nothing.
+            frm.refresh_views()
+            answer_hatch(0, False, opened_on)
+            fe.Button_Hatch.PerformClick()
+            Assert.Equal(New Integer() {0, System.Drawing.Drawing2D.HatchStyle.Cross + 1}, opened_on.ToArray)
+            Assert.Equal(CInt(System.Drawing.Drawing2D.HatchStyle.Cross), feature_array(0)(0)(0).hatch)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Curve_tab_shows_a_curve_and_adds_its_checked_points()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            ' A quarter circle of radius 100 about the origin, clockwise from north to east.
+            cs_curves_array.UBound = 0
+            With cs_curves_array(0)
+                .name = "Curve1"
+                .degree = 90
+                .center.north = 0 : .center.east = 0
+                .pc.north = 100 : .pc.east = 0 : .pc.elevation = 10
+                .pt.north = 0 : .pt.east = 100 : .pt.elevation = 40
+                .pi.north = 100 : .pi.east = 100
+            End With
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 4
+            fe.ListView_Curve.Items(0).Selected = True
+            Assert.Equal("Curve1", fe.TextBox17.Text)
+            Assert.Equal("100.00", fe.Label83.Text)
+            Assert.Equal("100.00", fe.Label87.Text)
+            Assert.Equal("157.08", fe.Label88.Text)
+
+            ' PC and PT, plus points every 30 degrees between them.
+            fe.CB_PC.Checked = True
+            fe.CB_PT.Checked = True
+            fe.CB_Curve_points.SelectedIndex = 1
+            fe.Button_Save_Curve_points.PerformClick()
+            frm.refresh_views()
+            Assert.Equal(3, cs_array.UBound)
+            Assert.Equal(100, cs_array(0).number)
+            Assert.Equal(100.0 * Math.Cos(Math.PI / 6), cs_array(2).north, 6)
+            Assert.Equal(50.0, cs_array(2).east, 6)
+            Assert.Equal(20.0, cs_array(2).elevation, 6)
+            Assert.Equal(origion_type.curve, cs_array(3).origion)
+            Assert.StartsWith("4 ", fe.Label84.Text)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+End Class
