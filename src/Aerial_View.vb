@@ -245,7 +245,7 @@ Partial Public Class Aerial_View
 
     Public Sub update_points()
         ' Any change reported from outside marks both the all-points and box views stale.
-        If point_changed Or highlight_changed Or feature_clicked Or legend_changed Then
+        If point_changed Or highlight_changed Or feature_clicked Or legend_changed Or terrain_changed Then
             local_job_changed = True
             local_box_changed = True
         End If

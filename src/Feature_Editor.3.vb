@@ -299,8 +299,11 @@ Partial Public Class Feature_Editor
             Case 3
                 Me.AcceptButton = Button_TIN_Default
                 set_up_TIN()
-                ListView_TIN_source.AutoResizeColumn(0, ColumnHeaderAutoResizeStyle.ColumnContent)
-                ListView_TIN_destination.AutoResizeColumn(0, ColumnHeaderAutoResizeStyle.ColumnContent)
+                ' Below the contour level the TIN lists are never filled and have no columns.
+                If TIN_loaded Then
+                    ListView_TIN_source.AutoResizeColumn(0, ColumnHeaderAutoResizeStyle.ColumnContent)
+                    ListView_TIN_destination.AutoResizeColumn(0, ColumnHeaderAutoResizeStyle.ColumnContent)
+                End If
             Case 4
                 set_up_curves()
 

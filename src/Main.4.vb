@@ -186,6 +186,7 @@ Partial Public Class Main
                 load_terrain()
                 load_curves()
                 load_TINs()
+                set_menu_and_buttons()
                 TreeView1.CollapseAll()
                 main_form.load_comment_listbox()
                 point_changed = True
@@ -474,6 +475,7 @@ Partial Public Class Main
             load_features()
             load_curves()
             load_TINs()
+            set_menu_and_buttons()
             TreeView1.CollapseAll()
             main_form.load_comment_listbox()
             point_changed = True

@@ -132,7 +132,7 @@ Partial Public Class Main
         ' Any change to the panel, points or features rebuilds the base bitmap first. The
         ' highlight layer is cloned from that base, so the base must be rendered before
         ' create_high_bitmap.
-        If panel_changed() Or point_changed Or feature_clicked Then
+        If panel_changed() Or point_changed Or feature_clicked Or terrain_changed Then
 
             create_nav_bitmap()
             render_nav_image()

@@ -266,4 +266,45 @@ Public Class TinTests
             close_all(fe, frm)
         End Try
     End Sub
+    <Fact>
+    Public Sub Below_the_contour_level_the_TIN_tab_says_so_and_TIN_commands_are_off()
+        Dim frm As Main = CS2.My.MyProject.Forms.Main
+        Dim fe As New Feature_Editor
+        frm.Show()
+        frm.Timer3.Stop()
+        Try
+            Assert.False(contour_ver)
+            Assert.False(frm.menu_ContourView.Enabled)
+            Assert.False(frm.menu_TIN_Volume.Enabled)
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 3
+            Assert.True(fe.GroupBox19.Visible)
+            Assert.Equal("TIN's are not turned on", fe.GroupBox19.Text)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Enter_on_the_edit_tab_puts_a_new_name_in_the_tree_at_once()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            feature_array.UBound = 0
+            feature_array(0).name = "Feature1"
+            feature_array(0).type = e_feature_type.aerial
+            feature_array(0).UBound_sections = 0
+            frm.load_features()
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.TextBox6.Text = "Lot 7"
+            Assert.Equal("Feature1", frm.TreeView1.Nodes(3).Nodes(0).Text)
+            fe.Button_Edit_Default.PerformClick()
+            Assert.Equal("Lot 7", frm.TreeView1.Nodes(3).Nodes(0).Text)
+            Assert.Equal(e_file_status.open_dirty, file_status)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
 End Class
