@@ -143,6 +143,7 @@ Partial Public Class Main
         clear_job_variables()   'clear job variables that depend on model
 
         COGO_menu()
+        set_menu_and_buttons()  ' TINs and contours only at the contour level
 
         COGO_clear()
 
@@ -185,6 +186,7 @@ Partial Public Class Main
                 load_terrain()
                 load_curves()
                 load_TINs()
+                set_menu_and_buttons()
                 TreeView1.CollapseAll()
                 main_form.load_comment_listbox()
                 point_changed = True
@@ -475,6 +477,7 @@ Partial Public Class Main
             load_features()
             load_curves()
             load_TINs()
+            set_menu_and_buttons()
             TreeView1.CollapseAll()
             main_form.load_comment_listbox()
             point_changed = True
