@@ -36,9 +36,8 @@ Public Class TinTests
     ''' EULA prompt blocks while a test pumps messages.
     ''' </summary>
     Private Shared Function start_main() As Main
-        Dim frm As Main = CS2.My.MyProject.Forms.Main
-        frm.Show()
-        frm.Timer3.Stop()
+        Dim frm As Main = show_main()
+        stop_answering()
         job.Activation_Level = e_activation.contour
         frm.init_treeview()
         frm.set_menu_and_buttons()
@@ -49,9 +48,7 @@ Public Class TinTests
 
     Private Shared Sub close_all(ByVal fe As System.Windows.Forms.Form, ByVal frm As Main)
         If fe IsNot Nothing Then fe.Close()
-        file_status = e_file_status.none
-        frm.Close()
-        job.Activation_Level = e_activation.no_eula
+        close_main(frm)
     End Sub
 
     <Fact>
@@ -268,10 +265,8 @@ Public Class TinTests
     End Sub
     <Fact>
     Public Sub Below_the_contour_level_the_TIN_tab_says_so_and_TIN_commands_are_off()
-        Dim frm As Main = CS2.My.MyProject.Forms.Main
+        Dim frm As Main = show_main()
         Dim fe As New Feature_Editor
-        frm.Show()
-        frm.Timer3.Stop()
         Try
             Assert.False(contour_ver)
             Assert.False(frm.menu_ContourView.Enabled)
