@@ -177,7 +177,9 @@ Partial Public Class Main
             Case e_cogo.multiple_comments
                 TIN_in_use = False
                 COGO_view_needed = True
-                ' This panel keeps its designer position and text; only its visibility is set.
+                ' This panel keeps its designer text.
+                GroupBox42.Left = 13
+                GroupBox42.Top = 37
                 GroupBox42.Visible = True
                 Clear_Button.Top = GroupBox42.Top + GroupBox42.Height + 5
             Case e_cogo.transverse

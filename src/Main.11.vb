@@ -51,9 +51,9 @@ Partial Public Class Main
             End Select
 
             ' Background play returns at once. Any failure, such as a missing file, is ignored so
-            ' that click handling goes on.
+            ' that click handling goes on; a missing file would fail on the player's own thread.
             Try
-                My.Computer.Audio.Play(sound_file, AudioPlayMode.Background)
+                If File.Exists(sound_file) Then My.Computer.Audio.Play(sound_file, AudioPlayMode.Background)
             Catch ex As Exception
             End Try
         End If

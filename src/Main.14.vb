@@ -269,6 +269,7 @@ Partial Public Class Main
             cs_array(Point_edit_point).comment = TextBox10.Text 'Save any comment change
         ElseIf RB_Delete.Checked Then
             Edit_dialog.delete_point(Point_edit_point)
+            sync_pointnumbers()
 
         ElseIf RB_New.Checked Then
             Dim inx As Integer
@@ -702,6 +703,7 @@ Partial Public Class Main
         If COGO_cleared Then
             m_comment_start = -1
             m_comment_end = -1
+            Comment_edit_point = -1
             COGO_cleared = False
         End If
 
