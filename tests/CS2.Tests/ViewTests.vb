@@ -74,6 +74,16 @@ Public Class ViewTests
 
             frm.draw_navigate_panel_box(Main.e_ba.no_box)
             Assert.Null(points_in_box)
+
+            ' With the panel off, a saved point still leaves no box behind.
+            frm.menu_Navigate.PerformClick()
+            job.next_number = 26
+            Dim cross As New Main.intersection With {.intersection_x = 5100, .intersection_y = 1100, .comment = "x"}
+            cross.save_point()
+            point_changed = True
+            frm.refresh_views()
+            Assert.Equal(25, cs_array.UBound)
+            Assert.Null(points_in_box)
         Finally
             close_main(frm)
         End Try
