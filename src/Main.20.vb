@@ -238,7 +238,7 @@ Partial Public Class Main
         cs_array(index).origion = origion
         ReDim Preserve selected_points(cs_array.UBound)
         ReDim Preserve high_light_points(cs_array.UBound)
-        ReDim Preserve points_in_box(cs_array.UBound)
+        If points_in_box IsNot Nothing Then ReDim Preserve points_in_box(cs_array.UBound)
         main_form.sync_pointnumbers()
         Return True
     End Function

@@ -219,31 +219,8 @@ Partial Public Class Main
         cs_curves_array.UBound += 1
         cs_curves_array(cs_curves_array.UBound) = c
         For i As Integer = 0 To aerial_temp_array.UBound
-            Dim k As Integer
-            Select Case ok_to_save_point(job.next_number)
-                Case e_save_action.fail
-                    Continue For
-                Case e_save_action.save
-                    cs_array.UBound += 1
-                    k = cs_array.UBound
-                Case e_save_action.overwrite
-                    For k = 0 To cs_array.UBound
-                        If cs_array(k).number = job.next_number Then Exit For
-                    Next
-            End Select
-            cs_array(k).number = job.next_number
-            job.next_number += 1
-            cs_array(k).north = aerial_temp_array(i).north
-            cs_array(k).east = aerial_temp_array(i).east
-            cs_array(k).elevation = aerial_temp_array(i).elevation
-            cs_array(k).comment = aerial_temp_array(i).comment
-            cs_array(k).origion = origion_type.curve
+            save_one(aerial_temp_array(i), origion_type.curve)
         Next
-        ReDim Preserve selected_points(cs_array.UBound)
-        ReDim Preserve high_light_points(cs_array.UBound)
-        ' Nothing means no navigate box to the views.
-        If points_in_box IsNot Nothing Then ReDim Preserve points_in_box(cs_array.UBound)
-        sync_pointnumbers()
         ' Clearing the curve tool puts this status back (COGO_clear).
         c_old_file_dirty = e_file_status.open_dirty
         new_curve = True
