@@ -186,7 +186,6 @@ Partial Public Class Main
                 load_terrain()
                 load_curves()
                 load_TINs()
-                set_menu_and_buttons()
                 TreeView1.CollapseAll()
                 main_form.load_comment_listbox()
                 point_changed = True
@@ -477,7 +476,6 @@ Partial Public Class Main
             load_features()
             load_curves()
             load_TINs()
-            set_menu_and_buttons()
             TreeView1.CollapseAll()
             main_form.load_comment_listbox()
             point_changed = True

@@ -339,7 +339,6 @@ Partial Public Class Main
             load_features()
             load_curves()
             load_TINs()
-            set_menu_and_buttons()
             TreeView1.CollapseAll()
 
             main_form.load_comment_listbox()
