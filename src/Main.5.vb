@@ -428,7 +428,7 @@ Partial Public Class Main
         menu_Mouse_to_Point.SelectedIndex = job.mouse_sensitivity - 1
     End Sub
 
-    Private Sub menu_Mouse_to_Point_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_Mouse_to_Point.LostFocus
+    Private Sub menu_Mouse_to_Point_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_Mouse_to_Point.LostFocus, menu_Mouse_to_Point.SelectedIndexChanged
 
         ' The value is taken from the box text, so every list item has to be a whole number.
         job.mouse_sensitivity = CInt(menu_Mouse_to_Point.Text)
