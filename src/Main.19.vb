@@ -626,6 +626,8 @@ Partial Public Class Main
                 If Save_Button.Left = 600 Then
                     Exit Sub
                 End If
+                ' An offset typed just before Enter is taken now, not when Timer3 would have read it.
+                If Timer3.Enabled Then Timer3_Tick(Timer3, EventArgs.Empty)
 
                 Select Case calc_source
                     Case e_calc_source.aerial
