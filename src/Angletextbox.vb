@@ -253,12 +253,14 @@ Public Class Angletextbox
             If t = "n" Or t = "N" Then
                 Me.TextBox1.Text = "N"
                 north = True
+                bearing_completed = False
                 current_input = e_current_directiontype.Bearing
                 TextBox1.SelectionStart = TextBox1.Text.Length
                 pos = 2
             ElseIf t = "s" Or t = "S" Then
                 Me.TextBox1.Text = "S"
                 north = False
+                bearing_completed = False
                 current_input = e_current_directiontype.Bearing
                 TextBox1.SelectionStart = TextBox1.Text.Length
                 pos = 2

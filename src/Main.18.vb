@@ -356,9 +356,12 @@ Partial Public Class Main
 			lock_mouse = False
 			CB_dim_offset_distance.Text = ""
 			CB_dim_offset_distance.SelectedText = "2"
+			' The index is what the new dimension stores; it keeps the last one's unless set.
+			CB_dim_offset_distance.SelectedIndex = 2
 			CB_dim_visible.Checked = True
 			CB_dim_decimal_places.Text = ""
 			CB_dim_decimal_places.SelectedText = "2"
+			CB_dim_decimal_places.SelectedIndex = 2
 			RB_dim_rightoffset.Checked = True
 			Clear_Button.Visible = True
 			Button_dim_delete.Visible = False
@@ -878,6 +881,7 @@ Partial Public Class Main
 			lock_mouse = False
 			CB_dima_offset.Text = ""
 			CB_dima_offset.SelectedText = "2"
+			CB_dima_offset.SelectedIndex = 1
 			CB_dima_visible.Checked = True
 			RB_dim_inside.Checked = True
 			Clear_Button.Visible = True

@@ -377,6 +377,7 @@ Partial Public Class Main
             loading = True
             RB_text_new.Enabled = False
             CB_Text.Enabled = True
+            Button_text_delete.Visible = True
             Clear_Button.Visible = True
             Label207.Text = "Chose Annotation"
             Label209.Text = "Click mouse to reposition"
