@@ -525,11 +525,13 @@ skipload:
         Dim f, s, b As Integer
         Dim perimeter As Double
         Dim area As Double
-        ' f, s and b snapshot the selection for the calculation. The label text below reads s_f,
-        ' s_s and s_b as they are at that moment.
+        ' f, s and b snapshot the selection for the calculation; the labels show the same boundary.
         f = s_f
         s = s_s
         b = s_b
+        ' The selection may have moved to a feature without this boundary since the thread started.
+        If f = -1 OrElse f > feature_array.UBound OrElse s = -1 OrElse s > feature_array(f).UBound_sections Then Exit Sub
+        If b > feature_array(f)(s).UBound_boundrys Then Exit Sub
         ' Perimeter and area are only computed when the points normalize. Otherwise both are
         ' zeroed.
         If Edit_dialog.ok_to_normalize_points(f, s, b) Then
@@ -541,9 +543,9 @@ skipload:
             feature_array(f)(s)(b).perimeter = 0
             feature_array(f)(s)(b).area = 0
         End If
-        perimeter = feature_array(s_f)(s_s)(s_b).perimeter
+        perimeter = feature_array(f)(s)(b).perimeter
         label14_set_text(Format(perimeter, "#0." & job.dec_string))
-        area = feature_array(s_f)(s_s)(s_b).area
+        area = feature_array(f)(s)(b).area
         label15_set_text(Format(area, "#0." & job.dec_string))
         ' Clears the reference so reconcile_destination sees that no calculation is running.
         thread1 = Nothing
