@@ -250,7 +250,8 @@ Partial Public Class Feature_Editor
             load_ter_destination()
             terrain_point_changed = False
 
-        ElseIf TabControl1.SelectedIndex = 3 Then
+        ElseIf TabControl1.SelectedIndex = 3 AndAlso TIN_loaded Then
+            ' Below the contour level the TIN lists have no columns to fill.
             load_tin_source()
             load_tin_destination()
             TIN_point_changed = False
