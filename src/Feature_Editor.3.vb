@@ -760,6 +760,7 @@ Partial Public Class Feature_Editor
 
         ' The old selection index is no longer valid after the shift.
         s_f = -1
+        current_load = e_current_load.none
 
         ' Clearing edit_loaded makes set_up_edit_page rebuild the list and reset the selection
         ' state.
