@@ -530,8 +530,8 @@ skipload:
         s = s_s
         b = s_b
         ' The selection may have moved to a feature without this boundary since the thread started.
-        If f = -1 OrElse f > feature_array.UBound OrElse s = -1 OrElse s > feature_array(f).UBound_sections Then Exit Sub
-        If b > feature_array(f)(s).UBound_boundrys Then Exit Sub
+        If f < 0 OrElse f > feature_array.UBound OrElse s < 0 OrElse s > feature_array(f).UBound_sections Then Exit Sub
+        If b < 0 OrElse b > feature_array(f)(s).UBound_boundrys Then Exit Sub
         ' Perimeter and area are only computed when the points normalize. Otherwise both are
         ' zeroed.
         If Edit_dialog.ok_to_normalize_points(f, s, b) Then
