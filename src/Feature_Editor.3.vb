@@ -250,7 +250,8 @@ Partial Public Class Feature_Editor
             load_ter_destination()
             terrain_point_changed = False
 
-        ElseIf TabControl1.SelectedIndex = 3 Then
+        ElseIf TabControl1.SelectedIndex = 3 AndAlso TIN_loaded Then
+            ' Below the contour level the TIN lists have no columns to fill.
             load_tin_source()
             load_tin_destination()
             TIN_point_changed = False
@@ -759,6 +760,7 @@ Partial Public Class Feature_Editor
 
         ' The old selection index is no longer valid after the shift.
         s_f = -1
+        current_load = e_current_load.none
 
         ' Clearing edit_loaded makes set_up_edit_page rebuild the list and reset the selection
         ' state.

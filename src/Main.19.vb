@@ -377,6 +377,7 @@ Partial Public Class Main
             loading = True
             RB_text_new.Enabled = False
             CB_Text.Enabled = True
+            Button_text_delete.Visible = True
             Clear_Button.Visible = True
             Label207.Text = "Chose Annotation"
             Label209.Text = "Click mouse to reposition"
@@ -626,6 +627,8 @@ Partial Public Class Main
                 If Save_Button.Left = 600 Then
                     Exit Sub
                 End If
+                ' An offset typed just before Enter is taken now, not when Timer3 would have read it.
+                If Timer3.Enabled Then Timer3_Tick(Timer3, EventArgs.Empty)
 
                 Select Case calc_source
                     Case e_calc_source.aerial
