@@ -192,6 +192,13 @@ name_ok_error:
     End Sub
 
     Private Sub Button_New_from_Points_Click(sender As Object, e As EventArgs) Handles Button_New_from_Points.Click
+        new_boundry(e_boundry_type.line_curve)
+    End Sub
+
+    ''' <summary>
+    ''' A boundary of points and curves, or of other features, added to the selected feature.
+    ''' </summary>
+    Private Sub new_boundry(ByVal type As e_boundry_type)
 
         Dim boundry_name As String 'proposed name
         boundry_name = default_boundry_name()
@@ -199,7 +206,7 @@ name_ok_error:
         ' The new boundary is appended at UBound + 1 before its name and type are set.
         feature_array(s_f).UBound_boundrys += 1
         feature_array(s_f).set_boundry_name(feature_array(s_f).UBound_boundrys, boundry_name)
-        feature_array(s_f).set_boundry_type(feature_array(s_f).UBound_boundrys, e_boundry_type.line_curve)
+        feature_array(s_f).set_boundry_type(feature_array(s_f).UBound_boundrys, type)
 
         ' A profile inverse feature is reset to a single section when a boundary is added.
         If feature_array(s_f).type = e_feature_type.profile_inverse Then
@@ -221,7 +228,7 @@ name_ok_error:
     End Sub
 
     Private Sub Button_New_from_Features_Click(sender As Object, e As EventArgs) Handles Button_New_from_Features.Click
-
+        new_boundry(e_boundry_type.feature)
     End Sub
     Private Function default_boundry_name() As String
         'FIND LOWEST NUMBER NOT ALREADY USED IN BOUNDRY

@@ -281,6 +281,32 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub Feature_as_boundry_adds_a_boundary_made_of_the_other_features()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            add_point(0, 0, 100) : add_point(0, 20, 100)
+            feature_array.UBound = 1
+            For f As Integer = 0 To 1
+                feature_array(f).name = "Lot" & f
+                feature_array(f).type = e_feature_type.aerial
+                feature_array(f).UBound_sections = 0
+            Next
+            frm.load_features()
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.Button_New_from_Features.PerformClick()
+            Assert.Equal(0, feature_array(0).UBound_boundrys)
+            Assert.Equal(e_boundry_type.feature, feature_array(0).get_boundry_type(0))
+            Assert.Equal("Feature", fe.ListView_Boundrys.Items(0).SubItems(1).Text)
+            Assert.Equal({"Lot1"}, fe.ListView_Source.Items.Cast(Of System.Windows.Forms.ListViewItem).Select(Function(i) i.Text))
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Enter_on_the_edit_tab_puts_a_new_name_in_the_tree_at_once()
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
