@@ -11,7 +11,10 @@ Partial Public Class Feature_Editor
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Stop()
-        If feature_changed Or feature_modified Or terrain_modified Or TIN_modified Then file_status = e_file_status.open_dirty
+        ' The refresh below reaches update_points, whose reconcile_destination starts this timer
+        ' again; with nothing edited since, the round ends here.
+        If Not (feature_changed Or feature_modified Or terrain_modified Or TIN_modified) Then Exit Sub
+        file_status = e_file_status.open_dirty
         If TIN_modified Then TIN_changed = True
         feature_changed = False
         feature_modified = False
