@@ -114,11 +114,11 @@ Partial Public Class Main
     End Function
 
     ''' <summary>
-    ''' After a point is appended: the tree's point count and list follow the array.
+    ''' After a point is appended: refresh_views brings the bounds, the tree's point count and list
+    ''' and the views up to the array, once for all the points a command saves.
     ''' </summary>
     Public Sub sync_pointnumbers()
-        load_job()
-        load_points()
+        point_changed = True
     End Sub
 
     '--------------------------------------------------------------------------------
