@@ -124,8 +124,8 @@ Public Class CogoTests
         m.COGO = Main.e_cogo.parallel
         pick(0, 1)
         m.RB_Para_Right.Checked = True
+        ' Enter comes before Timer3 has read the box.
         m.TextBox1.Text = "10"
-        tick_timer3()
         m.Save_Button.PerformClick()
         Assert.Equal(6, cs_array.UBound)
         assert_point(5, 6, 990, 1000, 100)
@@ -245,6 +245,35 @@ Public Class CogoTests
     End Sub
 
     <Fact>
+    Public Sub A_new_dimension_stores_the_offset_and_places_its_panel_shows()
+        m.COGO = Main.e_cogo.dimension
+        m.RB_dim_new.Checked = True
+        pick(0, 1)
+        m.RB_dim_type_line.Checked = True
+        m.CB_dim_offset_distance.SelectedIndex = 8
+        m.CB_dim_decimal_places.SelectedIndex = 1
+        m.Save_Button.PerformClick()
+        m.RB_dim_new.Checked = True
+        pick(1, 2)
+        m.RB_dim_type_line.Checked = True
+        m.Save_Button.PerformClick()
+        Assert.Equal("2", m.CB_dim_offset_distance.Text)
+        Assert.Equal(2, dim_array(1).offset)
+        Assert.Equal(2, dim_array(1).decimal_places)
+
+        ' The angle dimension's "2" is offset 1.
+        m.COGO = Main.e_cogo.angle_dimension
+        m.RBa_dim_new.Checked = True
+        pick(0, 3, 1)
+        m.CB_dima_offset.SelectedIndex = 4
+        m.Save_Button.PerformClick()
+        m.RBa_dim_new.Checked = True
+        pick(2, 1, 3)
+        m.Save_Button.PerformClick()
+        Assert.Equal(1, dim_array(3).offset)
+    End Sub
+
+    <Fact>
     Public Sub Text_is_placed_at_the_clicked_coordinate()
         m.COGO = Main.e_cogo.text_dimension
         m.RB_text_new.Checked = True
@@ -255,6 +284,11 @@ Public Class CogoTests
         Assert.Equal("Gate", dim_array(0).text)
         Assert.Equal(1020.0, dim_array(0).north)
         Assert.Equal(1030.0, dim_array(0).east)
+        ' Edit offers Delete after a new text was placed.
+        m.RB_text_edit.Checked = True
+        m.CB_Text.SelectedIndex = 0
+        m.Button_text_delete.PerformClick()
+        Assert.Equal(-1, dim_array.UBound)
     End Sub
 
     <Fact>
@@ -277,6 +311,22 @@ Public Class CogoTests
             Assert.Equal(" 91" & Chr(176) & " 30' 00""", s.Label5.Text)
             Assert.Equal("91.500000" & Chr(176), s.Label6.Text)
             Assert.Equal("S  88" & Chr(176) & " 30' 00"" E", s.Label7.Text)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_bearing_begun_after_C_is_incomplete_until_E_or_W()
+        Dim s As New Angle_Solver()
+        s.Show()
+        Try
+            s.Angletextbox1.Text = "s30w"
+            Assert.Equal(210, s.Angletextbox1.degree)
+            ' Text replays C first, as the user's C to clear.
+            s.Angletextbox1.Text = "n30"
+            Assert.Equal(0, s.Angletextbox1.degree)
+            Assert.Equal("Input not complete", s.Angletextbox1.Text)
         Finally
             s.Close()
         End Try

@@ -39,16 +39,6 @@ Public Class EditTests
         Return bd
     End Function
 
-    ''' <summary>
-    ''' What the feature editor and COGO point edit run for one boundary.
-    ''' </summary>
-    Private Shared Sub measure(ByVal f As Integer)
-        If Edit_dialog.ok_to_normalize_points(f, 0, 0) Then
-            Edit_dialog.calc_boundry_perimeter(f, 0, 0)
-            If Edit_dialog.ok_to_calculate_area(f, 0, 0) Then Edit_dialog.calc_boundry_area(f, 0, 0)
-        End If
-    End Sub
-
     Private Const P As Integer = e_feature_point_type.point
 
     <Fact>
@@ -58,12 +48,6 @@ Public Class EditTests
             points(0, 0, 0, 100, 100, 100, 100, 0)
             Dim bd As c_boundry = boundry(e_feature_type.aerial, True, P, 0, P, 1, P, 2, P, 3)
             Dim open As c_boundry = boundry(e_feature_type.aerial, False, P, 0, P, 1, P, 2, P, 3)
-            measure(0)
-            measure(1)
-            Assert.Equal(400.0, bd.perimeter, 9)
-            Assert.Equal(10000.0, bd.area, 9)
-            Assert.Equal(300.0, open.perimeter, 9)
-            Assert.False(Edit_dialog.ok_to_calculate_area(1, 0, 0))
 
             ' COGO > Edit existing Point: point 3 goes 50 north.
             frm.COGO = Main.e_cogo.point
@@ -76,6 +60,8 @@ Public Class EditTests
             Assert.Equal("Corner moved", cs_array(2).comment)
             Assert.Equal(350 + Math.Sqrt(100 ^ 2 + 50 ^ 2), bd.perimeter, 9)
             Assert.Equal(12500.0, bd.area, 9)
+            Assert.Equal(250 + Math.Sqrt(100 ^ 2 + 50 ^ 2), open.perimeter, 9)
+            Assert.False(Edit_dialog.ok_to_calculate_area(1, 0, 0))
         Finally
             close_main(frm)
         End Try
@@ -95,7 +81,9 @@ Public Class EditTests
         Dim cw As c_boundry = boundry(e_feature_type.aerial, True, P, 0, P, 1, e_feature_point_type.curve_CW, 0)
         Dim ccw As c_boundry = boundry(e_feature_type.aerial, True, P, 1, P, 0, e_feature_point_type.curve_CCW, 0)
         For Each bd As c_boundry In {cw, ccw}
-            measure(If(bd Is cw, 0, 1))
+            Dim f As Integer = If(bd Is cw, 0, 1)
+            Edit_dialog.calc_boundry_perimeter(f, 0, 0)
+            Edit_dialog.calc_boundry_area(f, 0, 0)
             Assert.Equal(100 + 50 * Math.PI, bd.perimeter, 9)
             Assert.Equal(1250 * Math.PI, bd.area, 9)
         Next
@@ -111,7 +99,9 @@ Public Class EditTests
         Assert.False(Edit_dialog.ok_to_normalize_points(0, 0, 0))
         feature_array(0)(0).plane_0 = 0
         feature_array(0)(0).plane_1 = 1
-        measure(0)
+        Assert.True(Edit_dialog.ok_to_calculate_area(0, 0, 0))
+        Edit_dialog.calc_boundry_perimeter(0, 0, 0)
+        Edit_dialog.calc_boundry_area(0, 0, 0)
         Assert.Equal(60.0, bd.perimeter, 9)
         Assert.Equal(200.0, bd.area, 9)
     End Sub

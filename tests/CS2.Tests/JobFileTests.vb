@@ -311,6 +311,26 @@ Public Class JobFileTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Under Mono the menu's combo box never loses focus, so the pick radius follows the choice
+    ''' itself; opening the Edit menu again shows the radius chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub Mouse_to_Point_takes_the_pixels_chosen_at_once()
+        Dim frm As Main = show_main()
+        Try
+            frm.menu_Edit.PerformClick()
+            Assert.Equal(2, frm.menu_Mouse_to_Point.SelectedIndex)
+            frm.menu_Mouse_to_Point.SelectedIndex = 4
+            Assert.Equal(5, globals.job.mouse_sensitivity)
+            frm.menu_Edit.PerformClick()
+            Assert.Equal(4, frm.menu_Mouse_to_Point.SelectedIndex)
+            Assert.Equal(5, globals.job.mouse_sensitivity)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub The_file_list_keeps_the_last_four_with_the_latest_on_top()
         Dim frm As Main = start_main(e_activation.full)

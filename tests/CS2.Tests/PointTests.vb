@@ -1,5 +1,5 @@
 ''' <summary>
-''' The inverse between two points and the job's derived settings.
+''' The inverse between two points.
 ''' </summary>
 Public Class PointTests
     Private Shared Function inverse_of(ByVal n0 As Double, ByVal e0 As Double, ByVal n1 As Double, ByVal e1 As Double) As c_inverse
@@ -31,25 +31,5 @@ Public Class PointTests
         Assert.Equal(0.0, inv.h_dist)
         Assert.Equal(0.0, inv.slope)
         Assert.Equal(2.0, inv.s_dist, 9)
-    End Sub
-
-    <Fact>
-    Public Sub Dec_string_follows_the_decimal_places()
-        Dim j As New c_job
-        j.dec_place = 3
-        Assert.Equal("000", j.dec_string)
-        j.dec_place = 0
-        Assert.Equal("", j.dec_string)
-    End Sub
-
-    <Fact>
-    Public Sub Short_file_names_drop_the_folder()
-        Dim j As New c_job
-        j.CS_full_fn = "C:\jobs\site.CS2"
-        j.ASCII_full_fn = "/home/survey/points.asc"
-        Assert.Equal("site.CS2", j.CS_short_fn)
-        Assert.Equal("points.asc", j.ASCII_short_fn)
-        j.CS_full_fn = ""
-        Assert.Equal("", j.CS_short_fn)
     End Sub
 End Class

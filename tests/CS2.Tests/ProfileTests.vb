@@ -38,20 +38,15 @@ Public Class ProfileTests
             Assert.Equal(100.0, profile_array(p0).elevation, 9)
             Assert.Equal(50.0, profile_array(p1).east, 9)
             Assert.Equal(110.0, profile_array(p1).elevation, 9)
+            ' A point off the profile maps to -1 and is not in it.
+            Assert.Equal(-1, profile_map_array(2))
+            Assert.Equal(1, profile_array.UBound)
             ' The inverse COGO reads on the profile.
             profile_array.inverse.pair(p0, p1)
             Assert.Equal(50.0, profile_array.inverse.h_dist, 9)
             Assert.Equal(0.2, profile_array.inverse.slope, 9)
             Assert.True(inverse_valid)
             Assert.Equal(0, view.current_feature)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub A_point_off_the_profile_maps_to_minus_one()
-        Using view As Profile_View = inverse_profile()
-            Assert.Equal(-1, profile_map_array(2))
-            Assert.Equal(1, profile_array.UBound)
         End Using
     End Sub
 

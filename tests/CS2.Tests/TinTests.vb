@@ -1,6 +1,7 @@
 ''' <summary>
 ''' TINs, reached behind the licence check at the contour level: triangulation, trimming to a
-''' boundary and the volume between two TINs. Also the feature editor's hatch and curve tab.
+''' boundary and the volume between two TINs. Also the feature editor: hatch, curve tab, TIN tab,
+''' feature boundaries, the edit tab and Delete Feature.
 ''' </summary>
 Public Class TinTests
 
@@ -275,6 +276,10 @@ Public Class TinTests
             fe.TabControl1.SelectedIndex = 3
             Assert.True(fe.GroupBox19.Visible)
             Assert.Equal("TIN's are not turned on", fe.GroupBox19.Text)
+            ' The tab survives the views' refresh.
+            point_changed = False
+            frm.refresh_views()
+            Assert.True(fe.GroupBox19.Visible)
         Finally
             close_all(fe, frm)
         End Try
@@ -307,6 +312,45 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub Feature_editor_goes_on_when_the_selected_boundary_goes_away()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100) : add_point(20, 0, 100)
+            feature_array.UBound = 1
+            For f As Integer = 0 To 1
+                feature_array(f).name = "F" & f
+                feature_array(f).type = e_feature_type.aerial
+                feature_array(f).UBound_sections = 0
+            Next
+            feature_array(0).UBound_boundrys = 0
+            feature_array(0).set_boundry_name(0, "Boundry1")
+            feature_array(0).set_boundry_type(0, e_boundry_type.line_curve)
+            feature_array(0)(0)(0).UBound_points = 3
+            For i As Integer = 0 To 3
+                feature_array(0)(0)(0)(i).index = i
+            Next
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            ' An area thread started for that boundary runs after feature 1 was chosen.
+            fe.ListView_Features.Items(0).Selected = False
+            fe.ListView_Features.Items(1).Selected = True
+            Assert.Null(Record.Exception(Sub() fe.try_to_calculate_area()))
+
+            fe.ListView_Features.Items(1).Selected = False
+            fe.ListView_Features.Items(0).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            fe.Button_Delete_Feature.PerformClick()
+            Assert.Equal(0, feature_array.UBound)
+            Assert.Equal("F1", feature_array(0).name)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Enter_on_the_edit_tab_puts_a_new_name_in_the_tree_at_once()
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
@@ -324,6 +368,11 @@ Public Class TinTests
             fe.Button_Edit_Default.PerformClick()
             Assert.Equal("Lot 7", frm.TreeView1.Nodes(3).Nodes(0).Text)
             Assert.Equal(e_file_status.open_dirty, file_status)
+            ' A refresh starts Timer1; a tick with nothing edited starts no new refresh.
+            frm.refresh_views()
+            Assert.True(fe.Timer1.Enabled)
+            fe.Button_Edit_Default.PerformClick()
+            Assert.False(fe.Timer1.Enabled)
         Finally
             close_all(fe, frm)
         End Try
