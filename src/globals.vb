@@ -239,6 +239,7 @@ Module globals
         inverse_valid = False
         double_TIN_in_use = False
         cut_fill_in_use = False
+        cut_fill_valid = False
         high_light_name = ""
         job.clear()
         calc_CS_bounds()

@@ -328,4 +328,116 @@ Public Class TinTests
             close_all(fe, frm)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A TIN of a 100 x 100 square and its centre, rising the given amount a unit east.
+    ''' </summary>
+    Private Shared Sub add_square(ByVal name As String, ByVal elevation As Double, ByVal rise As Double)
+        Dim first As Integer = cs_array.UBound + 1
+        Dim pts(,) As Double = {{0, 0}, {0, 100}, {100, 100}, {100, 0}, {50, 50}}
+        For i As Integer = 0 To 4
+            add_point(pts(i, 0), pts(i, 1), elevation + rise * pts(i, 1))
+        Next
+        add_TIN(name, first, first + 4)
+    End Sub
+
+    ''' <summary>
+    ''' The contour view showing the last TIN. It draws on its own thread after a refresh; it is
+    ''' drawn here instead.
+    ''' </summary>
+    Private Shared Function contour_view(ByVal frm As Main) As Contour_View
+        ReDim selected_TINs(TIN_array.UBound)
+        selected_TINs(TIN_array.UBound) = True
+        frm.refresh_views()
+        frm.menu_ContourView.PerformClick()
+        contour_view_form.draw_contour()
+        Return contour_view_form
+    End Function
+
+    ''' <summary>
+    ''' The left button at x, y on the contour view: "OnMouseMove" or "OnMouseDoubleClick".
+    ''' </summary>
+    Private Shared Sub mouse(ByVal cv As Contour_View, ByVal on_event As String, ByVal x As Integer, ByVal y As Integer)
+        GetType(System.Windows.Forms.Control).GetMethod(on_event, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cv, New Object() {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 2, x, y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub Contour_view_draws_the_contour_lines_of_the_selected_TIN()
+        Dim frm As Main = start_main()
+        Try
+            add_square("Base", 100.5, 0.1)
+            Dim cv As Contour_View = contour_view(frm)
+            ' The finished frame the view keeps for its Paint.
+            Dim bm As Drawing.Bitmap = CType(GetType(Contour_View).GetField("redraw_bm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), Drawing.Bitmap)
+            ' Contours 101 to 110 run north-south: ten lines cross a row low in the view.
+            Dim y As Integer = bm.Height - 10
+            Dim back As Integer = bm.GetPixel(bm.Width - 1, y).ToArgb
+            Dim lines As Integer = 0
+            For x As Integer = 1 To bm.Width - 1
+                If bm.GetPixel(x, y).ToArgb <> back And bm.GetPixel(x - 1, y).ToArgb = back Then lines += 1
+            Next
+            Assert.Equal(10, lines)
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Double_click_in_the_contour_view_saves_a_point_at_the_place()
+        Dim frm As Main = start_main()
+        Try
+            add_square("Base", 100.5, 0.1)
+            Dim cv As Contour_View = contour_view(frm)
+            Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   Dim dlg As Dialog_contour_new_point = System.Windows.Forms.Application.OpenForms.OfType(Of Dialog_contour_new_point).FirstOrDefault
+                                   If dlg Is Nothing Then Exit Sub
+                                   t.Stop()
+                                   dlg.TextBox2.Text = "spot"
+                                   dlg.OK_Button.PerformClick()
+                               End Sub
+            t.Start()
+            ' The status bar shows the place under the mouse and the TIN's elevation there.
+            mouse(cv, "OnMouseMove", 150, 200)
+            mouse(cv, "OnMouseDoubleClick", 150, 200)
+            Assert.Equal(5, cs_array.UBound)
+            With cs_array(5)
+                Assert.Equal(100, .number)
+                Assert.Equal(Val(frm.SS_North.Text), .north, 1)
+                Assert.Equal(Val(frm.SS_East.Text), .east, 1)
+                Assert.Equal(Val(frm.SS_Elev.Text), .elevation)
+                Assert.Equal(100.5 + .east / 10, .elevation, 2)
+                Assert.Equal("spot", .comment)
+            End With
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Cut_and_fill_shows_the_difference_between_two_TINs_under_the_mouse()
+        Dim frm As Main = start_main()
+        Try
+            add_square("Design", 105, 0)
+            add_square("Base", 100.5, 0.1)
+            Dim cv As Contour_View = contour_view(frm)
+            frm.menu_Cut_Fill.PerformClick()
+            frm.CB_CF_origion.SelectedIndex = 1
+            frm.CB_CF_diff.SelectedIndex = 0
+            For Each x As Integer In New Integer() {100, 300}
+                mouse(cv, "OnMouseMove", x, 200)
+                Dim fill As Double = 4.5 - Val(frm.SS_East.Text) / 10
+                Assert.Equal(Format(Math.Abs(fill), If(fill > 0, "Fill .0", "Cut .0")), frm.Label179.Text)
+            Next
+
+            ' New and Open close the view and clear the job: the comparison goes with its TINs.
+            frm.menu_ContourView.PerformClick()
+            clear_job_variables()
+            add_square("Base", 100.5, 0.1)
+            mouse(contour_view(frm), "OnMouseMove", 100, 200)
+            Assert.True(frm.SS_Elev.Visible)
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
 End Class
