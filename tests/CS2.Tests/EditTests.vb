@@ -205,4 +205,27 @@ Public Class EditTests
             close_main(frm)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Edit_Move_gives_a_point_new_coordinates_and_measures_the_boundary_again()
+        Dim frm As Main = show_main()
+        Try
+            points(0, 0, 0, 100, 100, 100, 100, 0)
+            Dim bd As c_boundry = boundry(e_feature_type.aerial, True, P, 0, P, 1, P, 2, P, 3)
+            frm.refresh_views()
+            pending.Enqueue(Sub(f)
+                                Dim dlg As Edit_dialog = CType(f, Edit_dialog)
+                                dlg.TextBox1.Text = "3"
+                                dlg.TextBox3.Text = "150"
+                                dlg.TextBox5.Text = "90"
+                                dlg.OK_Button.PerformClick()
+                            End Sub)
+            frm.menu_Move.PerformClick()
+            Assert.Equal({150.0, 100.0, 90.0}, {cs_array(2).north, cs_array(2).east, cs_array(2).elevation})
+            Assert.Equal(12500.0, bd.area, 9)
+            Assert.Equal(e_file_status.open_dirty, file_status)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
 End Class

@@ -46,4 +46,38 @@ Public Class StartTests
             act.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Help_shows_what_the_program_is_built_from()
+        Dim frm As Main = start_main(e_activation.contour)
+        Try
+            Dim shown As New List(Of String)
+            For k As Integer = 1 To 3
+                pending.Enqueue(Sub(f)
+                                    For Each c As Windows.Forms.Control In f.Controls
+                                        If TypeOf c Is Windows.Forms.ListBox Then
+                                            shown.AddRange(CType(c, Windows.Forms.ListBox).Items.Cast(Of String))
+                                        ElseIf TypeOf c Is Windows.Forms.Label Then
+                                            shown.Add(c.Text)
+                                        End If
+                                    Next
+                                    f.Close()
+                                End Sub)
+            Next
+            frm.menu_About.PerformClick()
+            frm.menu_Support.PerformClick()
+            frm.menu_Program_Features.PerformClick()
+            Dim asm As Reflection.Assembly = GetType(Main).Assembly
+            Dim version As String = asm.GetName.Version.ToString
+            Dim company As String = Reflection.CustomAttributeExtensions.GetCustomAttribute(Of Reflection.AssemblyCompanyAttribute)(asm).Company
+            Dim copyright As String = Reflection.CustomAttributeExtensions.GetCustomAttribute(Of Reflection.AssemblyCopyrightAttribute)(asm).Copyright
+            Assert.Equal({"About CS2", "Support", "Program Active Features"}, seen)
+            Assert.Equal({"CS2", "Version " & version, copyright, company,
+                          "CS2 " & version, "For support, please contact " & company & "." & vbCrLf & vbCrLf & copyright,
+                          "Activation level = Full features plus Contours", "Open, view, COGO and print unchanged jobs: Yes",
+                          "Save and Save As: Yes", "Export, print and preview of changed jobs: Yes", "TINs, contours and volumes: Yes"}, shown)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
 End Class

@@ -124,4 +124,34 @@ Public Class ViewTests
         Assert.Equal(New Boolean() {False, True, True, True}, terrain_points)
         clear_job_variables()
     End Sub
+
+    ''' <summary>
+    ''' No printer is installed here, so the page goes to a bitmap, for a printer that Mono's print
+    ''' service is told of.
+    ''' </summary>
+    <Fact>
+    Public Sub Print_draws_the_aerial_page_with_a_cross_at_each_point()
+        Dim frm As Main = main_with_grid(2, 3)
+        Dim page As New Drawing.Bitmap(850, 1100)
+        page.SetResolution(100, 100)
+        Try
+            frm.menu_AerialView.PerformClick()
+            Dim doc As Drawing.Printing.PrintDocument = aerial_view_form.PrintDocument1
+            Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
+            CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
+            GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
+            doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
+                GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
+            End Using
+            ' Half-inch margins; 20 units east across 750 pixels: 37.5 pixels a unit, north up.
+            For i As Integer = 0 To 5
+                Assert.Equal(Drawing.Color.Black.ToArgb, page.GetPixel(50 + 375 * (i Mod 3), 425 - 375 * (i \ 3)).ToArgb)
+            Next
+            Assert.Equal(Drawing.Color.White.ToArgb, page.GetPixel(237, 237).ToArgb)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
 End Class
