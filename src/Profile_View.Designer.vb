@@ -26,7 +26,6 @@ Partial Class Profile_View
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.tb_pointnumbers = New System.Windows.Forms.ToolStripButton
         Me.tb_annotate = New System.Windows.Forms.ToolStripButton
-        Me.tb_Legend = New System.Windows.Forms.ToolStripButton
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument
         Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
@@ -54,7 +53,7 @@ Partial Class Profile_View
         '
         Me.ToolStrip1.AllowMerge = False
         Me.ToolStrip1.Dock = System.Windows.Forms.DockStyle.None
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tb_pointnumbers, Me.tb_annotate, Me.tb_Legend})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tb_pointnumbers, Me.tb_annotate})
         Me.ToolStrip1.Location = New System.Drawing.Point(3, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(196, 25)
@@ -78,14 +77,6 @@ Partial Class Profile_View
         Me.tb_annotate.Name = "tb_annotate"
         Me.tb_annotate.Size = New System.Drawing.Size(56, 22)
         Me.tb_annotate.Text = "Annotate"
-        '
-        'tb_Legend
-        '
-        Me.tb_Legend.CheckOnClick = True
-        Me.tb_Legend.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
-        Me.tb_Legend.Name = "tb_Legend"
-        Me.tb_Legend.Size = New System.Drawing.Size(46, 22)
-        Me.tb_Legend.Text = "Legend"
         '
         'Panel1
         '
@@ -126,7 +117,6 @@ Partial Class Profile_View
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents tb_pointnumbers As System.Windows.Forms.ToolStripButton
     Friend WithEvents tb_annotate As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tb_Legend As System.Windows.Forms.ToolStripButton
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
