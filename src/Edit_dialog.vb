@@ -35,10 +35,11 @@ Public Class Edit_dialog
         End Select
         ' A point clicked before the menu was chosen, or else one picked in the tree, is offered.
         TextBox1.Text = ""
-        For Each flags As Boolean() In New Boolean()() {selected_points, high_light_points}
-            If flags Is Nothing Or TextBox1.Text <> "" Then Continue For
-            For i As Integer = 0 To Math.Min(flags.Length - 1, cs_array.UBound)
-                If flags(i) Then
+        Dim flags()() As Boolean = {selected_points, high_light_points}
+        For k As Integer = 0 To 1
+            If flags(k) Is Nothing Or TextBox1.Text <> "" Then Continue For
+            For i As Integer = 0 To Math.Min(UBound(flags(k)), cs_array.UBound)
+                If flags(k)(i) Then
                     TextBox1.Text = CStr(cs_array(i).number)
                     Exit For
                 End If
@@ -115,10 +116,9 @@ Public Class Edit_dialog
                 If TextBox4.Text <> Format(cs_array(index).east, "#.00000") Then cs_array(index).east = Val(TextBox4.Text)
                 If TextBox5.Text <> Format(cs_array(index).elevation, "#.00000") Then cs_array(index).elevation = Val(TextBox5.Text)
                 cs_array(index).origion = origion_type.crossSection_point
-                measure_all_boundrys()
+                Main.measure_all_boundrys()
             Case e_edit_action.delete
                 delete_point(index)
-                main_form.sync_pointnumbers()
         End Select
         ' The running command starts again, as after a COGO save, so no panel shows an old number.
         main_form.COGO_window()
@@ -229,10 +229,12 @@ Public Class Edit_dialog
                     If type <> e_feature_type.aerial Or i < 0 Or i > cs_curves_array.UBound Then Return Nothing
                     ' CW sweeps +degree from the PC, CCW sweeps -degree from the PT, as drawn.
                     Dim c As c_curve = cs_curves_array(i)
-                    Dim start As c_point = If(bd(k).segment = e_feature_point_type.curve_CW, c.pc, c.pt)
+                    Dim start As c_point = c.pt
+                    Dim sweep As Double = -c.degree
+                    If bd(k).segment = e_feature_point_type.curve_CW Then start = c.pc : sweep = c.degree
                     Dim r As Double = Math.Sqrt((start.east - c.center.east) ^ 2 + (start.north - c.center.north) ^ 2)
                     Dim b0 As Double = Angle.xy_xy_to_angle(c.center.east, c.center.north, start.east, start.north)
-                    w.arc(c.center.east, c.center.north, r, b0, If(bd(k).segment = e_feature_point_type.curve_CW, c.degree, -c.degree))
+                    w.arc(c.center.east, c.center.north, r, b0, sweep)
                 Case e_feature_point_type.line_break
                     w.line_break()
                 Case Else
@@ -266,39 +268,9 @@ Public Class Edit_dialog
         If w IsNot Nothing Then feature_array(f)(s)(b).area = Math.Abs(w.area)
     End Sub
 
-    ''' <summary>
-    ''' After points move or go: every boundary is measured again, as COGO point edit does.
-    ''' </summary>
-    Private Shared Sub measure_all_boundrys()
-        For k As Integer = 0 To feature_array.UBound
-            For i As Integer = 0 To feature_array(k).UBound_sections
-                For j As Integer = 0 To feature_array(k).UBound_boundrys
-                    If ok_to_normalize_points(k, i, j) Then
-                        calc_boundry_perimeter(k, i, j)
-                        If ok_to_calculate_area(k, i, j) Then calc_boundry_area(k, i, j)
-                    Else
-                        feature_array(k)(i)(j).perimeter = 0.0
-                        feature_array(k)(i)(j).area = 0.0
-                    End If
-                Next
-            Next
-        Next
-    End Sub
-
     '--------------------------------------------------------------------------------
     '---- Delete
     '--------------------------------------------------------------------------------
-
-    ''' <summary>
-    ''' An index list without the deleted point; the indexes above it move down one.
-    ''' </summary>
-    Private Shared Function mend(ByVal list As List(Of Integer), ByVal index As Integer) As List(Of Integer)
-        Dim mended As New List(Of Integer)
-        For Each i As Integer In list
-            If i > index Then mended.Add(i - 1) Else If i < index Then mended.Add(i)
-        Next
-        Return mended
-    End Function
 
     Private Shared Function mend(ByVal i As Integer, ByVal index As Integer) As Integer
         If i = index Then Return -1
@@ -352,51 +324,44 @@ Public Class Edit_dialog
             Next
         Next
 
+        ' Terrain, TIN and TIN edge lists drop the point; the indexes above it move down one.
         For t As Integer = 0 To terrain_array.UBound
-            Dim pts As New List(Of Integer)
+            k = 0
             For i = 0 To terrain_array(t).UBound_points
-                pts.Add(terrain_array(t)(i))
+                If terrain_array(t)(i) = index Then Continue For
+                terrain_array(t)(k) = mend(terrain_array(t)(i), index)
+                k += 1
             Next
-            pts = mend(pts, index)
-            terrain_array(t).UBound_points = pts.Count - 1
-            For i = 0 To pts.Count - 1
-                terrain_array(t)(i) = pts(i)
-            Next
+            terrain_array(t).UBound_points = k - 1
         Next
 
         ' A TIN that held the point is triangulated again from its remaining points, as after a
         ' rotate.
         For t As Integer = 0 To TIN_array.UBound
-            Dim pts As New List(Of Integer)
+            Dim held As Boolean = False
+            k = 0
             For i = 0 To TIN_array(t).U_bound_points
-                pts.Add(TIN_array(t)(i))
+                If TIN_array(t)(i) = index Then held = True : Continue For
+                TIN_array(t)(k) = mend(TIN_array(t)(i), index)
+                k += 1
             Next
-            Dim held As Boolean = pts.Contains(index)
-            pts = mend(pts, index)
-            TIN_array(t).U_bound_points = pts.Count - 1
-            For i = 0 To pts.Count - 1
-                TIN_array(t)(i) = pts(i)
-            Next
+            TIN_array(t).U_bound_points = k - 1
             If t <= TIN_info_array.UBound Then
                 Dim info As c_TIN_info = TIN_info_array(t)
-                pts.Clear()
+                k = 0
                 For i = 0 To info.Ubound_edge_points
-                    pts.Add(info(i))
+                    If info(i) = index Then Continue For
+                    info(k) = mend(info(i), index)
+                    k += 1
                 Next
-                pts = mend(pts, index)
-                info.Ubound_edge_points = pts.Count - 1
-                For i = 0 To pts.Count - 1
-                    info(i) = pts(i)
-                Next
-                pts.Clear()
+                info.Ubound_edge_points = k - 1
+                k = 0
                 For i = 0 To info.Ubound_default_edge_points
-                    pts.Add(info.get_default_edge_points(i))
+                    If info.get_default_edge_points(i) = index Then Continue For
+                    info.set_default_edge_points(k, mend(info.get_default_edge_points(i), index))
+                    k += 1
                 Next
-                pts = mend(pts, index)
-                info.Ubound_default_edge_points = pts.Count - 1
-                For i = 0 To pts.Count - 1
-                    info.set_default_edge_points(i, pts(i))
-                Next
+                info.Ubound_default_edge_points = k - 1
             End If
             If held Then
                 If feature_editor_form Is Nothing Then
@@ -422,7 +387,7 @@ Public Class Edit_dialog
         Next
         dim_array.UBound = k - 1
 
-        measure_all_boundrys()
+        Main.measure_all_boundrys()
         point_changed = True
     End Sub
 

@@ -229,7 +229,7 @@ Partial Public Class Main
         ' point_changed below, including the one after the branches, refers to this local.
         Dim point_changed As Boolean = False
 
-        Dim k, i, j As Integer
+        Dim j As Integer
         If RB_Edit.Checked Then
             ' The text is compared in the same "#.00000" format that filled the box, so a box the
             ' user did not touch counts as unchanged.
@@ -249,27 +249,12 @@ Partial Public Class Main
                 'Is point used in feature?
                 ' Yes:Then recalculate the perimeter and area and save point 
                 ' No: Ok feature and data not used.
-                For k = 0 To feature_array.UBound
-                    For i = 0 To feature_array(k).UBound_sections
-                        For j = 0 To feature_array(k).UBound_boundrys
-                            If CS2.Edit_dialog.ok_to_normalize_points(k, i, j) Then
-                                CS2.Edit_dialog.calc_boundry_perimeter(k, i, j)
-                                ' When ok_to_calculate_area is false, the area is left at its
-                                ' earlier value and only the perimeter is refreshed.
-                                If CS2.Edit_dialog.ok_to_calculate_area(k, i, j) Then CS2.Edit_dialog.calc_boundry_area(k, i, j)
-                            Else
-                                feature_array(k)(i)(j).perimeter = 0.0
-                                feature_array(k)(i)(j).area = 0.0
-                            End If
-                        Next
-                    Next
-                Next
+                measure_all_boundrys()
             End If
             ' The comment is saved even when no coordinate changed.
             cs_array(Point_edit_point).comment = TextBox10.Text 'Save any comment change
         ElseIf RB_Delete.Checked Then
             Edit_dialog.delete_point(Point_edit_point)
-            sync_pointnumbers()
 
         ElseIf RB_New.Checked Then
             Dim inx As Integer
@@ -314,6 +299,28 @@ Partial Public Class Main
         point_changed = True
         file_status = e_file_status.open_dirty
         COGO_window()
+    End Sub
+
+    ''' <summary>
+    ''' After points move or go, every feature boundary is measured again.
+    ''' </summary>
+    Shared Sub measure_all_boundrys()
+        Dim k, i, j As Integer
+        For k = 0 To feature_array.UBound
+            For i = 0 To feature_array(k).UBound_sections
+                For j = 0 To feature_array(k).UBound_boundrys
+                    If CS2.Edit_dialog.ok_to_normalize_points(k, i, j) Then
+                        CS2.Edit_dialog.calc_boundry_perimeter(k, i, j)
+                        ' When ok_to_calculate_area is false, the area is left at its
+                        ' earlier value and only the perimeter is refreshed.
+                        If CS2.Edit_dialog.ok_to_calculate_area(k, i, j) Then CS2.Edit_dialog.calc_boundry_area(k, i, j)
+                    Else
+                        feature_array(k)(i)(j).perimeter = 0.0
+                        feature_array(k)(i)(j).area = 0.0
+                    End If
+                Next
+            Next
+        Next
     End Sub
 
 
