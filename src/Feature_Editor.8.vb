@@ -70,7 +70,7 @@ Partial Public Class Feature_Editor
     ''' no control, so a form that was never shown can do it.
     ''' </summary>
     Public Sub setup_and_retriangulate(ByVal tin As Integer)
-        Dim i, t, k As Integer
+        Dim i, t, k, j As Integer
         If TIN_info_array.UBound < tin Then TIN_info_array.UBound = tin
         Dim info As c_TIN_info = TIN_info_array(tin)
         info.Ubound_triangle = -1
@@ -114,47 +114,53 @@ Partial Public Class Feature_Editor
         For i = 0 To total_points - 1
             ' Triangles whose circumcircle holds the new point make a hole; a point on one of
             ' their corners is a repeat and is left out.
-            Dim bad As New List(Of Integer)
+            Dim bad(total_triangles - 1) As Integer
+            Dim n_bad As Integer = 0
             Dim repeat As Boolean = False
             For t = 0 To total_triangles - 1
                 If (Vertex(i).x - cc_x(t)) ^ 2 + (Vertex(i).y - cc_y(t)) ^ 2 < cc_r2(t) Then
-                    bad.Add(t)
-                    For Each v As Integer In {Triangle(t).vv0, Triangle(t).vv1, Triangle(t).vv2}
-                        If Vertex(v).x = Vertex(i).x And Vertex(v).y = Vertex(i).y Then repeat = True
+                    bad(n_bad) = t
+                    n_bad += 1
+                    Dim corner() As Integer = {Triangle(t).vv0, Triangle(t).vv1, Triangle(t).vv2}
+                    For k = 0 To 2
+                        If Vertex(corner(k)).x = Vertex(i).x And Vertex(corner(k)).y = Vertex(i).y Then repeat = True
                     Next
                 End If
             Next
-            If repeat Or bad.Count = 0 Then Continue For
+            If repeat Or n_bad = 0 Then Continue For
 
-            ' The hole's rim: edges of the bad triangles that no other bad triangle shares.
-            Dim rim As New List(Of Integer())
-            For Each t In bad
-                rim.Add({Triangle(t).vv0, Triangle(t).vv1})
-                rim.Add({Triangle(t).vv1, Triangle(t).vv2})
-                rim.Add({Triangle(t).vv2, Triangle(t).vv0})
+            ' The hole's rim: edges of the bad triangles that no other bad triangle shares; a
+            ' shared edge is marked -1 in rim_a.
+            Dim rim_a(3 * n_bad - 1), rim_b(3 * n_bad - 1) As Integer
+            For k = 0 To n_bad - 1
+                With Triangle(bad(k))
+                    rim_a(3 * k) = .vv0 : rim_b(3 * k) = .vv1
+                    rim_a(3 * k + 1) = .vv1 : rim_b(3 * k + 1) = .vv2
+                    rim_a(3 * k + 2) = .vv2 : rim_b(3 * k + 2) = .vv0
+                End With
             Next
-            For k = rim.Count - 1 To 0 Step -1
-                If k >= rim.Count Then Continue For
-                Dim edge() As Integer = rim(k)
-                Dim twin As Integer = rim.FindIndex(Function(r) r(0) = edge(1) And r(1) = edge(0))
-                If twin <> -1 Then
-                    rim.RemoveAt(Math.Max(k, twin))
-                    rim.RemoveAt(Math.Min(k, twin))
-                End If
+            For k = 0 To UBound(rim_a)
+                For j = k + 1 To UBound(rim_a)
+                    If rim_a(k) <> -1 And rim_a(j) = rim_b(k) And rim_b(j) = rim_a(k) Then
+                        rim_a(k) = -1
+                        rim_a(j) = -1
+                    End If
+                Next
             Next
             ' Bad triangles go from the top down, each replaced by the last one.
-            For k = bad.Count - 1 To 0 Step -1
+            For k = n_bad - 1 To 0 Step -1
                 total_triangles -= 1
                 Triangle(bad(k)) = Triangle(total_triangles)
                 cc_x(bad(k)) = cc_x(total_triangles) : cc_y(bad(k)) = cc_y(total_triangles) : cc_r2(bad(k)) = cc_r2(total_triangles)
             Next
-            For Each edge() As Integer In rim
-                add_triangle(edge(0), edge(1), i, cc_x, cc_y, cc_r2)
+            For k = 0 To UBound(rim_a)
+                If rim_a(k) <> -1 Then add_triangle(rim_a(k), rim_b(k), i, cc_x, cc_y, cc_r2)
             Next
         Next
 
         ' Triangles on the outer corners are dropped.
-        Dim edges As New HashSet(Of Long)
+        Dim edges(3 * total_triangles - 1) As Long
+        Dim n_edges As Integer = 0
         For t = 0 To total_triangles - 1
             With Triangle(t)
                 If .vv0 >= total_points Or .vv1 >= total_points Or .vv2 >= total_points Then Continue For
@@ -163,11 +169,15 @@ Partial Public Class Feature_Editor
                 info.get_triangle(info.Ubound_triangle).vertex_1 = .vv1
                 info.get_triangle(info.Ubound_triangle).vertex_2 = .vv2
                 info.get_triangle(info.Ubound_triangle).needed = True
-                edges.Add(CLng(.vv0) * total_points + .vv1)
-                edges.Add(CLng(.vv1) * total_points + .vv2)
-                edges.Add(CLng(.vv2) * total_points + .vv0)
+                edges(n_edges) = CLng(.vv0) * total_points + .vv1
+                edges(n_edges + 1) = CLng(.vv1) * total_points + .vv2
+                edges(n_edges + 2) = CLng(.vv2) * total_points + .vv0
+                n_edges += 3
             End With
         Next
+        ReDim Preserve edges(n_edges - 1)
+        Dim sorted() As Long = edges.Clone
+        Array.Sort(sorted)
 
         ' An edge without its reverse lies on the rim; following them gives the outer ring.
         Dim next_point(total_points - 1) As Integer
@@ -175,9 +185,9 @@ Partial Public Class Feature_Editor
         For i = 0 To total_points - 1
             next_point(i) = -1
         Next
-        For Each edge As Long In edges
-            Dim a As Integer = CInt(edge \ total_points), b As Integer = CInt(edge Mod total_points)
-            If Not edges.Contains(CLng(b) * total_points + a) Then
+        For k = 0 To UBound(edges)
+            Dim a As Integer = CInt(edges(k) \ total_points), b As Integer = CInt(edges(k) Mod total_points)
+            If Array.BinarySearch(sorted, CLng(b) * total_points + a) < 0 Then
                 next_point(a) = b
                 start = a
             End If
@@ -301,8 +311,9 @@ Partial Public Class Feature_Editor
         loading = True
         If Not shown Then
             TextBox17.Clear()
-            For Each lbl As Label In {Label43, Label83, Label87, Label88, Label40, Label41, Label53, Label57, Label72, Label76, Label77, Label81, Label84}
-                lbl.Text = ""
+            Dim lbl() As Label = {Label43, Label83, Label87, Label88, Label40, Label41, Label53, Label57, Label72, Label76, Label77, Label81, Label84}
+            For i As Integer = 0 To UBound(lbl)
+                lbl(i).Text = ""
             Next
         Else
             With cs_curves_array(s_cur)
@@ -430,7 +441,6 @@ Partial Public Class Feature_Editor
             ProgressBar7.Value = Math.Min(i, ProgressBar7.Maximum)
         Next
         ProgressBar7.Value = 0
-        main_form.sync_pointnumbers()
         point_changed = True
         file_status = e_file_status.open_dirty
         load_curve_data()

@@ -136,10 +136,13 @@ Partial Public Class Main
         Protected Overridable Sub cal_line()
             If p1 = -1 Or p2 = -1 Or d = 0 Then Exit Sub
             cs_array.inverse.pair(p1, p2)
-            Dim perp As Double = degrees_to_radians(cs_array.inverse.direction + If(s = e_side.right, 90, -90))
+            Dim turn As Double = -90
+            If s = e_side.right Then turn = 90
+            Dim perp As Double = degrees_to_radians(cs_array.inverse.direction + turn)
             aerial_temp_array.UBound = 1
             For i As Integer = 0 To 1
-                Dim src As c_point = cs_array(If(i = 0, p1, p2))
+                Dim src As c_point = cs_array(p1)
+                If i = 1 Then src = cs_array(p2)
                 aerial_temp_array(i).number = i + 1
                 aerial_temp_array(i).north = src.north + d * Math.Cos(perp)
                 aerial_temp_array(i).east = src.east + d * Math.Sin(perp)
@@ -176,11 +179,12 @@ Partial Public Class Main
             If a = -1 Or b = -1 Then Exit Sub
             Dim ang As Double = Math.Atan2(profile_array(b).elevation - profile_array(a).elevation, profile_array(b).east - profile_array(a).east)
             ' Right of the line is clockwise from its direction.
-            ang += If(s = e_side.right, -Math.PI / 2, Math.PI / 2)
+            If s = e_side.right Then ang -= Math.PI / 2 Else ang += Math.PI / 2
             profile_temp_array.UBound = 1
             aerial_temp_array.UBound = -1
             For i As Integer = 0 To 1
-                Dim src As c_point = profile_array(If(i = 0, a, b))
+                Dim src As c_point = profile_array(a)
+                If i = 1 Then src = profile_array(b)
                 profile_temp_array(i).number = i + 1
                 profile_temp_array(i).east = src.east + d * Math.Cos(ang)
                 profile_temp_array(i).elevation = src.elevation + d * Math.Sin(ang)
@@ -339,7 +343,8 @@ Partial Public Class Main
             Dim a As Double = (r1 ^ 2 - r2 ^ 2 + dist ^ 2) / (2 * dist)
             Dim h As Double = Math.Sqrt(Math.Max(r1 ^ 2 - a ^ 2, 0))
             ' Right of the line p1 to p2 is (dn, -de) in (east, north).
-            Dim sign As Integer = If(s = e_side.right, 1, -1)
+            Dim sign As Integer = -1
+            If s = e_side.right Then sign = 1
             aerial_temp_array.UBound = 0
             aerial_temp_array(0).number = 1
             aerial_temp_array(0).east = cs_array(p1).east + (a * de + sign * h * dn) / dist

@@ -121,10 +121,12 @@ Partial Public Class Main
             curve_place(c.pc, c.center.north, c.center.east, bs, c_radius)
             curve_place(c.pt, c.center.north, c.center.east, bs + c_da, c_radius)
             curve_place(c.pi, c.pc.north, c.pc.east, bs + 90, c_tan)
-            Dim el As Double = cs_array(If(c_vertex = -1, c_point2, c_vertex)).elevation
-            For Each p As c_point In New c_point() {c.pc, c.pt, c.pi, c.center}
-                p.elevation = el
-            Next
+            Dim el As Double
+            If c_vertex = -1 Then el = cs_array(c_point2).elevation Else el = cs_array(c_vertex).elevation
+            c.pc.elevation = el
+            c.pt.elevation = el
+            c.pi.elevation = el
+            c.center.elevation = el
             c.degree = c_da
             c.color = job.color.temp
         End If
@@ -170,9 +172,9 @@ Partial Public Class Main
     ''' </summary>
     Private Sub draw_curve()
         ReDim selected_points(cs_array.UBound)
-        For Each p As Integer In New Integer() {c_vertex, c_point1, c_point2}
-            If p <> -1 Then selected_points(p) = True
-        Next
+        If c_vertex <> -1 Then selected_points(c_vertex) = True
+        If c_point1 <> -1 Then selected_points(c_point1) = True
+        If c_point2 <> -1 Then selected_points(c_point2) = True
         sel_line_from_coordinates.UBound = -1
         aerial_temp_array.UBound = -1
         If c_curve_valid Then
@@ -254,9 +256,11 @@ Partial Public Class Main
     Private Sub Curve_type_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Curve_Right.CheckedChanged, _
         Curve_Left.CheckedChanged, Curve_PI.CheckedChanged, Curve_PI_outside.CheckedChanged, Curve_Center.CheckedChanged
         If c_managing OrElse Not CType(sender, RadioButton).Checked Then Exit Sub
-        For Each rb As RadioButton In New RadioButton() {Curve_Right, Curve_Left, Curve_PI, Curve_PI_outside, Curve_Center}
-            rb.Enabled = rb.Checked
-        Next
+        Curve_Right.Enabled = Curve_Right.Checked
+        Curve_Left.Enabled = Curve_Left.Checked
+        Curve_PI.Enabled = Curve_PI.Checked
+        Curve_PI_outside.Enabled = Curve_PI_outside.Checked
+        Curve_Center.Enabled = Curve_Center.Checked
         If Curve_Right.Checked Or Curve_Left.Checked Then
             GroupBox23.Text = "Click 2 points on the line"
         ElseIf Curve_Center.Checked Then

@@ -4,7 +4,10 @@
 Public Class Program_Features
 
     Private Sub Program_Features_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim saving As Boolean = job.Activation_Level <> e_activation.demo
+        Dim saving As String = "Yes"
+        Dim contours As String = "No"
+        If job.Activation_Level = e_activation.demo Then saving = "No"
+        If contour_ver Then contours = "Yes"
         Select Case job.Activation_Level
             Case e_activation.full
                 Label1.Text = "Activation level = Full features no Contours"
@@ -17,9 +20,9 @@ Public Class Program_Features
         End Select
         ListBox1.Items.Clear()
         ListBox1.Items.Add("Open, view, COGO and print unchanged jobs: Yes")
-        ListBox1.Items.Add("Save and Save As: " & If(saving, "Yes", "No"))
-        ListBox1.Items.Add("Export, print and preview of changed jobs: " & If(saving, "Yes", "No"))
-        ListBox1.Items.Add("TINs, contours and volumes: " & If(contour_ver, "Yes", "No"))
+        ListBox1.Items.Add("Save and Save As: " & saving)
+        ListBox1.Items.Add("Export, print and preview of changed jobs: " & saving)
+        ListBox1.Items.Add("TINs, contours and volumes: " & contours)
     End Sub
 
 End Class

@@ -79,9 +79,14 @@ Module job_file
     ''' off.
     ''' </summary>
     Private Sub add_last_used_file(ByVal fn As String)
-        Dim luf As New List(Of String)({My.Settings.LUF1, My.Settings.LUF2, My.Settings.LUF3, My.Settings.LUF4})
-        luf.Remove(fn)
-        luf.Insert(0, fn)
+        Dim luf() As String = {fn, My.Settings.LUF1, My.Settings.LUF2, My.Settings.LUF3, My.Settings.LUF4}
+        Dim k As Integer
+        For k = 1 To 3
+            If luf(k) = fn Then Exit For
+        Next
+        For i As Integer = k To 3
+            luf(i) = luf(i + 1)
+        Next
         My.Settings.LUF1 = luf(0)
         My.Settings.LUF2 = luf(1)
         My.Settings.LUF3 = luf(2)
@@ -90,93 +95,93 @@ Module job_file
     End Sub
 
     Private Sub write_job()
-        put(job_file_header, job_file_version)
+        put(New Object() {job_file_header, job_file_version})
 
-        put("job", 14)
-        put("project_name", job.project_name)
-        put("project_owner", job.project_owner)
-        put("notes", job.notes)
-        put("data_collector_file", job.data_collector_file)
-        put("ASCII_full_fn", job.ASCII_full_fn)
-        put("units", job.units)
-        put("dec_place", job.dec_place)
-        put("angle_type", job.angle_type)
-        put("next_number", job.next_number)
-        put("default_point", job.default_north, job.default_east, job.default_elev)
-        put("contour_interval", job.contour_interval)
-        put("pen_width", job.pen_width)
-        put("mouse_sensitivity", job.mouse_sensitivity)
-        put("colors", job.color.job, job.color.selected, job.color.highlight, job.color.foresight, _
-            job.color.backsight, job.color.temp, job.color.aerial_back)
+        put(New Object() {"job", 14})
+        put(New Object() {"project_name", job.project_name})
+        put(New Object() {"project_owner", job.project_owner})
+        put(New Object() {"notes", job.notes})
+        put(New Object() {"data_collector_file", job.data_collector_file})
+        put(New Object() {"ASCII_full_fn", job.ASCII_full_fn})
+        put(New Object() {"units", job.units})
+        put(New Object() {"dec_place", job.dec_place})
+        put(New Object() {"angle_type", job.angle_type})
+        put(New Object() {"next_number", job.next_number})
+        put(New Object() {"default_point", job.default_north, job.default_east, job.default_elev})
+        put(New Object() {"contour_interval", job.contour_interval})
+        put(New Object() {"pen_width", job.pen_width})
+        put(New Object() {"mouse_sensitivity", job.mouse_sensitivity})
+        put(New Object() {"colors", job.color.job, job.color.selected, job.color.highlight, job.color.foresight, _
+            job.color.backsight, job.color.temp, job.color.aerial_back})
 
-        put("points", cs_array.UBound + 1)
+        put(New Object() {"points", cs_array.UBound + 1})
         For i As Integer = 0 To cs_array.UBound
             put_point(cs_array(i))
         Next
 
         ' A feature's boundary names and types come first, then each section with its boundaries.
-        put("features", feature_array.UBound + 1)
+        put(New Object() {"features", feature_array.UBound + 1})
         For i As Integer = 0 To feature_array.UBound
             Dim f As c_feature = feature_array(i)
-            put(f.name, f.type, f.used_as_boundry, f.auto_bounds, f.upper_bound, f.lower_bound, _
-                f.horizontal_scale, f.vertical_scale, f.UBound_boundrys, f.UBound_sections)
+            put(New Object() {f.name, f.type, f.used_as_boundry, f.auto_bounds, f.upper_bound, f.lower_bound, _
+                f.horizontal_scale, f.vertical_scale, f.UBound_boundrys, f.UBound_sections})
             For b As Integer = 0 To f.UBound_boundrys
-                put(f.get_boundry_name(b), f.get_boundry_type(b))
+                put(New Object() {f.get_boundry_name(b), f.get_boundry_type(b)})
             Next
             For s As Integer = 0 To f.UBound_sections
-                put(f(s).name, f(s).plane_0, f(s).plane_1, f(s).cl_point, f(s).UBound_boundrys)
+                put(New Object() {f(s).name, f(s).plane_0, f(s).plane_1, f(s).cl_point, f(s).UBound_boundrys})
                 For b As Integer = 0 To f(s).UBound_boundrys
                     Dim bd As c_boundry = f(s)(b)
-                    Dim line As New List(Of Object)({bd.closed_boundry, bd.area, bd.perimeter, bd.station_offset, _
-                        bd.pen_width, bd.color, bd.hatch, bd.UBound_points})
+                    Dim line() As Object = {bd.closed_boundry, bd.area, bd.perimeter, bd.station_offset, _
+                        bd.pen_width, bd.color, bd.hatch, bd.UBound_points}
                     For p As Integer = 0 To bd.UBound_points
-                        line.Add(bd(p).segment)
-                        line.Add(bd(p).index)
+                        add(line, bd(p).segment)
+                        add(line, bd(p).index)
                     Next
-                    put(line.ToArray)
+                    put(line)
                 Next
             Next
         Next
 
-        put("terrains", terrain_array.UBound + 1)
+        put(New Object() {"terrains", terrain_array.UBound + 1})
         For i As Integer = 0 To terrain_array.UBound
-            Dim line As New List(Of Object)({terrain_array(i).name, terrain_array(i).UBound_points})
+            Dim line() As Object = {terrain_array(i).name, terrain_array(i).UBound_points}
             For k As Integer = 0 To terrain_array(i).UBound_points
-                line.Add(terrain_array(i)(k))
+                add(line, terrain_array(i)(k))
             Next
-            put(line.ToArray)
+            put(line)
         Next
 
         ' Each TIN is followed by its info: the edge rings, then one line per triangle.
-        put("TINs", TIN_array.UBound + 1)
+        put(New Object() {"TINs", TIN_array.UBound + 1})
         For i As Integer = 0 To TIN_array.UBound
             Dim t As c_TIN = TIN_array(i)
-            Dim line As New List(Of Object)({t.name, t.color, t.line_width, t.shade, t.U_bound_points})
+            Dim line() As Object = {t.name, t.color, t.line_width, t.shade, t.U_bound_points}
             For k As Integer = 0 To t.U_bound_points
-                line.Add(t(k))
+                add(line, t(k))
             Next
-            put(line.ToArray)
+            put(line)
             Dim info As c_TIN_info = TIN_info_array(i)
-            line = New List(Of Object)({info.elev_max, info.elev_min, info.Ubound_edge_points})
+            line = New Object() {info.elev_max, info.elev_min, info.Ubound_edge_points}
             For k As Integer = 0 To info.Ubound_edge_points
-                line.Add(info(k))
+                add(line, info(k))
             Next
-            line.Add(info.Ubound_default_edge_points)
+            add(line, info.Ubound_default_edge_points)
             For k As Integer = 0 To info.Ubound_default_edge_points
-                line.Add(info.get_default_edge_points(k))
+                add(line, info.get_default_edge_points(k))
             Next
-            line.Add(info.Ubound_triangle)
-            put(line.ToArray)
+            add(line, info.Ubound_triangle)
+            put(line)
             For k As Integer = 0 To info.Ubound_triangle
                 Dim tri As c_triangle = info.get_triangle(k)
-                put(tri.vertex_0, tri.vertex_1, tri.vertex_2, tri.needed)
+                put(New Object() {tri.vertex_0, tri.vertex_1, tri.vertex_2, tri.needed})
             Next
         Next
 
-        put("curves", cs_curves_array.UBound + 1)
+        put(New Object() {"curves", cs_curves_array.UBound + 1})
         For i As Integer = 0 To cs_curves_array.UBound
             Dim c As c_curve = cs_curves_array(i)
-            put(c.name, c.degree, c.color)
+            put(New Object() {c.name, c.degree, c.color})
             put_point(c.pc)
             put_point(c.pt)
             put_point(c.pi)
@@ -184,21 +189,23 @@ Module job_file
         Next
 
         ' Each dimension is followed by its font; a dimension without one gets an empty line.
-        put("dimensions", dim_array.UBound + 1)
+        put(New Object() {"dimensions", dim_array.UBound + 1})
         For i As Integer = 0 To dim_array.UBound
             Dim d As Dimension.c_dimension = dim_array(i)
-            put(d.type, d.form, d.visible, d.point_1, d.point_2, d.point_3, d.north, d.east, d.elev, _
-                d.text, d.text_angle, d.offset, d.offset_dir, d.decimal_places, d.color, d.current_feature, d.station)
+            put(New Object() {d.type, d.form, d.visible, d.point_1, d.point_2, d.point_3, d.north, d.east, d.elev, _
+                d.text, d.text_angle, d.offset, d.offset_dir, d.decimal_places, d.color, d.current_feature, d.station})
             If d.font Is Nothing Then
-                put("")
+                put(New Object() {""})
             Else
-                put(If(d.font.OriginalFontName, d.font.Name), d.font.Size, d.font.Style, d.font.Unit, d.font.GdiCharSet)
+                Dim font_name As String = d.font.OriginalFontName
+                If font_name Is Nothing Then font_name = d.font.Name
+                put(New Object() {font_name, d.font.Size, d.font.Style, d.font.Unit, d.font.GdiCharSet})
             End If
         Next
 
-        put("comments", comment_upperbound + 1)
+        put(New Object() {"comments", comment_upperbound + 1})
         For i As Integer = 0 To comment_upperbound
-            put(comments(i))
+            put(New Object() {comments(i)})
         Next
     End Sub
 
@@ -384,7 +391,7 @@ Module job_file
     End Sub
 
     Private Sub put_point(ByVal p As c_point)
-        put(p.number, p.north, p.east, p.elevation, p.origion, p.comment)
+        put(New Object() {p.number, p.north, p.east, p.elevation, p.origion, p.comment})
     End Sub
 
     Private Sub get_point(ByVal p As c_point)
@@ -401,7 +408,7 @@ Module job_file
     ''' Writes one line. Numbers are written so they read back exactly in any culture ("R" does not
     ''' always do so under Mono, G17 does); tabs and line breaks in text are escaped.
     ''' </summary>
-    Private Sub put(ByVal ParamArray values() As Object)
+    Private Sub put(ByVal values() As Object)
         Dim text(values.Length - 1) As String
         For i As Integer = 0 To values.Length - 1
             Dim v As Object = values(i)
@@ -418,6 +425,11 @@ Module job_file
             End If
         Next
         out_file.WriteLine(String.Join(vbTab, text))
+    End Sub
+
+    Private Sub add(ByRef line() As Object, ByVal value As Object)
+        ReDim Preserve line(UBound(line) + 1)
+        line(UBound(line)) = value
     End Sub
 
     Private Sub next_line()
