@@ -360,6 +360,8 @@ Public Class Angletextbox
 not_backspace:
             Select Case t
                 Case "E", "e"
+                    east = True
+                    bearing_completed = True
                     If north Then
                         Me.TextBox1.Text = "N" & Format(Val(deg), "##0") & Chr(176) & Format(Val(min), " 00") & "'" & Format(Val(sec), " 00") & """" & "E"
                     Else
@@ -367,9 +369,9 @@ not_backspace:
                     End If
                     pos = pos + 1
                     TextBox1.SelectionStart = TextBox1.Text.Length
-                    east = True
-                    bearing_completed = True
                 Case "W", "w"
+                    east = False
+                    bearing_completed = True
                     If north Then
                         Me.TextBox1.Text = "N" & Format(Val(deg), "##0") & Chr(176) & Format(Val(min), " 00") & "'" & Format(Val(sec), " 00") & """" & "W"
                     Else
@@ -377,8 +379,6 @@ not_backspace:
                     End If
                     pos = pos + 1
                     TextBox1.SelectionStart = TextBox1.Text.Length
-                    east = False
-                    bearing_completed = True
                 ' A space skips straight to the minutes field.
                 Case " "
                     pos = 4

@@ -340,7 +340,7 @@ Partial Public Class Main
         draw_curve()
     End Sub
 
-    Private Sub TextBox18_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox18.GotFocus
+    Private Sub TextBox18_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox18.GotFocus, TextBox18.Click
         TextBox18.SelectAll()
     End Sub
 

@@ -175,4 +175,26 @@ Public Class CurveTests
             close_main(frm)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Curve_at_centre_starts_at_the_bearing_or_azimuth_typed_and_a_click_selects_its_name()
+        Dim frm As Main = curve_main(1000, 1000)
+        Try
+            frm.Curve_Center.Checked = True
+            pick(frm, 0)
+            frm.TextBox14.Text = "100"
+            frm.TextBox15.Text = "100"
+            frm.Angletextbox_Start.Text = "N45E"
+            Assert.Equal(1070.7107, globals.temp_curves_array(0).pc.north, 4)
+            Assert.Equal(1070.7107, globals.temp_curves_array(0).pc.east, 4)
+            frm.Angletextbox_Start.Text = "135"
+            Assert.Equal(929.2893, globals.temp_curves_array(0).pc.north, 4)
+            ' A click in the name box, which puts the caret in it, selects the name for typing over.
+            frm.TextBox18.SelectionStart = 3
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.TextBox18, New Object() {EventArgs.Empty})
+            Assert.Equal("Curve1", frm.TextBox18.SelectedText)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
 End Class
