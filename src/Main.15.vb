@@ -558,7 +558,7 @@ Partial Public Class Main
     Private Sub Angletextbox_bs_Lost_Focus() Handles Angletextbox_bs.Lost_Focus
         ' When focus moves to a mode combo box the angle is left unvalidated; that combo box's
         ' handler resets the step instead.
-        If CB_Backsight.Focused Or CB_Foresight.Focused Or CB_Distance.Focused Then
+        If CB_Backsight.Focused Or CB_Foresight.Focused Or CB_Distance.Focused Or COGO <> e_cogo.transverse Then
             Exit Sub
         End If
         ' An empty angle is taken as 0.
@@ -628,7 +628,7 @@ Partial Public Class Main
     End Sub
 #End Region
     Private Sub Angletextbox_fs_Lost_Focus() Handles Angletextbox_fs.Lost_Focus
-        If CB_Backsight.Focused Or CB_Foresight.Focused Or CB_Distance.Focused Then
+        If CB_Backsight.Focused Or CB_Foresight.Focused Or CB_Distance.Focused Or COGO <> e_cogo.transverse Then
             Exit Sub
         End If
         If Angletextbox_fs.Text = "" Then

@@ -197,4 +197,29 @@ Public Class CurveTests
             close_main(frm)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Curve_after_a_traverse_keeps_Clear_and_Save_below_the_panel()
+        Dim frm As Main = curve_main(1000, 1000, 1100, 1000, 1000, 1100)
+        Try
+            frm.COGO = Main.e_cogo.transverse
+            pick(frm, 0, 1)
+            frm.Angletextbox_fs.degree = 90
+            frm.Activate()
+            frm.CB_Distance.Text = "Horizontal"
+            frm.TextBox11.Text = "50"
+            frm.t_Button_for_focus.Focus()
+            frm.t_Save_Advance.PerformClick()
+            Assert.Equal(3, globals.cs_array.UBound)
+            frm.COGO = Main.e_cogo.curve
+            frm.Curve_PI.Focus()
+            frm.Curve_PI.Checked = True
+            pick(frm, 0, 1, 2)
+            frm.TextBox14.Text = "100"
+            Assert.Equal(frm.GroupBox22.Bottom + 5, frm.Clear_Button.Top)
+            Assert.Equal(frm.Clear_Button.Top, frm.Save_Button.Top)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
 End Class
