@@ -668,6 +668,7 @@ Partial Public Class Main
 			dim_array.UBound = dim_array.UBound - 1
 		End If
 		COGO_clear()
+		COGO_cleared = True
 		file_status = e_file_status.open_dirty
 		highlight_changed = True
 	End Sub

@@ -291,4 +291,18 @@ Public Class CogoTests
         Assert.Equal(0.5, s.multipler)
         s.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub Angle_dimension_deleted_in_edit_leaves_a_fresh_pick()
+        m.COGO = Main.e_cogo.angle_dimension
+        m.RBa_dim_new.Checked = True
+        pick(0, 3, 1)
+        m.Save_Button.PerformClick()
+        m.RBa_dim_edit.Checked = True
+        pick(0, 3, 1)
+        m.Button_dima_delete.PerformClick()
+        Assert.Equal(-1, dim_array.UBound)
+        pick(1)
+        Assert.Equal(cs_array(1).ToString, m.Label201.Text)
+    End Sub
 End Class
