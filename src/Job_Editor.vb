@@ -5,10 +5,12 @@ Public Class Job_Editor
     ''' <summary>
     ''' Only the four text fields are written back here, and only when the job is marked dirty;
     ''' units, decimals, angle style and colours are already written to Globals.job as they change.
+    ''' job_changed brings the text to the tree when the window closes before Timer1 ticks.
     ''' </summary>
     Private Sub Job_Editor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Globals.file_status = e_file_status.open_dirty Then
             save_job_pages()
+            Globals.job_changed = True
         End If
         Globals.main_form.menu_JobEditor.Checked = False
         Globals.main_form.TB_JobEditor.Checked = False
@@ -98,21 +100,22 @@ Public Class Job_Editor
     End Sub
 
     ''' <summary>
-    ''' Only the text fields are copied; every other setting is stored by its own handler.
+    ''' Only the text fields are copied; every other setting is stored by its own handler. The
+    ''' notes' line breaks become the two-character break that load_job reads.
     ''' </summary>
     Public Sub save_job_pages()
         Globals.job.project_name = TextBox1.Text
         Globals.job.data_collector_file = TextBox2.Text
         Globals.job.project_owner = TextBox3.Text
-        Globals.job.notes = TextBox4.Text
+        Globals.job.notes = Join(TextBox4.Lines, vbCrLf)
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         If loading Then
             Exit Sub
         End If
-        ' Text edits are not copied into the job until the form closes; job_changed is only raised
-        ' one second after the last keystroke.
+        ' Text edits are copied into the job and job_changed is raised one second after the last
+        ' keystroke.
         change_from_textbox = True
         start_timer()
         Globals.file_status = e_file_status.open_dirty
@@ -226,6 +229,7 @@ Public Class Job_Editor
     ''' Stops after one tick so a burst of edits raises job_changed once.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        save_job_pages()
         Globals.job_changed = True
         Timer1.Stop()
     End Sub

@@ -311,6 +311,33 @@ Public Class JobFileTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Under Mono an Enter in Notes is a line feed alone. Timer1 ticks a second after typing.
+    ''' </summary>
+    <Fact>
+    Public Sub Job_editor_text_reaches_the_tree_when_typing_pauses()
+        Dim frm As Main = start_main(e_activation.demo)
+        Try
+            frm.menu_JobEditor.PerformClick()
+            Dim ed As Job_Editor = globals.job_editor_form
+            ed.TextBox1.Text = "Site B"
+            ed.TextBox4.Text = "A" & vbLf & "B" & vbLf
+            GetType(Windows.Forms.Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ed.Timer1, New Object() {EventArgs.Empty})
+            frm.refresh_views()
+            Assert.Equal("Site B", frm.TreeView1.Nodes(0).Nodes(0).Nodes(0).Text)
+            Dim notes As Windows.Forms.TreeNodeCollection = frm.TreeView1.Nodes(0).Nodes(2).Nodes
+            Assert.Equal(2, notes.Count)
+            Assert.Equal("B", notes(1).Text)
+            ' Closed before the tick.
+            ed.TextBox3.Text = "C. Owner"
+            ed.Close()
+            frm.refresh_views()
+            Assert.Equal("C. Owner", frm.TreeView1.Nodes(0).Nodes(1).Nodes(0).Text)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub The_file_list_keeps_the_last_four_with_the_latest_on_top()
         Dim frm As Main = start_main(e_activation.full)
