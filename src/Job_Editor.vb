@@ -191,6 +191,7 @@ Public Class Job_Editor
         End If
         change_from_textbox = False
         Globals.job.dec_place = CB_Decimal_Place.SelectedIndex
+        Label3.Text = Format(1.3456789, "#." & Globals.job.dec_string)
         Globals.main_form.refresh_views()
         Globals.job_changed = True
         Globals.file_status = e_file_status.open_dirty
@@ -210,6 +211,7 @@ Public Class Job_Editor
             Case 2
                 Globals.job.angle_type = e_directiontype.HMS
         End Select
+        Label4.Text = Angle.convert_to_text(41.31, Globals.job.angle_type)
         change_from_textbox = False
         Globals.main_form.refresh_views()
         Globals.job_changed = True

@@ -339,6 +339,33 @@ Public Class JobFileTests
     End Sub
 
     <Fact>
+    Public Sub Job_editor_decimals_and_angle_style_reach_its_previews_and_the_COGO_panel()
+        Dim frm As Main = start_main(e_activation.demo)
+        Try
+            pending.Enqueue(choose(e_new_job.four_points, "100", "200"))
+            frm.menu_New.PerformClick()
+            frm.menu_AerialView.PerformClick()
+            frm.clicked_point(Windows.Forms.MouseButtons.Left, 1, aerial_view_form)
+            frm.menu_JobEditor.PerformClick()
+            Dim ed As Job_Editor = globals.job_editor_form
+            ed.CB_Decimal_Place.SelectedIndex = 4
+            ed.CB_Angle_Style.SelectedIndex = 2
+            frm.refresh_views()
+            Assert.Equal("1.3457", ed.Label3.Text)
+            Assert.Equal(" 41° 18' 36""", ed.Label4.Text)
+            Assert.Equal("1100.0000", frm.Label6.Text)
+            ' A new job closes the views and the panel with them: nothing is replayed.
+            pending.Enqueue(choose(e_new_job.zero_points, "", ""))
+            frm.menu_New.PerformClick()
+            frm.menu_JobEditor.PerformClick()
+            globals.job_editor_form.RB_Meters.Checked = True
+            frm.refresh_views()
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub The_file_list_keeps_the_last_four_with_the_latest_on_top()
         Dim frm As Main = start_main(e_activation.full)
         Try
