@@ -227,6 +227,7 @@ Module globals
         profile_sel_line_from_coordinates.UBound = -1
         comments = Nothing
         comment_upperbound = -1
+        If main_form IsNot Nothing Then main_form.clear_comment_listbox()
         selected_points = Nothing
         high_light_points = Nothing
         points_in_box = Nothing

@@ -236,11 +236,13 @@ Public Class JobFileTests
         Dim frm As Main = start_main(e_activation.demo)
         Try
             fill_job()
+            frm.load_comment_listbox()
             globals.file_status = e_file_status.open_dirty
             ' At the demo level the changed job is dropped without asking.
             pending.Enqueue(choose(kind, "100", "250"))
             frm.menu_New.PerformClick()
             Assert.Equal({"New Job"}, seen)
+            Assert.Equal(0, frm.Listbox_Comment.Items.Count)
             Assert.Equal(ubound, globals.cs_array.UBound)
             Assert.Equal(next_number, globals.job.next_number)
             Assert.Equal(-1, globals.feature_array.UBound)
