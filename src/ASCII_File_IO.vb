@@ -178,6 +178,7 @@ Module ASCII_File_IO
 
                 line_num = FreeFile() 'safest to get our own file handle
                 FileOpen(line_num, proposed_export_name, OpenMode.Output)
+                calc_terrain_array()
 
                 ' Nothing means no selection box, so only the terrain filter applies. Both flag
                 ' arrays are indexed like cs_array.

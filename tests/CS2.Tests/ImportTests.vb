@@ -176,6 +176,20 @@ Public Class ImportTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Export_of_a_one_point_job_writes_its_point()
+        Dim frm As Main = start_main()
+        Dim u As New user
+        Try
+            click(frm, frm.menu_Import, u, "one.asc", "1,1000,5000,100,Origin")
+            job.Activation_Level = e_activation.full
+            click(frm, frm.menu_Export, u, "")
+            Assert.StartsWith("     1,", IO.File.ReadAllLines(IO.Path.Combine(folder, "one ver0.ASC"))(0))
+        Finally
+            close_main(frm, u)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' ImportSample.dxf: a polyline of 3 vertices on ROAD, a line and a point on FENCE. Each layer
     ''' is explored and kept in turn.
