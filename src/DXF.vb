@@ -440,6 +440,9 @@ Public Class DXF
                                                 End If
                                         End Select
                                     Loop Until codes(0) = "31" Or codes(0) = "0"
+                                    ' As in Case Else: a loop that ended on the next 0 pair
+                                    ' leaves it to be examined.
+                                    Continue While
                                 End If
                             Case "LWPOLYLINE"
                                 '(0->83)

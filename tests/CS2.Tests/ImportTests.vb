@@ -237,4 +237,32 @@ Public Class ImportTests
             close_main(frm, u)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Three flat lines, on ROAD, FENCE and FENCE; FENCE is explored and kept.
+    ''' </summary>
+    <Fact>
+    Public Sub DXF_import_reads_the_line_after_a_flat_line_on_a_layer_not_chosen()
+        Dim frm As Main = start_main()
+        Dim u As New user
+        Try
+            click(frm, frm.menu_Import_DXF, u, "flat.dxf", "0", "SECTION", "2", "ENTITIES",
+                  "0", "LINE", "8", "ROAD", "10", "0", "20", "0", "11", "10", "21", "0",
+                  "0", "LINE", "8", "FENCE", "10", "0", "20", "10", "11", "10", "21", "10",
+                  "0", "LINE", "8", "FENCE", "10", "0", "20", "20", "11", "10", "21", "20", "0", "ENDSEC", "0", "EOF")
+            Dim dxf As DXF = dxf_form
+            frm.refresh_views()
+            dxf.Button_Open.PerformClick()
+            dxf.ListView_Layer.FindItemWithText("FENCE").Selected = True
+            dxf.CB_Line.Checked = True
+            dxf.Button_Explore.PerformClick()
+            dxf.Button_Select_All.PerformClick()
+            dxf.Button_Keep.PerformClick()
+            dxf.Close()
+            Assert.Equal(3, cs_array.UBound)
+            Assert.Equal(20.0, cs_array(3).north)
+        Finally
+            close_main(frm, u)
+        End Try
+    End Sub
 End Class
