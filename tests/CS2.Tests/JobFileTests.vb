@@ -236,11 +236,13 @@ Public Class JobFileTests
         Dim frm As Main = start_main(e_activation.demo)
         Try
             fill_job()
+            frm.load_comment_listbox()
             globals.file_status = e_file_status.open_dirty
             ' At the demo level the changed job is dropped without asking.
             pending.Enqueue(choose(kind, "100", "250"))
             frm.menu_New.PerformClick()
             Assert.Equal({"New Job"}, seen)
+            Assert.Equal(0, frm.Listbox_Comment.Items.Count)
             Assert.Equal(ubound, globals.cs_array.UBound)
             Assert.Equal(next_number, globals.job.next_number)
             Assert.Equal(-1, globals.feature_array.UBound)
@@ -326,6 +328,60 @@ Public Class JobFileTests
             frm.menu_Edit.PerformClick()
             Assert.Equal(4, frm.menu_Mouse_to_Point.SelectedIndex)
             Assert.Equal(5, globals.job.mouse_sensitivity)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono an Enter in Notes is a line feed alone. Timer1 ticks a second after typing.
+    ''' </summary>
+    <Fact>
+    Public Sub Job_editor_text_reaches_the_tree_when_typing_pauses()
+        Dim frm As Main = start_main(e_activation.demo)
+        Try
+            frm.menu_JobEditor.PerformClick()
+            Dim ed As Job_Editor = globals.job_editor_form
+            ed.TextBox1.Text = "Site B"
+            ed.TextBox4.Text = "A" & vbLf & "B" & vbLf
+            GetType(Windows.Forms.Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ed.Timer1, New Object() {EventArgs.Empty})
+            frm.refresh_views()
+            Assert.Equal("Site B", frm.TreeView1.Nodes(0).Nodes(0).Nodes(0).Text)
+            Dim notes As Windows.Forms.TreeNodeCollection = frm.TreeView1.Nodes(0).Nodes(2).Nodes
+            Assert.Equal(2, notes.Count)
+            Assert.Equal("B", notes(1).Text)
+            ' Closed before the tick.
+            ed.TextBox3.Text = "C. Owner"
+            ed.Close()
+            frm.refresh_views()
+            Assert.Equal("C. Owner", frm.TreeView1.Nodes(0).Nodes(1).Nodes(0).Text)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job_editor_decimals_and_angle_style_reach_its_previews_and_the_COGO_panel()
+        Dim frm As Main = start_main(e_activation.demo)
+        Try
+            pending.Enqueue(choose(e_new_job.four_points, "100", "200"))
+            frm.menu_New.PerformClick()
+            frm.menu_AerialView.PerformClick()
+            frm.clicked_point(Windows.Forms.MouseButtons.Left, 1, aerial_view_form)
+            frm.menu_JobEditor.PerformClick()
+            Dim ed As Job_Editor = globals.job_editor_form
+            ed.CB_Decimal_Place.SelectedIndex = 4
+            ed.CB_Angle_Style.SelectedIndex = 2
+            frm.refresh_views()
+            Assert.Equal("1.3457", ed.Label3.Text)
+            Assert.Equal(" 41° 18' 36""", ed.Label4.Text)
+            Assert.Equal("1100.0000", frm.Label6.Text)
+            ' A new job closes the views and the panel with them: nothing is replayed.
+            pending.Enqueue(choose(e_new_job.zero_points, "", ""))
+            frm.menu_New.PerformClick()
+            frm.menu_JobEditor.PerformClick()
+            globals.job_editor_form.RB_Meters.Checked = True
+            frm.refresh_views()
         Finally
             close_main(frm)
         End Try
