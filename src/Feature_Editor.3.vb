@@ -767,6 +767,7 @@ Partial Public Class Feature_Editor
         edit_loaded = False
         set_up_edit_page()
         feature_changed = True
+        Timer1.Start()
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged

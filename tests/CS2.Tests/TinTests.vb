@@ -328,4 +328,31 @@ Public Class TinTests
             close_all(fe, frm)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Delete_Feature_takes_the_feature_out_of_the_tree()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            feature_array.UBound = 1
+            For f As Integer = 0 To 1
+                feature_array(f).name = "Lot" & f
+                feature_array(f).type = e_feature_type.aerial
+                feature_array(f).UBound_sections = 0
+                feature_array(f).UBound_boundrys = 0
+            Next
+            frm.load_features()
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(1).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            ' Enter runs a pending refresh at once: the one of the selection first, then the delete's.
+            fe.Button_Edit_Default.PerformClick()
+            fe.Button_Delete_Feature.PerformClick()
+            fe.Button_Edit_Default.PerformClick()
+            Assert.Equal(1, frm.TreeView1.Nodes(3).Nodes.Count)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
 End Class
