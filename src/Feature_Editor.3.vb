@@ -615,8 +615,9 @@ Partial Public Class Feature_Editor
             CheckBox2.Visible = True
 
             Button_New_from_Points.Enabled = False
-            Button_New_from_Features.Enabled = False
         End If
+        ' Feature as Boundry is offered whenever New Boundary is.
+        Button_New_from_Features.Enabled = Button_New_from_Points.Enabled
 
         current_load = e_current_load.none
 

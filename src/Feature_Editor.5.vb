@@ -300,10 +300,7 @@ skipload:
             Select Case current_load
                 Case e_current_load.none
                     'do nothing
-                Case e_current_load.feature
-                    lv_item = ListView_Destination.Items.Add(feature_array(s_f).get_boundry_name(s_b))
-                    lv_item.SubItems.Add(Str(s_b))
-                Case e_current_load.points
+                Case e_current_load.points, e_current_load.feature
                     ' UBound_points of -1 means the boundary has no points, so there is nothing to
                     ' list.
                     If s_s <> -1 AndAlso feature_array(s_f).section(s_s).boundry(s_b).UBound_points <> -1 Then
@@ -424,7 +421,7 @@ skipload:
                         End If
                     End If
 
-                Case e_current_load.points
+                Case e_current_load.points, e_current_load.feature
                     If feature_array(s_f).type = e_feature_type.profile_stations AndAlso s_s = -1 Then Exit Sub
 
                     ' The destination list is the source of truth. The boundary's point count and
@@ -468,20 +465,6 @@ skipload:
                         Else
                             Button_Point_Down.Enabled = True
                         End If
-                    End If
-
-                Case e_current_load.feature 'DEST=FEATURES
-                    Button_Point_Up.Enabled = False
-                    Button_Point_Down.Enabled = False
-
-                    ' A boundary takes at most one destination feature, so Add is disabled once
-                    ' one is present.
-                    If ListView_Destination.Items.Count = 0 Then
-                        Button_Point_Add.Enabled = True
-                        Button_Point_Remove.Enabled = False
-                    Else
-                        Button_Point_Add.Enabled = False
-                        Button_Point_Remove.Enabled = True
                     End If
             End Select
 

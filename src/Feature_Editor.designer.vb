@@ -661,7 +661,7 @@ Partial Class Feature_Editor
         Me.Button_New_from_Features.Size = New System.Drawing.Size(105, 20)
         Me.Button_New_from_Features.TabIndex = 11
         Me.Button_New_from_Features.Text = "Feature as Boundry"
-        Me.ToolTip1.SetToolTip(Me.Button_New_from_Features, "This doesn't work yet")
+        Me.ToolTip1.SetToolTip(Me.Button_New_from_Features, "Create a boundary of other features")
         '
         'ListView_Boundrys
         '

@@ -286,8 +286,8 @@ Public Class TinTests
         Dim fe As New Feature_Editor
         Try
             add_point(0, 0, 100) : add_point(0, 20, 100)
-            feature_array.UBound = 1
-            For f As Integer = 0 To 1
+            feature_array.UBound = 2
+            For f As Integer = 0 To 2
                 feature_array(f).name = "Lot" & f
                 feature_array(f).type = e_feature_type.aerial
                 feature_array(f).UBound_sections = 0
@@ -295,12 +295,28 @@ Public Class TinTests
             frm.load_features()
             fe.Show()
             fe.TabControl1.SelectedIndex = 1
+            ' The list loses its selection on the way from one feature to the next.
+            fe.ListView_Features.Items(1).Selected = True
+            fe.ListView_Features.Items(1).Selected = False
             fe.ListView_Features.Items(0).Selected = True
             fe.Button_New_from_Features.PerformClick()
             Assert.Equal(0, feature_array(0).UBound_boundrys)
             Assert.Equal(e_boundry_type.feature, feature_array(0).get_boundry_type(0))
             Assert.Equal("Feature", fe.ListView_Boundrys.Items(0).SubItems(1).Text)
-            Assert.Equal({"Lot1"}, fe.ListView_Source.Items.Cast(Of System.Windows.Forms.ListViewItem).Select(Function(i) i.Text))
+            Dim names = Function(lv As System.Windows.Forms.ListView) lv.Items.Cast(Of System.Windows.Forms.ListViewItem).Select(Function(i) i.Text)
+            Assert.Equal({"Lot1", "Lot2"}, names(fe.ListView_Source))
+
+            ' Both features are stored, and listed when the boundary is chosen again.
+            Assert.Empty(names(fe.ListView_Destination))
+            fe.ListView_Source.Items(0).Selected = True
+            fe.ListView_Source.Items(1).Selected = True
+            fe.Button_Point_Add.PerformClick()
+            Assert.Equal(1, feature_array(0)(0)(0).UBound_points)
+            Assert.Equal(e_feature_point_type.feature, feature_array(0)(0)(0)(1).segment)
+            Assert.Equal(2, feature_array(0)(0)(0)(1).index)
+            fe.ListView_Boundrys.Items(0).Selected = False
+            fe.ListView_Boundrys.Items(0).Selected = True
+            Assert.Equal({"Lot1", "Lot2"}, names(fe.ListView_Destination))
         Finally
             close_all(fe, frm)
         End Try
@@ -355,4 +371,5 @@ Public Class TinTests
             close_all(fe, frm)
         End Try
     End Sub
+
 End Class
