@@ -543,6 +543,7 @@ Partial Public Class Aerial_View
                 If point_number > 0 Then
                     'draw polygon
                     aer_all.DrawLines(yellow_pen, pts)
+                    If Edit_dialog.ok_to_calculate_area(absolute_boundry, 0, p) Then aer_all.DrawLine(yellow_pen, pts(point_number), pts(0))
                 End If
 
                 ' Only a closed boundary with a positive area and a hatch style other than -1 is

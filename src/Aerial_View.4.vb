@@ -495,6 +495,7 @@ Partial Public Class Aerial_View
                 ' A count above 0 means at least two points, which DrawLines needs.
                 If point_array_cnt > 0 Then
                     aer_box.DrawLines(p, points)
+                    If Edit_dialog.ok_to_calculate_area(feature, 0, boundry) Then aer_box.DrawLine(p, points(point_array_cnt), points(0))
                 End If
                 Dim hatchBrush As System.Drawing.Drawing2D.HatchBrush
                 ' Hatching needs a closed boundary, a positive area and a hatch other than -1. The

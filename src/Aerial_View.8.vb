@@ -639,6 +639,7 @@ Partial Public Class Aerial_View
                 ' j > 0 means the run holds at least two points, the fewest a polyline can draw.
                 If j > 0 Then
                     p.DrawLines(pn, v_p_array)
+                    If Edit_dialog.ok_to_calculate_area(s_f, 0, s_b) Then p.DrawLine(pn, v_p_array(j), v_p_array(0))
                 End If
 
                 'fill in closed boundrys with hatch
@@ -1557,6 +1558,7 @@ Partial Public Class Aerial_View
                 ' points.
                 If j > 0 Then
                     p.DrawLines(pn, v_p_array)
+                    If Edit_dialog.ok_to_calculate_area(s_f, 0, s_b) Then p.DrawLine(pn, v_p_array(j), v_p_array(0))
                 End If
 
                 'fill in closed boundrys with hatch

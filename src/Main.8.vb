@@ -517,6 +517,7 @@ Partial Public Class Main
             ' Draws the run left after the last break. It needs at least two collected points.
             If num > 0 Then
                 nav.DrawLines(b, feature_object_array)
+                If Edit_dialog.ok_to_calculate_area(j, 0, d) Then nav.DrawLine(b, feature_object_array(num), feature_object_array(0))
             End If
 
         Next

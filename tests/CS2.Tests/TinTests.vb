@@ -372,4 +372,37 @@ Public Class TinTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A_closed_boundary_is_drawn_back_to_its_first_point()
+        clear_job_variables()
+        ' A V on the profile: down from 110 to 100 and up again; the closing side runs along 110.
+        add_point(0, 0, 110) : add_point(0, 10, 100) : add_point(0, 20, 110)
+        feature_array.UBound = 0
+        feature_array(0).type = e_feature_type.profile_inverse
+        feature_array(0).UBound_sections = 0
+        feature_array(0).UBound_boundrys = 0
+        Dim be As c_boundry = feature_array(0)(0)(0)
+        be.closed_boundry = True
+        be.color = System.Drawing.Color.Red
+        be.UBound_points = 2
+        For i As Integer = 0 To 2
+            be(i).index = i
+        Next
+        profile_boundry_array.UBound = 0
+        profile_boundry_array(0).feature = 0
+        profile_boundry_array(0).boundry = 0
+        Using view As New Profile_View, bm As New System.Drawing.Bitmap(600, 400)
+            view.Size = bm.Size
+            view.update_points()
+            view.Panel1.DrawToBitmap(bm, New System.Drawing.Rectangle(0, 0, bm.Width, bm.Height))
+            Dim red As New System.Collections.Generic.List(Of System.Drawing.Point)
+            For x As Integer = 0 To bm.Width - 1
+                For y As Integer = 0 To bm.Height - 1
+                    If bm.GetPixel(x, y).ToArgb = System.Drawing.Color.Red.ToArgb Then red.Add(New System.Drawing.Point(x, y))
+                Next
+            Next
+            Dim top As Integer = red.Min(Function(q) q.Y)
+            Assert.Equal(System.Drawing.Color.Red.ToArgb, bm.GetPixel((red.Min(Function(q) q.X) + red.Max(Function(q) q.X)) \ 2, top).ToArgb)
+        End Using
+    End Sub
 End Class
