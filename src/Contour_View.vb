@@ -1018,6 +1018,7 @@ Public Class Contour_View
             Next
 
             If feature_segment > 0 Then contour_feature_g.DrawLines(pen, pts)
+            If feature_segment > 0 And Edit_dialog.ok_to_calculate_area(l_feature, 0, l_boundry) Then contour_feature_g.DrawLine(pen, pts(feature_segment), pts(0))
 
             ' Shade closed polys
 
@@ -2163,6 +2164,7 @@ Public Class Contour_View
                 End If
             Next
             p.DrawLines(pen, pts)
+            If Edit_dialog.ok_to_calculate_area(l_feature, column, l_boundry) Then p.DrawLine(pen, pts(feature_segment), pts(0))
 
             ' Shade closed polys
 

@@ -377,6 +377,12 @@ skip_move_down:
                 ProgressBar2.Visible = False
 
             Case e_current_load.feature
+
+                ' A feature boundary takes exactly one feature.
+                If ListView_Destination.Items.Count + ListView_Source.SelectedIndices.Count > 1 Then
+                    Beep()
+                    GoTo done_with_add
+                End If
                 For lv_index = 0 To ListView_Source.SelectedIndices.Count - 1
                     d_pt_num = ListView_Source.SelectedItems(lv_index).Text
                     d_description = ListView_Source.SelectedItems(lv_index).SubItems(1).Text

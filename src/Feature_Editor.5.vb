@@ -421,7 +421,7 @@ skipload:
                         End If
                     End If
 
-                Case e_current_load.points, e_current_load.feature
+                Case e_current_load.points
                     If feature_array(s_f).type = e_feature_type.profile_stations AndAlso s_s = -1 Then Exit Sub
 
                     ' The destination list is the source of truth. The boundary's point count and
@@ -465,6 +465,25 @@ skipload:
                         Else
                             Button_Point_Down.Enabled = True
                         End If
+                    End If
+
+                Case e_current_load.feature 'DEST=FEATURES
+                    feature_array(s_f).section(s_s).boundry(s_b).UBound_points = ListView_Destination.Items.Count - 1
+                    If ListView_Destination.Items.Count = 1 Then
+                        feature_array(s_f).section(s_s).boundry(s_b).p(0).segment = e_feature_point_type.feature
+                        feature_array(s_f).section(s_s).boundry(s_b).p(0).index = CInt(ListView_Destination.Items(0).SubItems(2).Text)
+                    End If
+                    Button_Point_Up.Enabled = False
+                    Button_Point_Down.Enabled = False
+
+                    ' A boundary takes at most one destination feature, so Add is disabled once
+                    ' one is present.
+                    If ListView_Destination.Items.Count = 0 Then
+                        Button_Point_Add.Enabled = True
+                        Button_Point_Remove.Enabled = False
+                    Else
+                        Button_Point_Add.Enabled = False
+                        Button_Point_Remove.Enabled = True
                     End If
             End Select
 

@@ -306,17 +306,18 @@ Public Class TinTests
             Dim names = Function(lv As System.Windows.Forms.ListView) lv.Items.Cast(Of System.Windows.Forms.ListViewItem).Select(Function(i) i.Text)
             Assert.Equal({"Lot1", "Lot2"}, names(fe.ListView_Source))
 
-            ' Both features are stored, and listed when the boundary is chosen again.
+            ' The boundary takes one feature: it is stored, listed when the boundary is chosen
+            ' again, and Add is off while it is there.
             Assert.Empty(names(fe.ListView_Destination))
-            fe.ListView_Source.Items(0).Selected = True
             fe.ListView_Source.Items(1).Selected = True
             fe.Button_Point_Add.PerformClick()
-            Assert.Equal(1, feature_array(0)(0)(0).UBound_points)
-            Assert.Equal(e_feature_point_type.feature, feature_array(0)(0)(0)(1).segment)
-            Assert.Equal(2, feature_array(0)(0)(0)(1).index)
+            Assert.Equal(0, feature_array(0)(0)(0).UBound_points)
+            Assert.Equal(e_feature_point_type.feature, feature_array(0)(0)(0)(0).segment)
+            Assert.Equal(2, feature_array(0)(0)(0)(0).index)
             fe.ListView_Boundrys.Items(0).Selected = False
             fe.ListView_Boundrys.Items(0).Selected = True
-            Assert.Equal({"Lot1", "Lot2"}, names(fe.ListView_Destination))
+            Assert.Equal({"Lot2"}, names(fe.ListView_Destination))
+            Assert.False(fe.Button_Point_Add.Enabled)
         Finally
             close_all(fe, frm)
         End Try
