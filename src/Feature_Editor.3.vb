@@ -615,8 +615,9 @@ Partial Public Class Feature_Editor
             CheckBox2.Visible = True
 
             Button_New_from_Points.Enabled = False
-            Button_New_from_Features.Enabled = False
         End If
+        ' Feature as Boundry is offered whenever New Boundary is.
+        Button_New_from_Features.Enabled = Button_New_from_Points.Enabled
 
         current_load = e_current_load.none
 
@@ -767,6 +768,7 @@ Partial Public Class Feature_Editor
         edit_loaded = False
         set_up_edit_page()
         feature_changed = True
+        Timer1.Start()
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged

@@ -300,10 +300,7 @@ skipload:
             Select Case current_load
                 Case e_current_load.none
                     'do nothing
-                Case e_current_load.feature
-                    lv_item = ListView_Destination.Items.Add(feature_array(s_f).get_boundry_name(s_b))
-                    lv_item.SubItems.Add(Str(s_b))
-                Case e_current_load.points
+                Case e_current_load.points, e_current_load.feature
                     ' UBound_points of -1 means the boundary has no points, so there is nothing to
                     ' list.
                     If s_s <> -1 AndAlso feature_array(s_f).section(s_s).boundry(s_b).UBound_points <> -1 Then
@@ -471,6 +468,11 @@ skipload:
                     End If
 
                 Case e_current_load.feature 'DEST=FEATURES
+                    feature_array(s_f).section(s_s).boundry(s_b).UBound_points = ListView_Destination.Items.Count - 1
+                    If ListView_Destination.Items.Count = 1 Then
+                        feature_array(s_f).section(s_s).boundry(s_b).p(0).segment = e_feature_point_type.feature
+                        feature_array(s_f).section(s_s).boundry(s_b).p(0).index = CInt(ListView_Destination.Items(0).SubItems(2).Text)
+                    End If
                     Button_Point_Up.Enabled = False
                     Button_Point_Down.Enabled = False
 

@@ -291,8 +291,8 @@ Public Class TinTests
         Dim fe As New Feature_Editor
         Try
             add_point(0, 0, 100) : add_point(0, 20, 100)
-            feature_array.UBound = 1
-            For f As Integer = 0 To 1
+            feature_array.UBound = 2
+            For f As Integer = 0 To 2
                 feature_array(f).name = "Lot" & f
                 feature_array(f).type = e_feature_type.aerial
                 feature_array(f).UBound_sections = 0
@@ -300,12 +300,29 @@ Public Class TinTests
             frm.load_features()
             fe.Show()
             fe.TabControl1.SelectedIndex = 1
+            ' The list loses its selection on the way from one feature to the next.
+            fe.ListView_Features.Items(1).Selected = True
+            fe.ListView_Features.Items(1).Selected = False
             fe.ListView_Features.Items(0).Selected = True
             fe.Button_New_from_Features.PerformClick()
             Assert.Equal(0, feature_array(0).UBound_boundrys)
             Assert.Equal(e_boundry_type.feature, feature_array(0).get_boundry_type(0))
             Assert.Equal("Feature", fe.ListView_Boundrys.Items(0).SubItems(1).Text)
-            Assert.Equal({"Lot1"}, fe.ListView_Source.Items.Cast(Of System.Windows.Forms.ListViewItem).Select(Function(i) i.Text))
+            Dim names = Function(lv As System.Windows.Forms.ListView) lv.Items.Cast(Of System.Windows.Forms.ListViewItem).Select(Function(i) i.Text)
+            Assert.Equal({"Lot1", "Lot2"}, names(fe.ListView_Source))
+
+            ' The boundary takes one feature: it is stored, listed when the boundary is chosen
+            ' again, and Add is off while it is there.
+            Assert.Empty(names(fe.ListView_Destination))
+            fe.ListView_Source.Items(1).Selected = True
+            fe.Button_Point_Add.PerformClick()
+            Assert.Equal(0, feature_array(0)(0)(0).UBound_points)
+            Assert.Equal(e_feature_point_type.feature, feature_array(0)(0)(0)(0).segment)
+            Assert.Equal(2, feature_array(0)(0)(0)(0).index)
+            fe.ListView_Boundrys.Items(0).Selected = False
+            fe.ListView_Boundrys.Items(0).Selected = True
+            Assert.Equal({"Lot2"}, names(fe.ListView_Destination))
+            Assert.False(fe.Button_Point_Add.Enabled)
         Finally
             close_all(fe, frm)
         End Try
@@ -488,5 +505,66 @@ Public Class TinTests
         Finally
             close_all(Nothing, frm)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Delete_Feature_takes_the_feature_out_of_the_tree()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            feature_array.UBound = 1
+            For f As Integer = 0 To 1
+                feature_array(f).name = "Lot" & f
+                feature_array(f).type = e_feature_type.aerial
+                feature_array(f).UBound_sections = 0
+                feature_array(f).UBound_boundrys = 0
+            Next
+            frm.load_features()
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(1).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            ' Enter runs a pending refresh at once: the one of the selection first, then the delete's.
+            fe.Button_Edit_Default.PerformClick()
+            fe.Button_Delete_Feature.PerformClick()
+            fe.Button_Edit_Default.PerformClick()
+            Assert.Equal(1, frm.TreeView1.Nodes(3).Nodes.Count)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_closed_boundary_is_drawn_back_to_its_first_point()
+        clear_job_variables()
+        ' A V on the profile: down from 110 to 100 and up again; the closing side runs along 110.
+        add_point(0, 0, 110) : add_point(0, 10, 100) : add_point(0, 20, 110)
+        feature_array.UBound = 0
+        feature_array(0).type = e_feature_type.profile_inverse
+        feature_array(0).UBound_sections = 0
+        feature_array(0).UBound_boundrys = 0
+        Dim be As c_boundry = feature_array(0)(0)(0)
+        be.closed_boundry = True
+        be.color = System.Drawing.Color.Red
+        be.UBound_points = 2
+        For i As Integer = 0 To 2
+            be(i).index = i
+        Next
+        profile_boundry_array.UBound = 0
+        profile_boundry_array(0).feature = 0
+        profile_boundry_array(0).boundry = 0
+        Using view As New Profile_View, bm As New System.Drawing.Bitmap(600, 400)
+            view.Size = bm.Size
+            view.update_points()
+            view.Panel1.DrawToBitmap(bm, New System.Drawing.Rectangle(0, 0, bm.Width, bm.Height))
+            Dim red As New System.Collections.Generic.List(Of System.Drawing.Point)
+            For x As Integer = 0 To bm.Width - 1
+                For y As Integer = 0 To bm.Height - 1
+                    If bm.GetPixel(x, y).ToArgb = System.Drawing.Color.Red.ToArgb Then red.Add(New System.Drawing.Point(x, y))
+                Next
+            Next
+            Dim top As Integer = red.Min(Function(q) q.Y)
+            Assert.Equal(System.Drawing.Color.Red.ToArgb, bm.GetPixel((red.Min(Function(q) q.X) + red.Max(Function(q) q.X)) \ 2, top).ToArgb)
+        End Using
     End Sub
 End Class
