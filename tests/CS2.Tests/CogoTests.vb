@@ -219,40 +219,14 @@ Public Class CogoTests
         pick(0, 1)
         m.RB_dim_type_line.Checked = True
         m.CB_dim_decimal_places.SelectedIndex = 3
+        m.CB_dim_offset_distance.SelectedIndex = 8
         m.Save_Button.PerformClick()
         Assert.Equal(0, dim_array.UBound)
         Assert.Equal(Dimension.e_dim_type.line, dim_array(0).type)
         Assert.Equal(1, dim_array(0).point_2)
         Assert.Equal(3, dim_array(0).decimal_places)
-        m.RB_dim_new.Checked = True
-        m.Clear_Button.PerformClick()
-        Assert.Equal(0, dim_array.UBound)
-        m.RB_dim_edit.Checked = True
-        pick(1)
-        m.Button_dim_delete.PerformClick()
-        Assert.Equal(-1, dim_array.UBound)
-    End Sub
-
-    <Fact>
-    Public Sub Angle_dimension_takes_the_vertex_and_both_arms()
-        m.COGO = Main.e_cogo.angle_dimension
-        m.RBa_dim_new.Checked = True
-        pick(0, 3, 1)
-        m.Save_Button.PerformClick()
-        Assert.Equal(Dimension.e_dim_type.angle, dim_array(0).type)
-        Assert.Equal(3, dim_array(0).point_2)
-        Assert.Equal(1, dim_array(0).point_3)
-    End Sub
-
-    <Fact>
-    Public Sub A_new_dimension_stores_the_offset_and_places_its_panel_shows()
-        m.COGO = Main.e_cogo.dimension
-        m.RB_dim_new.Checked = True
-        pick(0, 1)
-        m.RB_dim_type_line.Checked = True
-        m.CB_dim_offset_distance.SelectedIndex = 8
-        m.CB_dim_decimal_places.SelectedIndex = 1
-        m.Save_Button.PerformClick()
+        Assert.Equal(8, dim_array(0).offset)
+        ' The next new dimension stores the offset and places its panel shows.
         m.RB_dim_new.Checked = True
         pick(1, 2)
         m.RB_dim_type_line.Checked = True
@@ -260,17 +234,30 @@ Public Class CogoTests
         Assert.Equal("2", m.CB_dim_offset_distance.Text)
         Assert.Equal(2, dim_array(1).offset)
         Assert.Equal(2, dim_array(1).decimal_places)
+        m.RB_dim_new.Checked = True
+        m.Clear_Button.PerformClick()
+        Assert.Equal(1, dim_array.UBound)
+        m.RB_dim_edit.Checked = True
+        pick(1)
+        m.Button_dim_delete.PerformClick()
+        Assert.Equal(0, dim_array.UBound)
+    End Sub
 
-        ' The angle dimension's "2" is offset 1.
+    <Fact>
+    Public Sub Angle_dimension_takes_the_vertex_and_both_arms()
         m.COGO = Main.e_cogo.angle_dimension
         m.RBa_dim_new.Checked = True
         pick(0, 3, 1)
         m.CB_dima_offset.SelectedIndex = 4
         m.Save_Button.PerformClick()
+        Assert.Equal(Dimension.e_dim_type.angle, dim_array(0).type)
+        Assert.Equal(3, dim_array(0).point_2)
+        Assert.Equal(1, dim_array(0).point_3)
+        ' The next one stores the "2" its panel shows as offset 1.
         m.RBa_dim_new.Checked = True
         pick(2, 1, 3)
         m.Save_Button.PerformClick()
-        Assert.Equal(1, dim_array(3).offset)
+        Assert.Equal(1, dim_array(1).offset)
     End Sub
 
     <Fact>

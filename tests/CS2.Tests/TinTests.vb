@@ -52,6 +52,27 @@ Public Class TinTests
         close_main(frm)
     End Sub
 
+    ''' <summary>
+    ''' Features F0 and F1; F0 has one boundary through the corners of a 20 x 20 square.
+    ''' </summary>
+    Private Shared Sub two_features(ByVal closed As Boolean)
+        add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100) : add_point(20, 0, 100)
+        feature_array.UBound = 1
+        For f As Integer = 0 To 1
+            feature_array(f).name = "F" & f
+            feature_array(f).type = e_feature_type.aerial
+            feature_array(f).UBound_sections = 0
+        Next
+        feature_array(0).UBound_boundrys = 0
+        feature_array(0).set_boundry_name(0, "Boundry1")
+        feature_array(0).set_boundry_type(0, e_boundry_type.line_curve)
+        feature_array(0)(0)(0).closed_boundry = closed
+        feature_array(0)(0)(0).UBound_points = 3
+        For i As Integer = 0 To 3
+            feature_array(0)(0)(0)(i).index = i
+        Next
+    End Sub
+
     <Fact>
     Public Sub Triangulation_is_Delaunay_clockwise_and_ringed_by_its_hull()
         clear_job_variables()
@@ -185,19 +206,7 @@ Public Class TinTests
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
         Try
-            add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100) : add_point(20, 0, 100)
-            feature_array.UBound = 0
-            feature_array(0).name = "Lot"
-            feature_array(0).type = e_feature_type.aerial
-            feature_array(0).UBound_sections = 0
-            feature_array(0).UBound_boundrys = 0
-            feature_array(0).set_boundry_name(0, "Boundry1")
-            feature_array(0).set_boundry_type(0, e_boundry_type.line_curve)
-            feature_array(0)(0)(0).closed_boundry = True
-            feature_array(0)(0)(0).UBound_points = 3
-            For i As Integer = 0 To 3
-                feature_array(0)(0)(0)(i).index = i
-            Next
+            two_features(True)
             fe.Show()
             fe.TabControl1.SelectedIndex = 1
             fe.ListView_Features.Items(0).Selected = True
@@ -333,20 +342,7 @@ Public Class TinTests
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
         Try
-            add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100) : add_point(20, 0, 100)
-            feature_array.UBound = 1
-            For f As Integer = 0 To 1
-                feature_array(f).name = "F" & f
-                feature_array(f).type = e_feature_type.aerial
-                feature_array(f).UBound_sections = 0
-            Next
-            feature_array(0).UBound_boundrys = 0
-            feature_array(0).set_boundry_name(0, "Boundry1")
-            feature_array(0).set_boundry_type(0, e_boundry_type.line_curve)
-            feature_array(0)(0)(0).UBound_points = 3
-            For i As Integer = 0 To 3
-                feature_array(0)(0)(0)(i).index = i
-            Next
+            two_features(False)
             fe.Show()
             fe.TabControl1.SelectedIndex = 1
             fe.ListView_Features.Items(0).Selected = True
@@ -355,13 +351,6 @@ Public Class TinTests
             fe.ListView_Features.Items(0).Selected = False
             fe.ListView_Features.Items(1).Selected = True
             Assert.Null(Record.Exception(Sub() fe.try_to_calculate_area()))
-
-            fe.ListView_Features.Items(1).Selected = False
-            fe.ListView_Features.Items(0).Selected = True
-            fe.ListView_Boundrys.Items(0).Selected = True
-            fe.Button_Delete_Feature.PerformClick()
-            Assert.Equal(0, feature_array.UBound)
-            Assert.Equal("F1", feature_array(0).name)
         Finally
             close_all(fe, frm)
         End Try
@@ -512,21 +501,17 @@ Public Class TinTests
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
         Try
-            feature_array.UBound = 1
-            For f As Integer = 0 To 1
-                feature_array(f).name = "Lot" & f
-                feature_array(f).type = e_feature_type.aerial
-                feature_array(f).UBound_sections = 0
-                feature_array(f).UBound_boundrys = 0
-            Next
+            two_features(False)
             frm.load_features()
             fe.Show()
             fe.TabControl1.SelectedIndex = 1
-            fe.ListView_Features.Items(1).Selected = True
+            fe.ListView_Features.Items(0).Selected = True
             fe.ListView_Boundrys.Items(0).Selected = True
             ' Enter runs a pending refresh at once: the one of the selection first, then the delete's.
             fe.Button_Edit_Default.PerformClick()
             fe.Button_Delete_Feature.PerformClick()
+            Assert.Equal(0, feature_array.UBound)
+            Assert.Equal("F1", feature_array(0).name)
             fe.Button_Edit_Default.PerformClick()
             Assert.Equal(1, frm.TreeView1.Nodes(3).Nodes.Count)
         Finally
