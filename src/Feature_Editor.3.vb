@@ -701,10 +701,13 @@ Partial Public Class Feature_Editor
         Dim si As Integer
         Dim sj As Integer
         Dim sk As Integer
+        Dim deleted As Integer
+        Dim n As Integer
 
         ' The delete button is enabled only when a feature is selected, so index 0 of
         ' SelectedIndices exists here.
         i = ListView_Features.SelectedIndices(0)
+        deleted = i
         If i = feature_array.UBound Then
             feature_array.UBound = feature_array.UBound - 1
         Else
@@ -740,7 +743,7 @@ Partial Public Class Feature_Editor
                         feature_array(si)(sj)(sk).perimeter = feature_array(si + 1)(sj)(sk).perimeter
                         feature_array(si)(sj)(sk).station_offset = feature_array(si + 1)(sj)(sk).station_offset
                         feature_array(si)(sj)(sk).UBound_points = feature_array(si + 1)(sj)(sk).UBound_points
-                        ' i is reused as the point index. Its value is not read after the shift.
+                        ' i is reused as the point index; deleted keeps the feature's index.
                         For i = 0 To feature_array(si)(sj)(sk).UBound_points
                             feature_array(si)(sj)(sk)(i).index = feature_array(si + 1)(sj)(sk)(i).index
                             feature_array(si)(sj)(sk)(i).segment = feature_array(si + 1)(sj)(sk)(i).segment
@@ -754,9 +757,28 @@ Partial Public Class Feature_Editor
         End If
 
 
-        ' These two arrays are kept at the same length as feature_array.
-        aerial_boundry_array.UBound = feature_array.UBound
-        TIN_aerial_boundry_array.UBound = feature_array.UBound
+        ' Every stored reference to a feature follows the shift: the deleted feature's entries go,
+        ' and those of later features move down one.
+        drop_deleted_feature(aerial_boundry_array, deleted)
+        drop_deleted_feature(TIN_aerial_boundry_array, deleted)
+        drop_deleted_feature(profile_boundry_array, deleted)
+        For si = 0 To feature_array.UBound
+            For sj = 0 To feature_array(si).UBound_sections
+                For sk = 0 To feature_array(si).UBound_boundrys
+                    n = -1
+                    For i = 0 To feature_array(si)(sj)(sk).UBound_points
+                        If feature_array(si)(sj)(sk)(i).segment <> e_feature_point_type.feature Or feature_array(si)(sj)(sk)(i).index <> deleted Then
+                            n = n + 1
+                            feature_array(si)(sj)(sk)(n) = feature_array(si)(sj)(sk)(i)
+                            If feature_array(si)(sj)(sk)(n).segment = e_feature_point_type.feature And feature_array(si)(sj)(sk)(n).index > deleted Then
+                                feature_array(si)(sj)(sk)(n).index = feature_array(si)(sj)(sk)(n).index - 1
+                            End If
+                        End If
+                    Next i
+                    feature_array(si)(sj)(sk).UBound_points = n
+                Next sk
+            Next sj
+        Next si
 
 
         ' The old selection index is no longer valid after the shift.
@@ -769,6 +791,22 @@ Partial Public Class Feature_Editor
         set_up_edit_page()
         feature_changed = True
         Timer1.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Drops a display list's entries of the deleted feature and moves those of later features
+    ''' down one, keeping their order.
+    ''' </summary>
+    Private Sub drop_deleted_feature(ByVal list As c_array_display_boundrys, ByVal deleted As Integer)
+        Dim n As Integer = -1
+        For i = 0 To list.UBound
+            If list(i).feature <> deleted Then
+                n = n + 1
+                list(n) = list(i)
+                If list(n).feature > deleted Then list(n).feature = list(n).feature - 1
+            End If
+        Next
+        list.UBound = n
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged

@@ -497,12 +497,32 @@ Public Class TinTests
     End Sub
 
     <Fact>
-    Public Sub Delete_Feature_takes_the_feature_out_of_the_tree()
+    Public Sub Delete_Feature_takes_the_feature_out_of_the_tree_the_views_and_the_feature_boundaries()
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
         Try
             two_features(False)
+            ' F1 gets F0's square as its boundary, and F2 a feature boundary that holds F1.
+            feature_array(1).UBound_boundrys = 0
+            feature_array(1)(0)(0).UBound_points = 3
+            For i As Integer = 0 To 3
+                feature_array(1)(0)(0)(i).index = i
+            Next
+            feature_array.UBound = 2
+            feature_array(2).name = "F2"
+            feature_array(2).type = e_feature_type.aerial
+            feature_array(2).UBound_sections = 0
+            feature_array(2).UBound_boundrys = 0
+            feature_array(2).set_boundry_type(0, e_boundry_type.feature)
+            feature_array(2)(0)(0).UBound_points = 0
+            feature_array(2)(0)(0)(0).segment = e_feature_point_type.feature
+            feature_array(2)(0)(0)(0).index = 1
             frm.load_features()
+            ' The boundaries of F0 and F1 are shown, as clicks in the tree show them.
+            For f As Integer = 0 To 1
+                frm.parse_node(frm.TreeView1.Nodes(3).Nodes(f).Nodes(0))
+                frm.update_tree()
+            Next
             fe.Show()
             fe.TabControl1.SelectedIndex = 1
             fe.ListView_Features.Items(0).Selected = True
@@ -510,10 +530,14 @@ Public Class TinTests
             ' Enter runs a pending refresh at once: the one of the selection first, then the delete's.
             fe.Button_Edit_Default.PerformClick()
             fe.Button_Delete_Feature.PerformClick()
-            Assert.Equal(0, feature_array.UBound)
+            Assert.Equal(1, feature_array.UBound)
             Assert.Equal("F1", feature_array(0).name)
             fe.Button_Edit_Default.PerformClick()
-            Assert.Equal(1, frm.TreeView1.Nodes(3).Nodes.Count)
+            Assert.Equal(2, frm.TreeView1.Nodes(3).Nodes.Count)
+            ' Only F1's boundary is still shown, under F1's new index, and F2 still holds F1.
+            Assert.Equal(0, aerial_boundry_array.UBound)
+            Assert.Equal(0, aerial_boundry_array(0).feature)
+            Assert.Equal(0, feature_array(1)(0)(0)(0).index)
         Finally
             close_all(fe, frm)
         End Try
