@@ -32,22 +32,24 @@ Public Class ASCII_Export_location
 
         If SaveFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.Cancel Then
             Button_Save.Focus()
+        Else
+            Exit Sub
         End If
 
         Dim full_fn As String = SaveFileDialog.FileName
         ' The chosen name gets the next version too: picking site ver2.ASC proposes site ver3.ASC,
-        ' and a name without ver becomes site ver0.ASC.
+        ' and a name not ending in a ver number becomes site ver0.ASC.
         Dim rootname As String = full_fn.Substring(0, full_fn.Length - 4) 'drop the .asc
         Dim index As Integer
         Dim ver_num As Double
 
-        If rootname.Contains(" ver") Then
-            index = rootname.IndexOf(" ver")
+        If rootname.Contains(" ver") AndAlso IsNumeric(rootname.Substring(rootname.LastIndexOf(" ver") + 4)) Then
+            index = rootname.LastIndexOf(" ver")
             ver_num = Val(rootname.Substring(index + 4, rootname.Length - index - 4))
             ver_num += 1
             rootname = full_fn.Substring(0, index)
-        ElseIf rootname.Contains("ver") Then
-            index = rootname.IndexOf("ver")
+        ElseIf rootname.Contains("ver") AndAlso IsNumeric(rootname.Substring(rootname.LastIndexOf("ver") + 3)) Then
+            index = rootname.LastIndexOf("ver")
             ver_num = Val(rootname.Substring(index + 3, rootname.Length - index - 3))
             ver_num += 1
             rootname = full_fn.Substring(0, index)
@@ -56,8 +58,8 @@ Public Class ASCII_Export_location
         full_fn = rootname + " ver" + ver_num.ToString + ".ASC"
 
         proposed_export_name = full_fn
-        index = proposed_export_name.IndexOf(" ver")
-        ' The DataCollector name is everything before the first " ver" plus .ASC, e.g. site
+        index = proposed_export_name.LastIndexOf(" ver")
+        ' The DataCollector name is everything before the last " ver" plus .ASC, e.g. site
         ' ver3.ASC gives site.ASC.
         proposed_export_dc_name = proposed_export_name.Substring(0, index)
         proposed_export_dc_name = proposed_export_dc_name + ".ASC"
