@@ -201,6 +201,7 @@ Partial Public Class Aerial_View
 
         set_view(e_view.all_points)
 
+        If g IsNot Nothing Then g.Dispose()
         g = Nothing
         g = CreateGraphics()
 
@@ -236,8 +237,8 @@ Partial Public Class Aerial_View
                 Else
                     If mouse_down_reset Then
                         mouse_down_reset = False
-                        render_aer_all_high_image()
                         create_all_high_bitmap()
+                        render_aer_all_high_image()
                     End If
                     g.DrawImage(aer_all_points_bm, 0, 0)
                 End If
@@ -260,6 +261,7 @@ Partial Public Class Aerial_View
 
         set_view(e_view.box_points)
 
+        If g IsNot Nothing Then g.Dispose()
         g = Nothing
         g = CreateGraphics()
 
@@ -311,6 +313,8 @@ Partial Public Class Aerial_View
     End Sub
 
     Public Sub create_all_bitmap()
+        If aer_all IsNot Nothing Then aer_all.Dispose()
+        If aer_all_bm IsNot Nothing Then aer_all_bm.Dispose()
         aer_all_bm = Nothing
         ' Sized from the outer form size less the toolstrip. The Graphics is rebound to each new
         ' bitmap, so a Graphics from an earlier call must not be drawn on again.
@@ -319,6 +323,8 @@ Partial Public Class Aerial_View
     End Sub
 
     Public Sub create_all_high_bitmap()
+        If aer_all_points IsNot Nothing Then aer_all_points.Dispose()
+        If aer_all_points_bm IsNot Nothing Then aer_all_points_bm.Dispose()
         aer_all_points_bm = Nothing
         ' Cloned from the background, so it must follow render_aer_all_image for highlights to sit
         ' over the current background. aer_all_bm must already exist here.
@@ -327,12 +333,16 @@ Partial Public Class Aerial_View
     End Sub
 
     Public Sub create_box_bitmap()
+        If aer_box IsNot Nothing Then aer_box.Dispose()
+        If aer_box_bm IsNot Nothing Then aer_box_bm.Dispose()
         aer_box_bm = Nothing
         aer_box_bm = New Bitmap(Me.Width, Me.Height - ToolStrip1.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         aer_box = Graphics.FromImage(aer_box_bm)
     End Sub
 
     Public Sub create_box_high_bitmap()
+        If aer_box_points IsNot Nothing Then aer_box_points.Dispose()
+        If aer_box_points_bm IsNot Nothing Then aer_box_points_bm.Dispose()
         aer_box_points_bm = Nothing
         aer_box_points_bm = aer_box_bm.Clone
         aer_box_points = Graphics.FromImage(aer_box_points_bm)
@@ -451,13 +461,14 @@ Partial Public Class Aerial_View
                 For n = 0 To be.UBound_points
                     ' The pen is rebuilt for every entry from this boundary's color and width, and
                     ' the last DrawLines below uses it too.
+                    yellow_pen.Dispose()
                     yellow_pen = New Pen(be.color, be.pen_width)
                     If be(n).segment = e_feature_point_type.line_break Then
-                        point_number = -1 'new line segment
                         'draw polygon
-                        If pts.Length > 0 Then
+                        If point_number > 0 Then
                             aer_all.DrawLines(yellow_pen, pts)
                         End If
+                        point_number = -1 'new line segment
                     ElseIf be(n).segment = e_feature_point_type.point Then
                         e_ = be(n).index
                         ns = CInt(n_0 + aerial_all_sf * (north_max - cs_array(e_).north))
