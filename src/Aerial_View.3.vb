@@ -39,6 +39,9 @@ Partial Public Class Aerial_View
 
         Select Case cs_array.UBound
             Case -1
+                label_font.Dispose()
+                pen_point_label.Dispose()
+                label_brush.Dispose()
                 Exit Sub
 
             ' A single point has no extent to scale, so a 7-pixel cross is drawn 10 pixels below
@@ -48,6 +51,9 @@ Partial Public Class Aerial_View
                 xpos = Me.ClientSize.Width / 2
                 aer_all_points.DrawLine(pen_point_label, xpos, ypos - 3, xpos, ypos + 3)
                 aer_all_points.DrawLine(pen_point_label, xpos - 3, ypos, xpos + 3, ypos)
+                label_font.Dispose()
+                pen_point_label.Dispose()
+                label_brush.Dispose()
                 Exit Sub
 
         End Select
@@ -208,6 +214,7 @@ skip_curve_high_lights:
                         line_pen = New Pen(dim_array(i).color)
                     End If
                     aer_all_points.DrawLine(line_pen, xpos, ypos, xpos1_o, ypos1_o)
+                    line_pen.Dispose()
                 End If
 
                 ' Same condition as above, so the angr and offset_distance set there are reused
@@ -226,6 +233,7 @@ skip_curve_high_lights:
 
                     End If
                     aer_all_points.DrawLine(line_pen, xpos2, ypos2, xpos2_o, ypos2_o)
+                    line_pen.Dispose()
 
                 End If
 
@@ -583,6 +591,8 @@ skip_curve_high_lights:
                 End Using
 
 full_dist:
+                line_pen.Dispose()
+                shadow.Dispose()
                 ' Arrowheads read the direction again from inverse because line_direction has been
                 ' altered above. Two strokes 25 degrees either side of the reversed direction mark
                 ' the second end. Plain line dimensions get the mirror pair at the first end.
@@ -687,6 +697,7 @@ full_dist:
                     line_pen = New Pen(dim_array(i).color)
                 End If
                 aer_all_points.DrawLine(line_pen, center_x, center_y, xpos2_a, ypos2_a)
+                line_pen.Dispose()
 
                 Dim direction2 As Double
                 Dim arc_x, arc_y As Integer
@@ -725,6 +736,7 @@ full_dist:
                     ypos2_a = arc_y
                 Next
 
+                line_pen.Dispose()
                 ' The closing ray runs from the vertex to the exact end of the sweep, again only
                 ' as long as the arc radius.
                 radians = degrees_to_radians(bdirect + Angle)
@@ -737,6 +749,7 @@ full_dist:
                     line_pen = New Pen(dim_array(i).color)
                 End If
                 aer_all_points.DrawLine(line_pen, center_x, center_y, arc_x, arc_y)
+                line_pen.Dispose()
 
                 arc_x = CInt(center_x + Sin(text_direction) * txt_heightx)
                 arc_y = CInt(center_y - Cos(text_direction) * txt_heightx)
@@ -761,6 +774,7 @@ full_dist:
                 Else
                     aer_all_points.DrawString(dim_text, dim_array(i).font, shadow_a, arc_x - textwidth, arc_y - CInt(txt_height / 4))
                 End If
+                shadow_a.Dispose()
             ElseIf dim_array(i).type = Dimension.e_dim_type.text_box Then
                 ' An overlapping text box is not drawn, but its outline is still drawn when it is
                 ' selected.
@@ -777,6 +791,7 @@ full_dist:
                         aer_all_points.DrawString(dim_array(i).text, dim_array(i).font, textbrush, text_x, text_y, sf)
                         aer_all_points.ResetTransform() ' <- Reset the curent Object's tranform to nothing
                     End Using
+                    textbrush.Dispose()
                 End If
 
                 If dim_array(i).selected = False Then GoTo skip_select_draw
@@ -803,9 +818,11 @@ skip_select_draw:
 
                 Dim shadow As New SolidBrush(dim_array(i).color)
                 aer_all_points.DrawString("N", dim_array(i).font, shadow, arrow_x, arrow_y)
+                shadow.Dispose()
 
                 Dim arrow_xpos As Integer
                 arrow_xpos = CInt(arrow_x + textwidth / 2)
+                pen_point_label.Dispose()
                 pen_point_label = New Pen(dim_array(i).color)
 
                 aer_all_points.DrawLine(pen_point_label, arrow_xpos, arrow_y, arrow_xpos, arrow_y + txt_height)  'vertrical line
@@ -822,6 +839,9 @@ skip_annotation:
         '-----------------------------------------------------------
         '  end of dim annotation
         '-----------------------------------------------------------
+        label_font.Dispose()
+        pen_point_label.Dispose()
+        label_brush.Dispose()
     End Sub
 
 End Class
