@@ -300,6 +300,7 @@ Partial Public Class Aerial_View
 
                             temp_line_pen = New Pen(Globals.temp_curves_array(i0).color)
                             g.DrawLine(temp_line_pen, e0, n0, e, n)
+                            temp_line_pen.Dispose()
                             e0 = e
                             n0 = n
                         Next
@@ -393,16 +394,17 @@ Partial Public Class Aerial_View
                 Dim point_array_cnt As Integer = -1
                 For p_count = 0 To asdfasdfasdf.UBound_points
                     '*************************
+                    p.Dispose()
                     p = New Pen(asdfasdfasdf.color, asdfasdfasdf.pen_width)
                     '*************************
                     If asdfasdfasdf(p_count).segment = e_feature_point_type.line_break Then
                         ' A line break starts a new polyline: the next point goes back to index 0,
                         ' and the ReDim Preserve there shrinks the array to that new run. Only the
                         ' run after the last break is still in points when the hatch fill runs.
-                        point_array_cnt = -1
-                        If points.Length > 0 Then
+                        If point_array_cnt > 0 Then
                             aer_box.DrawLines(p, points)
                         End If
+                        point_array_cnt = -1
                     ElseIf asdfasdfasdf(p_count).segment = e_feature_point_type.point Then
                         pbox_pts_CS_index = asdfasdfasdf(p_count).index
                         n = CInt(n_0 + aerial_box_sf * (Globals.box_north_max - Globals.cs_array(pbox_pts_CS_index).north))
@@ -512,6 +514,7 @@ Partial Public Class Aerial_View
                 End If
             End If
         Next
+        p.Dispose()
         '==============================================================================================================
         '========================================================================================================== Legend
         '==============================================================================================================
