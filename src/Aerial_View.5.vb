@@ -17,6 +17,7 @@ Partial Public Class Aerial_View
         Dim font As New System.Drawing.Font("Tahoma", 6, FontStyle.Regular)
         Dim high_pen As New System.Drawing.Pen(Globals.job.color.highlight)
         Dim high_brush As New System.Drawing.SolidBrush(Globals.job.color.highlight)
+        Try
         Dim line_pen As System.Drawing.Pen
         Dim i As Integer
         Dim dist_text, bearing_text, combined_text, each_text As String
@@ -237,6 +238,7 @@ Partial Public Class Aerial_View
                         line_offset_pen = New System.Drawing.Pen(Globals.dim_array(i).color)
                     End If
                     Me.aer_box_points.DrawLine(line_offset_pen, x_1, y_1, x_1_offset, y_1_offset)
+                    line_offset_pen.Dispose()
 
 
                 End If
@@ -256,6 +258,7 @@ Partial Public Class Aerial_View
                         line_offset_pen = New System.Drawing.Pen(Globals.dim_array(i).color)
                     End If
                     Me.aer_box_points.DrawLine(line_offset_pen, x_2, y_2, x_2_offset, y_2_offset)
+                    line_offset_pen.Dispose()
                 End If
 
                 ' Only 0 to 6 decimal places are mapped to a format mask.
@@ -651,6 +654,8 @@ Partial Public Class Aerial_View
                     End Using
                 End If
 
+                brush.Dispose()
+                line_pen.Dispose()
                 'draw tick marks
                 Globals.cs_array.inverse.pair(Globals.dim_array(i).point_1, Globals.dim_array(i).point_2)
                 bearing = Globals.cs_array.inverse.direction - 180
@@ -778,6 +783,7 @@ Partial Public Class Aerial_View
                 End If
 
                 Me.aer_box_points.DrawLine(line_pen, x_1_box, y_1_box, temp_x1_box, temp_y1_box)
+                line_pen.Dispose()
 
                 ' The arc pen is always solid; a selected arc gets its gaps from the skipping in
                 ' the loop below.
@@ -817,6 +823,7 @@ Partial Public Class Aerial_View
                     temp_x1_box = temp_x2_box
                     temp_y1_box = temp_y2_box
                 Next d
+                line_pen.Dispose()
 
                 Dim dir_2_radian As Double
                 dir_2 = Globals.cs_array.inverse.direction
@@ -834,6 +841,7 @@ Partial Public Class Aerial_View
 
 
                 Me.aer_box_points.DrawLine(line_pen, x_1_box, y_1_box, temp_x2_box, temp_y2_box)
+                line_pen.Dispose()
 
                 ' The label anchor sits on the arc at the middle of the sweep.
                 temp_x2_box = x_1_box + Math.Sin(mid_bearing) * x_translate
@@ -863,6 +871,7 @@ Partial Public Class Aerial_View
                 Else
                     Me.aer_box_points.DrawString(each_text, Globals.dim_array(i).font, brush, temp_x2_box - wd, temp_y2_box - (ht / 4))
                 End If
+                brush.Dispose()
 
                 'dim text
             ElseIf Globals.dim_array(i).type = Dimension.e_dim_type.text_box Then
@@ -886,6 +895,7 @@ Partial Public Class Aerial_View
                             Me.aer_box_points.ResetTransform()
                         End With
                     End Using
+                    brush.Dispose()
                 End If
                 If Globals.dim_array(i).selected Then
                     Me.aer_box_points.DrawLine(Pens.Black, text_rectangles(i).vertex_0.x, text_rectangles(i).vertex_0.y, text_rectangles(i).vertex_1.x, text_rectangles(i).vertex_1.y)
@@ -915,6 +925,7 @@ Partial Public Class Aerial_View
                 Dim brush As System.Drawing.SolidBrush
                 brush = New System.Drawing.SolidBrush(Globals.dim_array(i).color)
                 Me.aer_box_points.DrawString("N", Globals.dim_array(i).font, brush, x_mid, y_line_bottom)
+                brush.Dispose()
 
                 Dim x_line As Integer
                 x_mid = x_mid + wd / 2
@@ -924,6 +935,7 @@ Partial Public Class Aerial_View
                 ' the same span the letter is drawn in. Strokes at 155 and 205 are 25 degrees
                 ' either side of 180, the same spread as the line ticks.
                 Me.aer_box_points.DrawLine(line_pen, x_line, y_line_bottom, x_line, y_line_bottom + ht)
+                line_pen.Dispose()
                 draw_line_at_direction(Me.aer_box_points, Globals.dim_array(i).color, x_line, y_line_bottom, 8, 155, False)
                 draw_line_at_direction(Me.aer_box_points, Globals.dim_array(i).color, x_line, y_line_bottom, 8, 205, False)
 
@@ -931,6 +943,11 @@ Partial Public Class Aerial_View
 
         Next i 'end dim loop
 
+        Finally
+            font.Dispose()
+            high_pen.Dispose()
+            high_brush.Dispose()
+        End Try
     End Sub
 #End Region
 
