@@ -48,7 +48,7 @@ Partial Public Class Aerial_View
                 n_0 = border + ToolStrip1.Height
                 e_0 = border
 
-                If selected_points Is Nothing Then Exit Sub
+                If selected_points Is Nothing Then f.Dispose() : text_brush.Dispose() : pn_sel.Dispose() : Exit Sub
 
                 'selected points
                 For i = 0 To cs_array.UBound
@@ -63,13 +63,14 @@ Partial Public Class Aerial_View
 
 
                 'render temp points
+                pn_sel.Dispose()
                 pn_sel = New Drawing.Pen(job.color.temp)
                 For i = 0 To aerial_temp_array.UBound
                     sy = CInt(n_0 + (aerial_box_sf * (box_north_max - aerial_temp_array(i).north)))
                     sx = CInt(e_0 + (aerial_box_sf * (aerial_temp_array(i).east - box_east_min)))
                     g.DrawLine(pn_sel, sx, sy - 4, sx, sy + 4)
                     g.DrawLine(pn_sel, sx - 4, sy, sx + 4, sy)
-                    If point_numbers_all_selected Then g.DrawString(Str(aerial_temp_array(i).number), f, text_brush, sx + 2, sy - 5)
+                    If point_numbers_box_selected Then g.DrawString(Str(aerial_temp_array(i).number), f, text_brush, sx + 2, sy - 5)
                 Next
 
                 Dim sx2, sy2 As Integer
@@ -101,6 +102,7 @@ Partial Public Class Aerial_View
                     End If
                     pn = New Drawing.Pen(job.color.temp)
                     g.DrawLine(pn, sx, sy, sx2, sy2)
+                    pn.Dispose()
                 End If
 
                 'inverse formation line
@@ -167,6 +169,7 @@ Partial Public Class Aerial_View
                     End If
                     pn = New Drawing.Pen(sel_line_array(i).color)
                     g.DrawLine(pn, sx, sy, sx2, sy2)
+                    pn.Dispose()
                 Next
 
                 For i = 0 To sel_line_dir_array.UBound
@@ -176,13 +179,14 @@ Partial Public Class Aerial_View
                         Dim direction As Double
                         start_x = CInt(e_0 + (aerial_box_sf * (cs_array(sel_line_dir_array(i).start_point).east - box_east_min)))
                         start_y = CInt(n_0 + (aerial_box_sf * (box_north_max - cs_array(sel_line_dir_array(i).start_point).north)))
-                        If sel_line_dir_array(i).length = 0 Then Exit For
+                        If sel_line_dir_array(i).length = 0 Then Continue For
 
                         direction = sel_line_dir_array(i).direction * 3.141592653589793 / 180
                         end_x = start_x + CInt(Math.Sin(direction) * aerial_box_sf * sel_line_dir_array(i).length)
                         end_y = start_y - CInt(Math.Cos(direction) * aerial_box_sf * sel_line_dir_array(i).length)
                         pn = New Drawing.Pen(sel_line_dir_array(i).color)
                         g.DrawLine(pn, start_x, start_y, end_x, end_y)
+                        pn.Dispose()
 
                         'draw arrow head
                         direction = sel_line_dir_array(i).direction - 180
@@ -198,6 +202,7 @@ Partial Public Class Aerial_View
                     Dim y1 As Integer = CInt(n_0 + (aerial_box_sf * (box_north_max - sel_line_from_coordinates(i).Y1)))
                     pn = New Drawing.Pen(sel_line_from_coordinates(i).color)
                     g.DrawLine(pn, x0, y0, x1, y1)
+                    pn.Dispose()
                 Next
 
                 'temp curve array
@@ -222,20 +227,24 @@ Partial Public Class Aerial_View
                         radius2 = Math.Pow((center_x2 - start_x2) ^ 2 + (center_y2 - start_y2) ^ 2, 0.5)
                         rx_0 = CInt(e_0 + (aerial_box_sf * (start_x2 - box_east_min)))
                         ry_0 = CInt(n_0 + (aerial_box_sf * (box_north_max - start_y2)))
+                        pn = New Drawing.Pen(temp_curves_array(z2).color)
                         For z = start_azimuth2 To start_azimuth2 + temp_curves_array(z2).degree
                             radians2 = angle.degrees_to_radians(z)
                             x2 = center_x2 + (Math.Sin(radians2) * radius2)
                             y2 = center_y2 + (Math.Cos(radians2) * radius2)
                             x_1 = CInt(e_0 + (aerial_box_sf * (x2 - box_east_min)))
                             y_1 = CInt(n_0 + (aerial_box_sf * (box_north_max - y2)))
-                            pn = New Drawing.Pen(temp_curves_array(z2).color)
                             g.DrawLine(pn, rx_0, ry_0, x_1, y_1)
                             rx_0 = x_1
                             ry_0 = y_1
                         Next
+                        pn.Dispose()
                     Next
                 End If
         End Select
+        f.Dispose()
+        text_brush.Dispose()
+        pn_sel.Dispose()
     End Sub
 
     Private Sub RotateAt(ByVal gr As Graphics, ByVal cx As Integer, ByVal cy As Integer, ByVal angle As Single)
@@ -580,6 +589,7 @@ jump_out:
         x_1 = x_0 + CInt(Math.Round(Math.Sin(angle) * length))
         y_1 = y_0 - CInt(Math.Round(Math.Cos(angle) * length))
         g.DrawLine(pn_d, x_0, y_0, x_1, y_1)
+        pn_d.Dispose()
     End Sub
 
 #End Region
