@@ -84,7 +84,7 @@ Partial Public Class Aerial_View
 
             ' different printers can change the orientation
             print_setup_used = True
-            aerial_landscape = PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape
+            aerial_landscape = PageSetupDialog1.PageSettings.Landscape
 
             PrintDocument1.DefaultPageSettings = PageSetupDialog1.PageSettings
             PrintDocument1.PrinterSettings = PageSetupDialog1.PrinterSettings
@@ -134,7 +134,7 @@ Partial Public Class Aerial_View
                 End If
             End If
         Else
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape = aerial_landscape
+            PrintDocument1.DefaultPageSettings.Landscape = aerial_landscape
 
         End If
     End Sub
