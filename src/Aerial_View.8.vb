@@ -168,12 +168,14 @@ Partial Public Class Aerial_View
                             ' The sample line runs from 1.5 to 2.5 inches right of the name, 0.1
                             ' inch down.
                             p.DrawLine(pn, x + p.DpiX * 1.5F, y + p.DpiY * 0.1F, x + 2.5F * p.DpiX, y + p.DpiY * 0.1F)
+                            pn.Dispose()
                         Else
                             h_brush = New Drawing2D.HatchBrush(CType(Globals.feature_array(s_f)(s_s)(s_b).hatch, Drawing2D.HatchStyle), _
                                                         Globals.feature_array(s_f)(s_s)(s_b).color, Color.Transparent)
                             ' The transparent background shows only the hatch pattern. The swatch
                             ' is 1 inch by 0.1 inch.
                             p.FillRectangle(h_brush, CInt(x + p.DpiX * 1.5), CInt(y + p.DpiY * 0.02), p.DpiX, CInt(p.DpiY * 0.1))
+                            h_brush.Dispose()
                         End If
 
                         ' The area always has at least one digit before the point. The decimals
@@ -192,6 +194,7 @@ Partial Public Class Aerial_View
                         pn = New Pen(Globals.feature_array(s_f)(s_s)(s_b).color, _
                                     Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
                         p.DrawLine(pn, x + p.DpiX * 1.5F, y + p.DpiY * 0.1F, x + 2.5F * p.DpiX, y + p.DpiY * 0.1F)
+                        pn.Dispose()
 
                     End If
                     ' Rows are 0.15 inch apart. Walking from UBound down to 0 while moving up
@@ -290,10 +293,12 @@ Partial Public Class Aerial_View
                             pn = New Pen(Globals.feature_array(s_f)(s_s)(s_b).color, _
                                 Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
                             p.DrawLine(pn, x, y + p.DpiY * 0.2F, x + 1 * p.DpiX, y + p.DpiY * 0.2F)
+                            pn.Dispose()
                         Else
                             h_brush = New Drawing2D.HatchBrush(CType(Globals.feature_array(s_f)(s_s)(s_b).hatch, Drawing2D.HatchStyle), _
                                                         Globals.feature_array(s_f)(s_s)(s_b).color, Color.Transparent)
                             p.FillRectangle(h_brush, x, CInt(y + p.DpiY * 0.2), p.DpiX, CInt(p.DpiY * 0.1))
+                            h_brush.Dispose()
                         End If
                         text = "Area = " & Format(Globals.feature_array(s_f)(s_s)(s_b).area, _
                             "#0." & Globals.job.dec_string)
@@ -312,6 +317,7 @@ Partial Public Class Aerial_View
                         pn = New Pen(Globals.feature_array(s_f)(s_s)(s_b).color, _
                                     Globals.feature_array(s_f)(s_s)(s_b).pen_width * p.DpiX / pen_width)
                         p.DrawLine(pn, x, y + p.DpiY * 0.2F, x + 1 * p.DpiX, y + p.DpiY * 0.2F)
+                        pn.Dispose()
 
                     End If
                     y = y + CInt(p.DpiY * 0.25)
@@ -331,8 +337,8 @@ Partial Public Class Aerial_View
             If PrintDocument1.DefaultPageSettings.Landscape Then
                 ' Without a legend the plot reaches the far page margins, and landscape swaps
                 ' which paper dimension is used for each axis.
-                y_max = (PrintDocument1.DefaultPageSettings.PaperSize.Width - PrintDocument1.DefaultPageSettings.Margins.Right) * p.DpiY / 100
-                x_max = (PrintDocument1.DefaultPageSettings.PaperSize.Height - PrintDocument1.DefaultPageSettings.Margins.Bottom) * p.DpiX / 100
+                y_max = (PrintDocument1.DefaultPageSettings.PaperSize.Width - PrintDocument1.DefaultPageSettings.Margins.Bottom) * p.DpiY / 100
+                x_max = (PrintDocument1.DefaultPageSettings.PaperSize.Height - PrintDocument1.DefaultPageSettings.Margins.Right) * p.DpiX / 100
             Else
                 x_max = (PrintDocument1.DefaultPageSettings.PaperSize.Width - PrintDocument1.DefaultPageSettings.Margins.Right) * p.DpiX / 100
                 y_max = (PrintDocument1.DefaultPageSettings.PaperSize.Height - PrintDocument1.DefaultPageSettings.Margins.Bottom) * p.DpiY / 100
@@ -385,7 +391,7 @@ Partial Public Class Aerial_View
             scale_factor_y = (box_north_max - box_north_min) / ((y_max - y_0) / p.DpiY)
             scale_factor = (box_east_max - box_east_min) / ((x_max - x_0) / p.DpiX)
         Else
-            If tb_annotate.Checked And tb_Legend.Checked And tb_All.Checked Then
+            If tb_annotate.Checked And tb_All.Checked Then
                 scale_factor_y = p_north_range / ((y_max - y_0) / p.DpiY)
                 scale_factor = p_east_range / ((x_max - x_0) / p.DpiX)
             Else
@@ -505,6 +511,7 @@ Partial Public Class Aerial_View
             ' The clip keeps points, lines and labels outside the box rectangle off the margins
             ' and the legend.
             p.Clip = reg
+            reg.Dispose()
             p.Clear(Color.White)
             ' A point is plotted only when it is both inside the box and set in terrain_points.
             For i = 0 To cs_array.UBound
@@ -561,14 +568,15 @@ Partial Public Class Aerial_View
 
                 For k = 0 To boundry_array.UBound_points
                     ' A new pen is made for each point, from the boundary's color and width.
+                    pn.Dispose()
                     pn = New Pen(boundry_array.color, boundry_array.pen_width * p.DpiX / pen_width)
                     ' A line_break ends the current run: it is drawn and j is reset, so the next
                     ' point shrinks v_p_array to one element and starts again.
                     If boundry_array(k).segment = e_feature_point_type.line_break Then
-                        j = -1
-                        If v_p_array.Length > 0 Then
+                        If j > 0 Then
                             p.DrawLines(pn, v_p_array)
                         End If
+                        j = -1
 
                     ElseIf boundry_array(k).segment = e_feature_point_type.point Then
                         p_f = boundry_array(k).index
@@ -653,6 +661,7 @@ Partial Public Class Aerial_View
                             ' The transparent background leaves the lines and points under the
                             ' hatch visible.
                             p.FillPolygon(h_brush, v_p_array)
+                            h_brush.Dispose()
                         End If
                     End If
                 End If
@@ -1488,14 +1497,15 @@ Partial Public Class Aerial_View
 
 
                 For k = 0 To boundry_array.UBound_points
+                    pn.Dispose()
                     pn = New Pen(boundry_array.color, boundry_array.pen_width * p.DpiX / pen_width)
                     ' The run rules match the box layout: a break draws the run and the next point
                     ' starts a new array.
                     If boundry_array(k).segment = e_feature_point_type.line_break Then
-                        j = -1
-                        If v_p_array.Length > 0 Then
+                        If j > 0 Then
                             p.DrawLines(pn, v_p_array)
                         End If
+                        j = -1
 
                     ElseIf boundry_array(k).segment = e_feature_point_type.point Then
                         p_f = boundry_array(k).index
@@ -1570,6 +1580,7 @@ Partial Public Class Aerial_View
                             ' The hatch fills only the last run of points, with a transparent
                             ' background.
                             p.FillPolygon(h_brush, v_p_array)
+                            h_brush.Dispose()
                         End If
                     End If
                 End If
@@ -2239,11 +2250,7 @@ Partial Public Class Aerial_View
                             text_w = find_text_size.Width
                             ' The north arrow is right-aligned to x_max by the letter width.
                             text_x = x_max
-                            If Not PrintDocument1.DefaultPageSettings.Landscape Then
-                                text_y = PrintDocument1.DefaultPageSettings.Margins.Top
-                            Else
-                                text_y = PrintDocument1.DefaultPageSettings.Margins.Right
-                            End If
+                            text_y = PrintDocument1.DefaultPageSettings.Margins.Top * p.DpiY / 100
                             arrow_x = text_x - text_w
                             arrow_y = text_y + text_h
                             dim_brush = New SolidBrush(Globals.dim_array(i).color)
@@ -2261,6 +2268,10 @@ Partial Public Class Aerial_View
 
         End If
 
+        pn.Dispose()
+        brush.Dispose()
+        font_6pt.Dispose()
+        font_8pt.Dispose()
 
     End Sub
 
