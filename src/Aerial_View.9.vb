@@ -24,6 +24,7 @@ Partial Public Class Aerial_View
         x_1 = x_0 + CInt(Math.Round(Math.Sin(angle) * (length * p.DpiX / 100))) '1 inch at scale 100
         y_1 = y_0 - CInt(Math.Round(Math.Cos(angle) * (length * p.DpiX / 100)))
         g.DrawLine(a_pen, x_0, y_0, x_1, y_1)
+        a_pen.Dispose()
 
     End Sub
 
@@ -427,9 +428,9 @@ print_rectangles(index).vertex_3.y * print_rectangles(index).vertex_0.x
             End If
 cannot_do_this:
         Next c
-        p_north_min = north_min - y_min / p_sf
-        p_north_max = north_max + (y_max - Me.y_max) / p_sf
-        p_east_min = east_min - x_min / p_sf
+        p_north_min = north_min - (y_max - Me.y_max) / p_sf
+        p_north_max = north_max - y_min / p_sf
+        p_east_min = east_min + x_min / p_sf
         p_east_max = east_max + (x_max - Me.x_max) / p_sf
 
 
