@@ -204,10 +204,11 @@ Public Class Angletextbox
     End Sub
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         ' Delete raises no KeyPress, so a space is sent with del set. That routes it down each
-        ' mode's backspace path. del stays set until some other key goes down.
+        ' mode's backspace path. del is cleared again once that entry has been handled.
         If e.KeyData = Keys.Delete Then
             del = True
             Me.handle_entry(" ")
+            del = False
         Else
             del = False
         End If
@@ -234,10 +235,13 @@ Public Class Angletextbox
             Me.TextBox1.Text = ""
         End If
         Dim i As Integer
-        ' Unlike clear(), this leaves north, east and bearing_completed unchanged, and it raises
+        ' Like clear(), this also resets north, east and bearing_completed, and it raises
         ' Cleared.
         If t = "C" Or t = "c" Then
             current_input = e_current_directiontype.HMS
+            north = False
+            east = False
+            bearing_completed = False
             sign = " "
             deg = "   "
             min = "  "
@@ -279,6 +283,8 @@ Public Class Angletextbox
             ' Backspace steps pos back one slot. Going back past the N or S (slot 1) clears
             ' everything.
             pos = pos - 1
+            bearing_completed = False
+            east = False
             Select Case pos
                 Case 1
                     clear()
@@ -383,6 +389,10 @@ not_backspace:
                 Case " "
                     pos = 4
                 Case "0" To "9"
+                    If pos <= 7 Then
+                        bearing_completed = False
+                        east = False
+                    End If
                     Select Case pos
                         Case 1 To 3
                             Mid(deg, pos, 1) = t
@@ -577,7 +587,7 @@ sign:
                     End If
                     current_input = e_current_directiontype.Dec
                     deg = deg & "."
-                    pos = pos + 1
+                    pos = deg.Length
                     Me.TextBox1.Text = sign & Format(Val(deg), "##0") & "." & Chr(176)
                     TextBox1.SelectionStart = TextBox1.Text.Length
 
