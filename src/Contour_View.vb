@@ -122,9 +122,10 @@ Public Class Contour_View
     Private Sub Contour_View_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         form_closed = True
-        If thread1 Is Nothing Then
+        Dim running As System.Threading.Thread = thread1
+        If running Is Nothing Then
         Else
-            thread1.Abort()
+            running.Abort()
         End If
 
         main_form.menu_ContourView.Checked = False
@@ -522,7 +523,11 @@ Public Class Contour_View
             ' the window.
             Try
                 Dim g As Graphics = CreateGraphics()
-                g.DrawImage(redraw_bm, 0, 0)
+                Try
+                    g.DrawImage(redraw_bm, 0, 0)
+                Finally
+                    g.Dispose()
+                End Try
                 g = Nothing
             Catch ex As Exception
 
@@ -591,19 +596,21 @@ Public Class Contour_View
         Me.BackColor = job.color.aerial_back
 
         ' After the form has closed, no new render thread is started.
+        Dim running As System.Threading.Thread = thread1
         If form_closed Then
-            If thread1 Is Nothing Then
+            If running Is Nothing Then
             Else
-                thread1.Abort()
+                running.Abort()
             End If
         Else
 
-            If thread1 Is Nothing Then
+            If running Is Nothing Then
 
             Else
                 ' Only the newest render is meant to finish, so a render still running is aborted
-                ' before the new thread starts. No wait follows the Abort.
-                thread1.Abort()
+                ' before the new thread starts, and the new thread waits until it has ended.
+                running.Abort()
+                running.Join()
             End If
 
             thread1 = New System.Threading.Thread(AddressOf draw_contour)
@@ -631,6 +638,7 @@ Public Class Contour_View
         If contour_view_form Is Nothing Then
             Exit Sub
         End If
+        If g IsNot Nothing Then g.Dispose()
         g = Nothing
         g = Me.CreateGraphics()
 
@@ -756,6 +764,7 @@ Public Class Contour_View
 
         new_rect = New Rectangle(0, 0, buff_bm.Width, buff_bm.Height)
         format = buff_bm.PixelFormat
+        If redraw_bm IsNot Nothing Then redraw_bm.Dispose()
         redraw_bm = buff_bm.Clone(new_rect, format)
 
         invalid_flag = False
@@ -853,6 +862,9 @@ Public Class Contour_View
     ''' </summary>
     Public Sub create_buffer_bitmap()
 
+        If b IsNot Nothing Then b.Dispose()
+        If buff_bm IsNot Nothing Then buff_bm.Dispose()
+        If redraw_bm IsNot Nothing Then redraw_bm.Dispose()
         buff_bm = Nothing
         buff_bm = New Bitmap(Me.Width, Me.Height - ToolStrip1.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         redraw_bm = New Bitmap(Me.Width, Me.Height - ToolStrip1.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
@@ -865,6 +877,8 @@ Public Class Contour_View
     ''' layers.
     ''' </summary>
     Public Sub create_feature_bitmap()
+        If contour_feature_g IsNot Nothing Then contour_feature_g.Dispose()
+        If contour_feature_bm IsNot Nothing Then contour_feature_bm.Dispose()
         contour_feature_bm = Nothing
         contour_feature_bm = New Bitmap(Me.Width, Me.Height - ToolStrip1.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         contour_feature_bm.MakeTransparent()
@@ -875,6 +889,8 @@ Public Class Contour_View
     ''' cover what lies beneath when the layer is drawn onto buff_bm.
     ''' </summary>
     Public Sub create_TIN_bitmap()
+        If contour_TIN_g IsNot Nothing Then contour_TIN_g.Dispose()
+        If contour_TIN_bm IsNot Nothing Then contour_TIN_bm.Dispose()
         contour_TIN_bm = Nothing
         contour_TIN_bm = New Bitmap(Me.Width, Me.Height - ToolStrip1.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         contour_TIN_bm.MakeTransparent()
@@ -882,6 +898,8 @@ Public Class Contour_View
         contour_TIN_g.Clear(Color.Transparent)
     End Sub
     Public Sub create_contour_bitmap()
+        If contour_g IsNot Nothing Then contour_g.Dispose()
+        If contour_bm IsNot Nothing Then contour_bm.Dispose()
         contour_bm = Nothing
         contour_bm = New Bitmap(Me.Width, Me.Height - ToolStrip1.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         contour_bm.MakeTransparent()
@@ -943,11 +961,11 @@ Public Class Contour_View
             firstTF = False
             feature_segment = -1
 
+            pen = New Pen(boundry.color, boundry.pen_width)
             For z = 0 To boundry.UBound_points
-                pen = New Pen(boundry.color, boundry.pen_width)
                 If boundry(z).segment = e_feature_point_type.line_break Then
+                    If feature_segment > 0 Then contour_feature_g.DrawLines(pen, pts)
                     feature_segment = -1
-                    If pts.Length > 0 Then contour_feature_g.DrawLines(pen, pts)
 
                 ElseIf boundry(z).segment = e_feature_point_type.point Then
                     v = boundry(z).index
@@ -1030,6 +1048,7 @@ Public Class Contour_View
                     End If
                 End If
             End If
+            pen.Dispose()
 
         Next
 
@@ -1047,6 +1066,7 @@ Public Class Contour_View
         ' Label positions are tracked per render, so labels from an earlier pass never block new
         ' ones.
         text_spacing_array.UBound = -1
+        If interval <= 0 Then Exit Sub
         For index = 0 To TIN_info_array(s_TIN).Ubound_triangle
             If Not TIN_info_array(s_TIN).get_triangle(index).needed Then Continue For
             elev0 = cs_array(TIN_array(s_TIN)(TIN_info_array(s_TIN).get_triangle(index).vertex_0)).elevation
@@ -1340,18 +1360,17 @@ Public Class Contour_View
                 contour_g.DrawLine(pen, e_p0, n_p0, e_1, n_1)
             End If
         End If
+        pen.Dispose()
 
 
     End Sub
     ''' <summary>
     ''' Index contours are whole multiples of five intervals, counted from zero; interval 2 makes 0,
-    ''' 10, 20 and so on index lines. The remainder must be exactly zero.
+    ''' 10, 20 and so on index lines. The elevation is first rounded to a whole number of intervals.
     ''' </summary>
     Public Function fifth_contour(ByVal elev As Double) As Boolean
 
-        Dim temp As Double
-        temp = 5 * interval
-        If Math.IEEERemainder(elev, temp) = 0 Then
+        If CLng(Math.Round(elev / interval)) Mod 5 = 0 Then
             Return True
         End If
         Return False
@@ -1548,7 +1567,7 @@ Public Class Contour_View
             Return
         End If
         print_setup_used = True
-        contour_landscape = PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape
+        contour_landscape = PageSetupDialog1.PageSettings.Landscape
         PrintDocument1.DefaultPageSettings = PageSetupDialog1.PageSettings
         PrintDocument1.PrinterSettings = PageSetupDialog1.PrinterSettings
 
@@ -1586,7 +1605,7 @@ Public Class Contour_View
                 End If
             End If
         Else
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape = contour_landscape
+            PrintDocument1.DefaultPageSettings.Landscape = contour_landscape
         End If
 
     End Sub
@@ -1843,7 +1862,7 @@ Public Class Contour_View
                 label_y = y_int
                 y_int = y_int + CInt(p.DpiY * 0.2)
                 For index = 0 To TIN_array.UBound
-                    If Not selected_TINs(index) Then Continue For
+                    If selected_TINs Is Nothing OrElse Not selected_TINs(index) Then Continue For
                     label = TIN_array(index).name
                     p.DrawString(label, font, brush, x_int, y_int)
                     pen = New Pen(TIN_array(index).color, TIN_array(index).line_width * p.DpiX / pen_divisor)
@@ -1882,7 +1901,8 @@ Public Class Contour_View
                             x = x + 0.1
                         Loop
                     ElseIf colors = c_contour_color.Four_colors Then
-                        x_x = x_int + CInt(p.DpiX * 1.5)
+                        x_x = x_int
+                        y_int = y_int + CInt(p.DpiY * 0.1)
                         x = 0.1
                         Do Until x > 1
                             If x > 0.75 Then
@@ -2083,6 +2103,7 @@ Public Class Contour_View
         For index = 0 To TIN_aerial_boundry_array.UBound
             l_feature = TIN_aerial_boundry_array(index).feature
             l_boundry = TIN_aerial_boundry_array(index).boundry
+            If l_boundry > feature_array(l_feature).UBound_boundrys Then Continue For
             boundry = feature_array(l_feature)(0)(l_boundry)
             complete_boundryTF = False
             pen = New Pen(boundry.color, boundry.pen_width * p.DpiX / pen_divisor)
@@ -2090,8 +2111,8 @@ Public Class Contour_View
 
             For z = 0 To boundry.UBound_points
                 If boundry(z).segment = e_feature_point_type.line_break Then
+                    If feature_segment > 0 Then p.DrawLines(pen, pts)
                     feature_segment = -1
-                    If pts.Length > 0 Then p.DrawLines(pen, pts)
 
                 ElseIf boundry(z).segment = e_feature_point_type.point Then
 
@@ -2180,7 +2201,7 @@ Public Class Contour_View
 
         ' 2D Render TIN
 
-        If TB_TIN.Checked Then
+        If TB_TIN.Checked AndAlso selected_TINs IsNot Nothing Then
             For index = 0 To TIN_array.UBound
                 If index >= selected_TINs.Length Then Exit For
                 If Not selected_TINs(index) = True Then Continue For
@@ -2205,7 +2226,9 @@ Public Class Contour_View
                     v = TIN_info_array(index)(z)
                     north_p = CInt(y_0 + (p_sf * (pn_max - cs_array(v).north)))
                     east_p = CInt(x_0 + (p_sf * (cs_array(v).east - pe_min)))
-                    p.DrawString(Str(cs_array(v).number), New System.Drawing.Font("Arial Narrow", 8, FontStyle.Regular), System.Drawing.Brushes.Blue, east_p, north_p)
+                    Using edge_font As New System.Drawing.Font("Arial Narrow", 8, FontStyle.Regular)
+                        p.DrawString(Str(cs_array(v).number), edge_font, System.Drawing.Brushes.Blue, east_p, north_p)
+                    End Using
                 Next
             Next
 
@@ -2216,6 +2239,7 @@ Public Class Contour_View
         If TB_Contour.Checked Then
             ' Without a selection list, no contours are printed.
             If selected_TINs Is Nothing Then Exit Sub
+            If interval <= 0 Then Exit Sub
             For index = 0 To TIN_array.UBound
                 If index >= selected_TINs.Length Then Exit For
                 If Not selected_TINs(index) = True Then Continue For
@@ -2291,7 +2315,7 @@ Public Class Contour_View
         Dim vv0 As Integer
         Dim vv1 As Integer
         Dim vv2 As Integer
-        Dim font As New System.Drawing.Font("Arial Narrow", 8, FontStyle.Regular)
+        Dim font As System.Drawing.Font
         Dim string_color As String
         Dim a_brush As System.Drawing.SolidBrush
         Dim back As System.Drawing.SolidBrush
@@ -2378,11 +2402,15 @@ Public Class Contour_View
         End If
 
 
+        font = New System.Drawing.Font("Arial Narrow", 8, FontStyle.Regular)
         string_color = TIN_array(p_s_TIN).color.ToString
         a_brush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(TIN_array(p_s_TIN).color.ToArgb))
         back = New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         ' With one TIN, labels print in black; with several, they take the TIN's color.
-        If Not multiple_TINs_selected() Then a_brush = back
+        If Not multiple_TINs_selected() Then
+            a_brush.Dispose()
+            a_brush = back
+        End If
         If label_every_line Then
             If p_text_spacing_ok(elev, py_0, px_0) = True Then
                 If elev = 0 Then
@@ -2417,6 +2445,10 @@ Public Class Contour_View
                 p.DrawLine(pen, px_0, py_0, px_1, py_1)
             End If
         End If
+        pen.Dispose()
+        a_brush.Dispose()
+        If a_brush IsNot back Then back.Dispose()
+        font.Dispose()
 
 
     End Sub
