@@ -164,12 +164,12 @@ Public Class DXF
                 codes(1) = sr.ReadLine()
                 count_total += 1
 
-                While codes(1) <> "EOF"
+                While codes(1) <> "EOF" AndAlso codes(1) IsNot Nothing
                     If codes(0) = "0" And codes(1) = "SECTION" Then
                         codes(0) = Trim(sr.ReadLine)
                         codes(1) = sr.ReadLine()
                         count_total += 1
-                        While codes(1) <> "ENDSEC"
+                        While codes(1) <> "ENDSEC" AndAlso codes(1) IsNot Nothing
                             ' Every group 8 in any section is taken as a layer name, so layers
                             ' named only in the tables are listed as well as those used by
                             ' entities.
@@ -245,6 +245,7 @@ Public Class DXF
             read_dxf()
             explore_points_valid = True
         Catch ex As Exception
+            MsgBox("Can't read DXF file" & vbCrLf & ex.Message)
             explore_points_valid = False
             dxf_found = False
             cs_array.UBound = original_cs_ub
@@ -257,7 +258,7 @@ Public Class DXF
         ' When nothing is found, Clear rolls back the next number and file status as well as the
         ' arrays.
         If dxf_found = False Then
-            Button_Clear.PerformClick()
+            Button_Clear_Click(Button_Clear, EventArgs.Empty)
             ListView_Selected.Clear()
             ListView_Selected.View = View.Details
             ListView_Selected.Columns.Add("No Points were found", 150, HorizontalAlignment.Left)
@@ -354,6 +355,7 @@ Public Class DXF
     Sub read_dxf()
         Dim dxf_file_stream As New System.IO.FileStream(dxf_file_name, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim sr As New System.IO.StreamReader(dxf_file_stream)
+        Try
 
         count = 0
         old_counter = 0
@@ -366,13 +368,13 @@ Public Class DXF
         codes(0) = Trim(sr.ReadLine)
         codes(1) = sr.ReadLine()
         count += 1
-        While codes(1) <> "EOF"
+        While codes(1) <> "EOF" AndAlso codes(1) IsNot Nothing
             ProgressBar1.Value = count
             If codes(0) = "0" And codes(1) = "SECTION" Then
                 codes(0) = Trim(sr.ReadLine)
                 codes(1) = sr.ReadLine()
                 count += 1
-                While codes(1) <> "ENDSEC"
+                While codes(1) <> "ENDSEC" AndAlso codes(1) IsNot Nothing
                     ProgressBar1.Value = count
                     If codes(0) = "0" Then
                         Select Case codes(1)
@@ -439,7 +441,7 @@ Public Class DXF
                                                     save_this_point(e_dxf_type.line)
                                                 End If
                                         End Select
-                                    Loop Until codes(0) = "31" Or codes(0) = "0"
+                                    Loop Until codes(0) = "31" Or codes(0) = "0" Or codes(1) Is Nothing
                                     ' As in Case Else: a loop that ended on the next 0 pair
                                     ' leaves it to be examined.
                                     Continue While
@@ -448,6 +450,7 @@ Public Class DXF
                                 '(0->83)
                                 If CB_PolyLine.Checked = True Then
                                     have_north = False
+                                    elev_used = False
                                     get_layer = False
                                     ' Starting at 1 keeps the loop going until group 90 gives the
                                     ' real vertex count. With 0 the loop would end after the first
@@ -525,7 +528,7 @@ Public Class DXF
                                             save_this_point(e_dxf_type.polyline)
                                             old_counter = counter
                                         End If
-                                    Loop Until counter >= num_vertices
+                                    Loop Until counter >= num_vertices Or codes(1) Is Nothing
 
                                 End If
                             Case "POLYLINE"
@@ -579,7 +582,7 @@ Public Class DXF
                                                     get_point = False
                                                 End If
                                         End Select
-                                    Loop Until codes(1) = "SEQEND"
+                                    Loop Until codes(1) = "SEQEND" Or codes(1) Is Nothing
                                 End If
                             Case "CIRCLE"
                                 '(0 -> 40)
@@ -606,6 +609,10 @@ Public Class DXF
                                                 If get_layer Then
                                                     north = codes(1)
                                                 End If
+                                            Case "30"
+                                                If get_layer Then
+                                                    elev = codes(1)
+                                                End If
                                             ' The circle is saved when its radius arrives, and the
                                             ' loop stops there.
                                             Case "40"
@@ -614,7 +621,7 @@ Public Class DXF
                                                     save_this_point(e_dxf_type.circle)
                                                 End If
                                         End Select
-                                    Loop Until codes(0) = "40"
+                                    Loop Until codes(0) = "40" Or codes(1) Is Nothing
                                 End If
                             Case "ARC"
                                 '(0 -> 51)
@@ -643,7 +650,7 @@ Public Class DXF
                                                 End If
                                             Case "30"
                                                 If get_layer Then
-                                                    radius = codes(1)
+                                                    elev = codes(1)
                                                 End If
                                             Case "40"
                                                 If get_layer Then
@@ -661,14 +668,14 @@ Public Class DXF
                                                     save_this_point(e_dxf_type.arc)
                                                 End If
                                         End Select
-                                    Loop Until codes(0) = "51"
+                                    Loop Until codes(0) = "51" Or codes(1) Is Nothing
                                 End If
                             Case Else
                                 Do
                                     codes(0) = Trim(sr.ReadLine)
                                     codes(1) = sr.ReadLine()
                                     count += 1
-                                Loop Until codes(0) = "0"
+                                Loop Until codes(0) = "0" Or codes(1) Is Nothing
                                 ' Continue While skips the read at the bottom of the loop. This
                                 ' way the 0 pair that ended the skipped entity is examined as the
                                 ' next entity type instead of being passed over.
@@ -687,7 +694,9 @@ Public Class DXF
                 count += 1
             End If
         End While
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -1060,7 +1069,7 @@ curve:
         Dim bv_boundry_feature As Boolean
         '       Loop to find & check dxf feature
         Dim boundary_feature_start As Integer
-        Dim boundary_curve_start As Integer
+        Dim boundary_curve_start As Integer = original_curve_ub + 1
         '   First remove the original values
         aerial_boundry_array.UBound = original_aerial_boundry_ub
         For boundarys = original_curve_ub + 1 To cs_curves_array.UBound
