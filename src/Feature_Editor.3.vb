@@ -560,6 +560,9 @@ Partial Public Class Feature_Editor
                     End If
 
                     Button_Delete_Feature.Enabled = True
+                    GroupBox1.Visible = False
+                    GroupBox2.Visible = False
+                    GroupBox3.Visible = False
                     GroupBox4.Visible = True
                     GroupBox4.Top = GroupBox1.Top
                     CheckBox2.Enabled = True
@@ -581,6 +584,7 @@ Partial Public Class Feature_Editor
                     Button_Delete_Feature.Enabled = True
                     GroupBox1.Visible = True
                     GroupBox2.Visible = True
+                    GroupBox3.Visible = False
                     GroupBox4.Top = GroupBox3.Top
                     GroupBox4.Visible = True
                     CheckBox2.Visible = False
@@ -608,6 +612,9 @@ Partial Public Class Feature_Editor
             TextBox6.Enabled = False
 
             Button_Delete_Feature.Enabled = False
+            GroupBox1.Visible = False
+            GroupBox2.Visible = False
+            GroupBox3.Visible = False
             GroupBox4.Visible = True
             GroupBox4.Top = GroupBox1.Top
             CheckBox2.Enabled = False
