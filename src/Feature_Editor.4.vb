@@ -114,6 +114,9 @@ done_with_load:
         Next
         If indx > ListView_Boundrys.Items.Count - 1 Then
             s_b = -1
+            TextBox7.Text = ""
+            Button_Delete_Boundary.Enabled = False
+            loading = False
             Exit Sub
         End If
         s_b = indx
@@ -277,8 +280,10 @@ name_ok_error:
         ' dropped. Deleting the last boundary needs no shift.
         For bndy = del_indx To feature_array(s_f).UBound_boundrys - 1
             feature_array(s_f).set_boundry_name(bndy, feature_array(s_f).get_boundry_name(bndy + 1))
+            feature_array(s_f).set_boundry_type(bndy, feature_array(s_f).get_boundry_type(bndy + 1))
             For sect = 0 To feature_array(s_f).UBound_sections
                 feature_array(s_f)(sect)(bndy).area = feature_array(s_f)(sect)(bndy + 1).area
+                feature_array(s_f)(sect)(bndy).station_offset = feature_array(s_f)(sect)(bndy + 1).station_offset
                 feature_array(s_f)(sect)(bndy).closed_boundry = feature_array(s_f)(sect)(bndy + 1).closed_boundry
                 feature_array(s_f)(sect)(bndy).color = feature_array(s_f)(sect)(bndy + 1).color
                 feature_array(s_f)(sect)(bndy).hatch = feature_array(s_f)(sect)(bndy + 1).hatch
@@ -310,6 +315,7 @@ skip_move_down:
             ListView_Boundrys.Items(x).Selected = False
         Next
         setting_plane = False
+        Button_Delete_Boundary.Enabled = False
         current_load = e_current_load.plane
         set_source()
         load_destination()
@@ -344,8 +350,9 @@ skip_move_down:
                 Dim points_ready(cs_array.UBound) As Boolean
                 If RB_Curves.Checked Then
                     'ONLY ALLOWED TO ADD ONE CURVE
-                    If ListView_Source.SelectedItems.Count > 1 Then
+                    If ListView_Source.SelectedItems.Count <> 1 Then
                         Beep()
+                        ProgressBar2.Visible = False
                         GoTo done_with_add
                     End If
                     lv_index = ListView_Source.SelectedIndices(0)
@@ -593,6 +600,7 @@ Button_Point_Down_Error:
             Case Else
 
         End Select
+        HD.Dispose()
     End Sub
     Private Sub CB_Closed_Boundry_CheckedChanged(sender As Object, e As EventArgs) Handles CB_Closed_Boundry.CheckedChanged
         If loading Then Exit Sub
