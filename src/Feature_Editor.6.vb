@@ -804,6 +804,8 @@ Cleanup:
                     TIN_info_array(lv_index).get_triangle(lv_index2).vertex_2 = TIN_info_array(lv_index + 1).get_triangle(lv_index2).vertex_2
                 Next
             Next
+
+            TIN_info_array.UBound = TIN_info_array.UBound - 1
         End If
         main_form.set_menu_and_buttons()
     End Sub
