@@ -322,6 +322,7 @@ update_display:
         End If
         ListView_TIN_destination.Items.Clear()
         TIN_array(s_tin).U_bound_points = -1
+        setup_and_triangulate()
     End Sub
 
     Private Sub Button_TIN_add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_TIN_add.Click
