@@ -181,10 +181,13 @@ Public Class c_feature
         End Get
         Set(ByVal value As Integer)
             upperbound_boundrys = value
-            ' On -1 only the name array is dropped. The type array and each section's boundaries
-            ' stay as they are.
+            ' On -1 the name array is dropped and every section's boundaries are cleared. The type
+            ' array stays as it is.
             If value = -1 Then
                 c_boundry_name = Nothing
+                For i As Integer = 0 To upperbound_sections
+                    c_section(i).UBound_boundrys = value
+                Next
             Else
                 ReDim Preserve c_boundry_name(value)
                 ReDim Preserve c_boundry_type(value)
