@@ -260,6 +260,12 @@ Partial Public Class Main
             Label125.Visible = True
 
             ' profile_map_array turns point indexes into profile indexes.
+            If profile_map_array(first_pt) = -1 Or profile_map_array(second_pt) = -1 Then
+                Label126.Text = ""
+                Label127.Text = ""
+                Label128.Text = ""
+                Exit Sub
+            End If
             profile_array.inverse.pair(profile_map_array(first_pt), profile_map_array(second_pt))
             Label126.Text = Format(profile_array.inverse.h_dist, "#." & job.dec_string)
             Label127.Text = Format(profile_array.inverse.s_dist, "#." & job.dec_string)
@@ -372,8 +378,10 @@ Partial Public Class Main
             y1 = cs_array(start_pt).north
             x2 = cs_array(end_pt).east
             y2 = cs_array(end_pt).north
-            x3 = cs_array(pt).east
-            y3 = cs_array(pt).north
+            If sel_pt <> -1 Then
+                x3 = cs_array(sel_pt).east
+                y3 = cs_array(sel_pt).north
+            End If
 
             'get the slope and y intercept (offset)
             delta_x = x2 - x1
@@ -406,7 +414,7 @@ Partial Public Class Main
                 sel_line_dir_array.UBound = -1     'blank out old direction vector
             Else
 
-                cs_array.inverse.pair(start_pt, pt)   'find out if work point is right or left of line
+                cs_array.inverse.pair(start_pt, sel_pt)   'find out if work point is right or left of line
                 offset_angle = cs_array.inverse.direction
 
                 ' Direction from the start point to the work point, less the line direction,
@@ -432,7 +440,7 @@ Partial Public Class Main
                 Label31.Text = "is"
                 Label32.Text = Format(distance, "###,###." & job.dec_string) & "  " & text & " of the line"
                 sel_line_dir_array(0).origion = line_origion.aerial
-                sel_line_dir_array(0).start_point = pt
+                sel_line_dir_array(0).start_point = sel_pt
                 sel_line_dir_array(0).length = distance
                 sel_line_dir_array(0).color = job.color.selected
 
@@ -440,7 +448,7 @@ Partial Public Class Main
         Else  '------------------------Profile View ----------------------------
             start_prof = profile_map_array(start_pt)
             end_prof = profile_map_array(end_pt)
-            sel_prof = profile_map_array(pt)
+            If sel_pt <> -1 Then sel_prof = profile_map_array(sel_pt)
 
             ' A -1 from profile_map_array means the point is not in the profile, and the form is
             ' left as it is.
@@ -511,7 +519,7 @@ Partial Public Class Main
                 Label31.Text = "is"
                 Label32.Text = Format(distance, "###,###." & job.dec_string) & "  " & text & " of the line"
                 sel_line_dir_array(0).origion = line_origion.profile
-                sel_line_dir_array(0).start_point = pt
+                sel_line_dir_array(0).start_point = sel_pt
                 sel_line_dir_array(0).length = distance
                 sel_line_dir_array(0).color = job.color.selected
             End If
