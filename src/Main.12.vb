@@ -194,6 +194,7 @@ Partial Public Class Main
                 Label54.Visible = True
                 Label56.Visible = False
 
+                If profile_map_array(bb) = -1 Or profile_map_array(ar) = -1 Or profile_map_array(at) = -1 Then Exit Sub
                 X1 = profile_array(profile_map_array(bb)).east
                 y1 = profile_array(profile_map_array(bb)).elevation
 
@@ -371,6 +372,7 @@ Partial Public Class Main
 
                     ' When temp plan points exist, the same route is also drawn on the plan view.
                     If aerial_temp_array.UBound <> -1 Then
+                        sel_line_from_coordinates.UBound = -1
                         For i = 1 To points_UB
                             aerial_temp_array.inverse.pair(clicked(i - 1), clicked(i))
                             sel_line_from_coordinates.UBound += 1
@@ -621,6 +623,7 @@ Partial Public Class Main
                 Next
 
                 If aerial_temp_array.UBound <> -1 Then
+                    sel_line_from_coordinates.UBound = -1
                     For i = 1 To points_UB
                         aerial_temp_array.inverse.pair(clicked(i - 1), clicked(i))
                         sel_line_from_coordinates.UBound += 1
@@ -664,6 +667,7 @@ Partial Public Class Main
             If points_UB >= 1 Then
                 For i = 1 To points_UB
 
+                    If profile_map_array(clicked(i - 1)) = -1 Or profile_map_array(clicked(i)) = -1 Then Exit Sub
                     profile_array.inverse.pair(profile_map_array(clicked(i - 1)), profile_map_array(clicked(i)))
 
                     sum_h_dist += profile_array.inverse.s_dist
