@@ -225,20 +225,20 @@ Partial Public Class Main
     End Sub
 
     Public Sub point_save_delete_new()
-        ' This local point_changed hides any shared point_changed for the whole sub, so every
-        ' point_changed below, including the one after the branches, refers to this local.
-        Dim point_changed As Boolean = False
+        ' This local coords_changed records whether an edit touched the coordinates; the
+        ' point_changed after the branches is the shared flag.
+        Dim coords_changed As Boolean = False
 
         Dim j As Integer
         If RB_Edit.Checked Then
             ' The text is compared in the same "#.00000" format that filled the box, so a box the
             ' user did not touch counts as unchanged.
-            If TextBox4.Text <> Format(cs_array(Point_edit_point).north, "#.00000") Then point_changed = True
-            If TextBox6.Text <> Format(cs_array(Point_edit_point).east, "#.00000") Then point_changed = True
-            If TextBox8.Text <> Format(cs_array(Point_edit_point).elevation, "#.00000") Then point_changed = True
-            If TextBox5.Text <> "" Or TextBox7.Text <> "" Or TextBox9.Text <> "" Then point_changed = True
+            If TextBox4.Text <> Format(cs_array(Point_edit_point).north, "#.00000") Then coords_changed = True
+            If TextBox6.Text <> Format(cs_array(Point_edit_point).east, "#.00000") Then coords_changed = True
+            If TextBox8.Text <> Format(cs_array(Point_edit_point).elevation, "#.00000") Then coords_changed = True
+            If TextBox5.Text <> "" Or TextBox7.Text <> "" Or TextBox9.Text <> "" Then coords_changed = True
 
-            If point_changed Then
+            If coords_changed Then
                 'Addresses changes to coordinates.
                 cs_array(Point_edit_point).north = Val(TextBox4.Text) + Val(TextBox5.Text)
                 cs_array(Point_edit_point).east = Val(TextBox6.Text) + Val(TextBox7.Text)
@@ -276,6 +276,7 @@ Partial Public Class Main
                     'increases the array size by one. Saves computer resources by only increasing array by one or when used not-empty positions
                     ReDim Preserve selected_points(cs_array.UBound)
                     ReDim Preserve high_light_points(cs_array.UBound)
+                    ReDim Preserve points_in_box(cs_array.UBound)
                     sync_pointnumbers()
                 Case e_save_action.overwrite
                     ' find point position
