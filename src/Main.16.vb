@@ -304,9 +304,9 @@ Partial Public Class Main
                 cs_array.inverse.pair(r_anchor, r_point)
                 delta_angle = Angletextbox_Rotate.degree - cs_array.inverse.direction
             End If
-            ' Exiting here also skips the perimeter and triangulation refresh below, even when a
-            ' translation was just applied.
-            If delta_angle = 0 Then Exit Sub
+            ' A zero angle skips only the rotation itself, so the refresh below still runs after a
+            ' translation.
+            If delta_angle <> 0 Then
 
             ' The centre is read here, after any translation above has moved the anchor, so a
             ' combined move rotates about the anchor's new position.
@@ -415,6 +415,7 @@ Partial Public Class Main
                 End If
             Next
 
+            End If
         End If
 
         ' With "All Points" selected the sub returns here, so perimeters, areas and TINs are only
@@ -449,6 +450,7 @@ Partial Public Class Main
                 ProgressBar2.Value = i
             Next
 
+            feature_editor_form.Dispose()
             feature_editor_form = Nothing
         Else
             For i = 0 To TIN_array.UBound
@@ -693,26 +695,26 @@ Partial Public Class Main
 
                         ' Split triangle with one vertex above the plane. sub_area is given that
                         ' vertex first so it can cut edges 0-1 and 0-2. cut is the pyramid over
-                        ' the small triangle that rises above the plane. "area" holds a volume
-                        ' here, and fill is what is left of it.
+                        ' the small triangle that rises above the plane. "area" holds the net
+                        ' volume below the plane here, and fill is that plus cut.
                         If j0 > elev And j1 <= elev And j2 <= elev Then
 
                             base = sub_area(selected_TIN_number, k, 0, 1, 2, elev)
                             cut = Math.Abs(base * ((j0 - elev) / 3))
-                            area = Math.Abs(poly_area * ((j0 - j1) + (j0 - j2))) / 6
-                            fill = area - cut
+                            area = Math.Abs(poly_area) * (elev - (j0 + j1 + j2) / 3)
+                            fill = area + cut
 
                         ElseIf j1 > elev And (j0 <= elev And j2 <= elev) Then
                             base = sub_area(selected_TIN_number, k, 1, 0, 2, elev)
                             cut = Math.Abs(base * ((j1 - elev) / 3))
-                            area = Math.Abs(poly_area * ((j1 - j0) + (j1 - j2))) / 6
-                            fill = area - cut
+                            area = Math.Abs(poly_area) * (elev - (j0 + j1 + j2) / 3)
+                            fill = area + cut
 
                         ElseIf j2 > elev And (j0 <= elev And j1 <= elev) Then
                             base = sub_area(selected_TIN_number, k, 2, 0, 1, elev)
                             cut = Math.Abs(base * ((j2 - elev) / 3))
-                            area = Math.Abs(poly_area * ((j2 - j0) + (j2 - j1))) / 6
-                            fill = area - cut
+                            area = Math.Abs(poly_area) * (elev - (j0 + j1 + j2) / 3)
+                            fill = area + cut
 
                         ElseIf j0 < elev And j1 >= elev And j2 >= elev Then
 
@@ -721,6 +723,7 @@ Partial Public Class Main
                             fill = fill + (poly_area - base) * (elev - j0)
                             area = Math.Abs(poly_area * (((j1 - j0) + (j2 - j0)) / 3))
                             cut = area - fill
+                            fill = Math.Abs(base * ((elev - j0) / 3))
 
                         ElseIf j1 < elev And (j0 >= elev And j2 >= elev) Then
                             base = sub_area(selected_TIN_number, k, 1, 0, 2, elev)
@@ -728,6 +731,7 @@ Partial Public Class Main
                             fill = fill + (poly_area - base) * (elev - j1)
                             area = Math.Abs(poly_area * (((j0 - j1) + (j2 - j1)) / 3))
                             cut = area - fill
+                            fill = Math.Abs(base * ((elev - j1) / 3))
 
                         ElseIf j2 < elev And (j0 >= elev And j1 >= elev) Then
                             base = sub_area(selected_TIN_number, k, 2, 0, 1, elev)
@@ -735,6 +739,7 @@ Partial Public Class Main
                             fill = fill + (poly_area - base) * (elev - j2)
                             area = Math.Abs(poly_area * (((j0 - j2) + (j1 - j2)) / 3))
                             cut = area - fill
+                            fill = Math.Abs(base * ((elev - j2) / 3))
 
                         End If
                         cut_vol += cut
