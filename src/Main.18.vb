@@ -457,6 +457,7 @@ Partial Public Class Main
 	'''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 	Private Sub Button_dim_delete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button_dim_delete.Click
 
+		If CB_Dimension.SelectedIndex = -1 Then Exit Sub
 		Call delete_annotation(d_index_array(CB_Dimension.SelectedIndex))
 	End Sub
 
@@ -758,7 +759,7 @@ Partial Public Class Main
 						selected_points(d_point3) = False
 						d_point3 = pt
 						selected_points(d_point3) = True
-						If RB_dim_new.Checked = True Then
+						If RBa_dim_edit.Checked = True Then
 							sel_line_array(1).line(d_point1, d_point3, job.color.foresight, line_type.P_to_P)
 						Else
 							sel_line_array(1).line(d_point1, d_point3, job.color.foresight, line_type.P_to_P_with_arrow)
@@ -842,7 +843,7 @@ Partial Public Class Main
 												load_cba_combo(d_point1, d_point2, d_point3, ptr)
 											ElseIf d_point3 = dim_array(ptr).point_2 And d_point2 = dim_array(ptr).point_3 Then
 												line_found = True
-												load_cba_combo(d_point2, d_point1, d_point3, ptr)
+												load_cba_combo(d_point1, d_point3, d_point2, ptr)
 											End If
 										End If
 									End If
