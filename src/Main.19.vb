@@ -162,6 +162,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub Button_dima_delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_dima_delete.Click
+        If CBa_dimension.SelectedIndex = -1 Then Exit Sub
         delete_annotation(d_index_array(CBa_dimension.SelectedIndex()))
     End Sub
 
@@ -291,9 +292,9 @@ Partial Public Class Main
                     Else
                         If d_index_array.Length <> 0 Then
                             index = d_index_array(CB_Text.SelectedIndex)
+                            dim_array(index).north = Globals.aerial_temp_array(aerial_temp_array.UBound).north
+                            dim_array(index).east = Globals.aerial_temp_array(aerial_temp_array.UBound).east
                         End If
-                        dim_array(index).north = Globals.aerial_temp_array(aerial_temp_array.UBound).north
-                        dim_array(index).east = Globals.aerial_temp_array(aerial_temp_array.UBound).east
                         ' Save_Button_Click exits while Left is 600. Moving the button to 110
                         ' beside Clear_Button lets the reposition be saved.
                         Save_Button.Top = Clear_Button.Top
@@ -301,6 +302,7 @@ Partial Public Class Main
                         highlight_changed = True
                     End If
                 Else
+                    If RB_text_new.Checked = True Then
                     dim_array(dim_array.UBound).form = Dimension.e_dim_form.profile
                     dim_array(dim_array.UBound).current_feature = profile_view_form.current_feature
 
@@ -312,6 +314,7 @@ Partial Public Class Main
                         Case e_feature_type.profile_stations
                             dim_array(dim_array.UBound).station = profile_view_form.station_index
                     End Select
+                    End If
 
                     If RB_text_new.Checked = True Then
                         index = profile_temp_array.UBound
@@ -325,10 +328,10 @@ Partial Public Class Main
                     Else
                         If d_index_array.Length <> 0 Then
                             index = d_index_array(CB_Text.SelectedIndex)
+                            dim_array(index).north = profile_view_form.new_north
+                            dim_array(index).east = profile_view_form.new_east
+                            dim_array(index).elev = profile_temp_array(profile_temp_array.UBound).elevation
                         End If
-                        dim_array(index).north = profile_view_form.new_north
-                        dim_array(index).east = profile_view_form.new_east
-                        dim_array(index).elev = profile_temp_array(profile_temp_array.UBound).elevation
                         Save_Button.Top = Clear_Button.Top
                         Save_Button.Left = 110
                         highlight_changed = True
@@ -477,6 +480,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub Button_text_delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_text_delete.Click
+        If CB_Text.SelectedIndex = -1 Then Exit Sub
         delete_annotation(d_index_array(CB_Text.SelectedIndex))
     End Sub
 
@@ -527,6 +531,7 @@ Partial Public Class Main
                         dim_array(i).visible = False
                     End If
                 Next i
+                file_status = e_file_status.open_dirty
             Else
                 For i = 0 To dim_array.UBound
                     If dim_array(i).type = Dimension.e_dim_type.north_arrow Then
