@@ -71,7 +71,7 @@ Partial Public Class Main
                 Return True
 
         End Select
-        Return False
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
     Private Sub Main_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
@@ -166,10 +166,11 @@ Partial Public Class Main
             'No file- do not auto open
             file_status = e_file_status.none
         Else
-            ' The argument must be wrapped in one pair of quotes, because the first and last
-            ' characters are dropped whatever they are; "C:\jobs\a.cs" in quotes becomes
-            ' C:\jobs\a.cs, and an argument of one character throws.
-            mycase = mycase.Substring(1, mycase.Length - 2)
+            ' One pair of enclosing quotes is dropped; "C:\jobs\a.cs" in quotes becomes
+            ' C:\jobs\a.cs, and an argument without them is used as it is.
+            If mycase.Length >= 2 AndAlso mycase.StartsWith("""") AndAlso mycase.EndsWith("""") Then
+                mycase = mycase.Substring(1, mycase.Length - 2)
+            End If
 
             ' On failure the job is reset to an empty, unnamed one with no file open.
             Dim ac As Boolean = cs_read(e_IO_task.use_passed, mycase)
