@@ -622,6 +622,7 @@ Partial Public Class Main
             TreeView1.Nodes(5).Nodes.Clear()
             TreeView1.Nodes(4).Nodes.Clear()
             TreeView1.Nodes(6).Nodes.Clear()
+            profile_view_available = False
             Exit Sub
         End If
         TreeView1.BeginUpdate()
@@ -755,9 +756,16 @@ Partial Public Class Main
         Dim number As Integer = 0
 
         number = feature_array(index).UBound_boundrys + 1
-        ' With no boundaries the routine returns at once and the child rows under that feature are
-        ' left as they are.
+        ' With no boundaries the child rows under that feature are removed and the routine
+        ' returns.
         If number = 0 Then
+            If n_3 <> -1 Then
+                TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).Nodes(n_3).Nodes.Clear()
+            ElseIf n_2 <> -1 Then
+                TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).Nodes.Clear()
+            Else
+                TreeView1.Nodes(n_0).Nodes(n_1).Nodes.Clear()
+            End If
             Exit Sub
         End If
         ' -1 in n_2 or n_3 selects how deep the parent row sits. Only the two-level form writes
