@@ -197,11 +197,11 @@ Partial Public Class Main
                     ' is read only when new_point_valid is set.
                     profile_view_form.distance_from_anchor = east
                     If profile_view_form.new_point_valid Then
-                        ' The plan copy is written at the profile slot v. It lands on the new plan
-                        ' UBound only while both arrays hold the same count.
+                        ' The plan copy is written at the new plan UBound, whatever count the
+                        ' plan array already holds.
                         aerial_temp_array.UBound += 1
-                        aerial_temp_array(v).number = v + 1
-                        aerial_temp_array(v).north = profile_view_form.new_north : aerial_temp_array(v).east = profile_view_form.new_east : aerial_temp_array(v).elevation = elev : aerial_temp_array(v).comment = "Temporary point"
+                        aerial_temp_array(aerial_temp_array.UBound).number = aerial_temp_array.UBound + 1
+                        aerial_temp_array(aerial_temp_array.UBound).north = profile_view_form.new_north : aerial_temp_array(aerial_temp_array.UBound).east = profile_view_form.new_east : aerial_temp_array(aerial_temp_array.UBound).elevation = elev : aerial_temp_array(aerial_temp_array.UBound).comment = "Temporary point"
                     End If
 
                 Else
@@ -232,8 +232,8 @@ Partial Public Class Main
                     profile_view_form.distance_from_anchor = east
                     If profile_view_form.new_point_valid Then
                         aerial_temp_array.UBound += 1
-                        aerial_temp_array(v).number = v + 1
-                        aerial_temp_array(v).north = profile_view_form.new_north : aerial_temp_array(v).east = profile_view_form.new_east : aerial_temp_array(v).elevation = elev : aerial_temp_array(v).comment = "Temporary point"
+                        aerial_temp_array(aerial_temp_array.UBound).number = aerial_temp_array.UBound + 1
+                        aerial_temp_array(aerial_temp_array.UBound).north = profile_view_form.new_north : aerial_temp_array(aerial_temp_array.UBound).east = profile_view_form.new_east : aerial_temp_array(aerial_temp_array.UBound).elevation = elev : aerial_temp_array(aerial_temp_array.UBound).comment = "Temporary point"
                     End If
 
                 End If
@@ -268,8 +268,8 @@ Partial Public Class Main
                 profile_view_form.distance_from_anchor = east
                 If profile_view_form.new_point_valid Then
                     aerial_temp_array.UBound += 1
-                    aerial_temp_array(v).number = v + 1
-                    aerial_temp_array(v).north = profile_view_form.new_north : aerial_temp_array(v).east = profile_view_form.new_east : aerial_temp_array(v).elevation = elev : aerial_temp_array(v).comment = "Temporary point"
+                    aerial_temp_array(aerial_temp_array.UBound).number = aerial_temp_array.UBound + 1
+                    aerial_temp_array(aerial_temp_array.UBound).north = profile_view_form.new_north : aerial_temp_array(aerial_temp_array.UBound).east = profile_view_form.new_east : aerial_temp_array(aerial_temp_array.UBound).elevation = elev : aerial_temp_array(aerial_temp_array.UBound).comment = "Temporary point"
                 End If
 
                 Select Case COGO
@@ -288,13 +288,13 @@ Partial Public Class Main
                 aerial_temp_array(v).north = north : aerial_temp_array(v).east = east : aerial_temp_array(v).elevation = elev : aerial_temp_array(v).comment = "Temporary point"
 
 
-            End If
+                Select Case COGO
+                    Case e_cogo.multiple_distance : COGO_Multiple_Distance(MouseButtons.Left, aerial_temp_array.UBound, frm, e_last_input.point)
+                    Case e_cogo.area : COGO_Area(MouseButtons.Left, aerial_temp_array.UBound, frm, e_last_input.point)
+                    Case e_cogo.text_dimension : COGO_text(button, aerial_temp_array.UBound, frm, e_last_input.point)
+                End Select
 
-            Select Case COGO
-                Case e_cogo.multiple_distance : COGO_Multiple_Distance(MouseButtons.Left, aerial_temp_array.UBound, frm, e_last_input.point)
-                Case e_cogo.area : COGO_Area(MouseButtons.Left, aerial_temp_array.UBound, frm, e_last_input.point)
-                Case e_cogo.text_dimension : COGO_text(button, aerial_temp_array.UBound, frm, e_last_input.point)
-            End Select
+            End If
 
         End If
 
