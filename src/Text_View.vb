@@ -391,13 +391,14 @@ Public Class Text_View
         Const all_selectd As Boolean = True
         Dim pt As Integer
         Timer1.Stop()
-        ' In the all-points view, the row index is passed on as it stands.
+        ' In the all-points view, the cs_array index stored in the row is passed on.
         If TB_All.Checked = all_selectd Then
+            pt = CInt(ListView1.Items.Item(index).SubItems(5).Text)
             Select Case m_button
                 Case MouseButtons.Left
-                    main_form.clicked_point(MouseButtons.Left, index, text_view_form)
+                    main_form.clicked_point(MouseButtons.Left, pt, text_view_form)
                 Case MouseButtons.Right
-                    main_form.clicked_point(MouseButtons.Right, index, text_view_form)
+                    main_form.clicked_point(MouseButtons.Right, pt, text_view_form)
             End Select
         Else 'not all selected
             'find point in approreate array
@@ -581,6 +582,8 @@ Public Class Text_View
         l = "Comment"
         sz = p.MeasureString(l, f, sf, fmt)
         p.DrawString(l, f, Brushes.Black, c, y)
+        f.Dispose()
+        fmt.Dispose()
 
     End Sub
     Sub point_info(ByVal i As Integer, ByVal x_p As Integer, ByVal x_n As Integer, ByVal x_e As Integer, ByVal x_el As Integer, ByVal x_c As Integer, ByVal c_y As Integer)
@@ -608,6 +611,8 @@ Public Class Text_View
         p.DrawString(l, f, Brushes.Black, x_el - sz.Width, c_y)
         l = cs_array(i).comment
         p.DrawString(l, f, Brushes.Black, x_c, c_y)
+        f.Dispose()
+        fmt.Dispose()
 
     End Sub
     Sub footer(ByVal x As Integer, ByVal page As Integer)
@@ -625,6 +630,7 @@ Public Class Text_View
         l = "Page " & page
         ' Page number is drawn 5 inches right of the left margin.
         p.DrawString(l, f, Brushes.Black, x + CInt(5 * p.DpiX), c_y)
+        f.Dispose()
 
     End Sub
 #End Region
