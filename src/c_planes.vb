@@ -494,7 +494,7 @@ Public Class c_line_dir
             ' Only one turn is added or removed: -30 becomes 330 and 400 becomes 40.
             If Value < 0.0 Then
                 Value = Value + 360.0
-            ElseIf Value > 360.0 Then
+            ElseIf Value >= 360.0 Then
                 Value = Value - 360.0
             End If
             c_dir = Value
