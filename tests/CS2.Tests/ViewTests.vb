@@ -154,4 +154,39 @@ Public Class ViewTests
             close_main(frm)
         End Try
     End Sub
+    <Fact>
+    Public Sub Print_draws_a_boundary_run_that_follows_a_single_point()
+        Dim frm As Main = main_with_grid(2, 3)
+        Dim page As New Drawing.Bitmap(850, 1100)
+        page.SetResolution(100, 100)
+        Try
+            ' Point 1, a line break, then points 4 and 5 along the north row.
+            feature_array.UBound = 0
+            feature_array(0).type = e_feature_type.aerial
+            feature_array(0).UBound_sections = 0
+            feature_array(0).UBound_boundrys = 0
+            Dim bd As c_boundry = feature_array(0)(0)(0)
+            bd.color = Drawing.Color.Red
+            bd.UBound_points = 3
+            bd(0).segment = e_feature_point_type.point : bd(0).index = 0
+            bd(1).segment = e_feature_point_type.line_break
+            bd(2).segment = e_feature_point_type.point : bd(2).index = 3
+            bd(3).segment = e_feature_point_type.point : bd(3).index = 4
+            frm.menu_AerialView.PerformClick()
+            aerial_boundry_array.UBound = 0
+            aerial_boundry_array(0).feature = 0 : aerial_boundry_array(0).boundry = 0
+            Dim doc As Drawing.Printing.PrintDocument = aerial_view_form.PrintDocument1
+            Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
+            CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
+            GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
+            doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
+                GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
+            End Using
+            Assert.Equal(Drawing.Color.Red.ToArgb, page.GetPixel(237, 50).ToArgb)
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
 End Class
