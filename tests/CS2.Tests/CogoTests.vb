@@ -320,6 +320,19 @@ Public Class CogoTests
     End Sub
 
     <Fact>
+    Public Sub Backspace_after_a_decimal_point_returns_to_whole_degrees()
+        Dim s As New Angle_Solver()
+        s.Show()
+        Try
+            s.Angletextbox1.Text = "123." & Chr(8)
+            Assert.Equal(" 123" & Chr(176), s.Angletextbox1.Text)
+            Assert.Equal(123, s.Angletextbox1.degree)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Scale_factor_offers_larger_scales_and_their_multiplier()
         Dim s As New ScaleFactor()
         s.scale_factor = 25
