@@ -265,4 +265,68 @@ Public Class ImportTests
             close_main(frm, u)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A polyline at elevation 50, a flat one, a circle at 7 and an arc at 8, all kept.
+    ''' </summary>
+    <Fact>
+    Public Sub DXF_import_gives_each_entity_its_own_elevation()
+        Dim frm As Main = start_main()
+        Dim u As New user
+        Try
+            click(frm, frm.menu_Import_DXF, u, "levels.dxf", "0", "SECTION", "2", "ENTITIES",
+                  "0", "LWPOLYLINE", "8", "SITE", "90", "2", "38", "50", "10", "0", "20", "0", "10", "10", "20", "0",
+                  "0", "LWPOLYLINE", "8", "SITE", "90", "2", "10", "0", "20", "10", "10", "10", "20", "10",
+                  "0", "CIRCLE", "8", "SITE", "10", "50", "20", "50", "30", "7", "40", "5",
+                  "0", "ARC", "8", "SITE", "10", "80", "20", "80", "30", "8", "40", "5", "50", "0", "51", "90", "0", "ENDSEC", "0", "EOF")
+            Dim dxf As DXF = dxf_form
+            frm.refresh_views()
+            dxf.Button_Open.PerformClick()
+            dxf.ListView_Layer.FindItemWithText("SITE").Selected = True
+            dxf.CB_PolyLine.Checked = True
+            dxf.CB_Circle.Checked = True
+            dxf.CB_Arc.Checked = True
+            dxf.Button_Explore.PerformClick()
+            dxf.Button_Select_All.PerformClick()
+            dxf.Button_Keep.PerformClick()
+            dxf.Close()
+            Assert.Equal(3, cs_array.UBound)
+            Assert.Equal(50.0, cs_array(1).elevation)
+            Assert.Equal(job.default_elev, cs_array(2).elevation)
+            Assert.Equal(job.default_elev, cs_array(3).elevation)
+            Assert.Equal(1, cs_curves_array.UBound)
+            Assert.Equal(7.0, cs_curves_array(0).center.elevation)
+            Assert.Equal(8.0, cs_curves_array(1).center.elevation)
+        Finally
+            close_main(frm, u)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A circle, then an arc whose centre east is not a number.
+    ''' </summary>
+    <Fact>
+    Public Sub DXF_explore_that_fails_reports_it_and_takes_back_what_it_added()
+        Dim frm As Main = start_main()
+        Dim u As New user
+        Try
+            click(frm, frm.menu_Import, u, "site.asc", "1,1000,5000,100,A")
+            click(frm, frm.menu_Import_DXF, u, "bad.dxf", "0", "SECTION", "2", "ENTITIES",
+                  "0", "CIRCLE", "8", "SITE", "10", "50", "20", "50", "30", "7", "40", "5",
+                  "0", "ARC", "8", "SITE", "10", "east", "20", "80", "30", "8", "40", "5", "50", "0", "51", "90", "0", "ENDSEC", "0", "EOF")
+            Dim dxf As DXF = dxf_form
+            frm.refresh_views()
+            dxf.Button_Open.PerformClick()
+            dxf.ListView_Layer.FindItemWithText("SITE").Selected = True
+            dxf.CB_Circle.Checked = True
+            dxf.CB_Arc.Checked = True
+            dxf.Button_Explore.PerformClick()
+            Assert.Equal(1, u.messages)
+            Assert.Equal(-1, cs_curves_array.UBound)
+            Assert.Equal(2, job.next_number)
+            dxf.Close()
+        Finally
+            close_main(frm, u)
+        End Try
+    End Sub
 End Class
