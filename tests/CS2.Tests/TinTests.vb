@@ -438,6 +438,24 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub Contour_view_labels_the_index_contours_of_a_fractional_interval()
+        Dim frm As Main = start_main()
+        Try
+            ' 10.45 to 11.45 west to east at 0.2: only 11.0 is a whole five intervals.
+            job.contour_interval = 0.2
+            add_square("Base", 10.45, 0.01)
+            Dim cv As Contour_View = contour_view(frm)
+            Dim labels As c_array_text_at_position = CType(GetType(Contour_View).GetField("contour_text_array", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), c_array_text_at_position)
+            Assert.True(labels.UBound > -1)
+            For i As Integer = 0 To labels.UBound
+                Assert.Equal("11.0", labels(i).text)
+            Next
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Double_click_in_the_contour_view_saves_a_point_at_the_place()
         Dim frm As Main = start_main()
         Try
