@@ -125,6 +125,31 @@ Public Class ViewTests
         clear_job_variables()
     End Sub
 
+    <Fact>
+    Public Sub A_row_clicked_in_the_all_points_list_picks_its_own_point()
+        Dim frm As Main = main_with_grid(2, 2)
+        Try
+            ' Point 1 is in a hidden terrain; point 4 is highlighted, so the toolbar shows.
+            terrain_array.UBound = 0
+            terrain_array(0).UBound_points = 0 : terrain_array(0)(0) = 0
+            selected_terrains = New Boolean() {True}
+            ReDim high_light_points(3)
+            high_light_points(3) = True
+            frm.menu_TextView.PerformClick()
+            text_view_form.TB_All.PerformClick()
+            Dim list As System.Windows.Forms.ListView = text_view_form.ListView1
+            Assert.Equal(" 2", list.Items(0).Text)
+            list.Items(0).Selected = True
+            GetType(System.Windows.Forms.Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, New Object() {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 5, 5, 0)})
+            GetType(System.Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, New Object() {EventArgs.Empty})
+            Assert.True(selected_points(1))
+            Assert.False(selected_points(0))
+        Finally
+            close_main(frm)
+            clear_job_variables()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' No printer is installed here, so the page goes to a bitmap, for a printer that Mono's print
     ''' service is told of.
