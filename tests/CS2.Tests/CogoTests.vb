@@ -76,6 +76,18 @@ Public Class CogoTests
     End Sub
 
     <Fact>
+    Public Sub Distance_to_line_after_a_miss_is_redrawn_for_its_work_point_when_the_job_changes()
+        m.COGO = Main.e_cogo.distance_to_line
+        pick(0, 4, 1, -1)
+        m.menu_JobEditor.PerformClick()
+        job_editor_form.CB_Decimal_Place.SelectedIndex = 3
+        m.refresh_views()
+        Assert.Equal("70.711   Right of the line", m.Label32.Text)
+        Assert.Equal(1, sel_line_dir_array(0).start_point)
+        job_editor_form.Close()
+    End Sub
+
+    <Fact>
     Public Sub Distance_to_plane_is_perpendicular_to_the_three_point_plane()
         m.COGO = Main.e_cogo.distance_to_plane
         pick(0, 1, 4, 2)
