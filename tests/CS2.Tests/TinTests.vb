@@ -1,7 +1,7 @@
 ''' <summary>
 ''' TINs, reached behind the licence check at the contour level: triangulation, trimming to a
 ''' boundary and the volume between two TINs. Also the feature editor: hatch, curve tab, TIN tab,
-''' feature boundaries, the edit tab and Delete Feature.
+''' feature boundaries, Delete Boundary, the edit tab and Delete Feature.
 ''' </summary>
 Public Class TinTests
 
@@ -351,6 +351,36 @@ Public Class TinTests
             fe.ListView_Features.Items(0).Selected = False
             fe.ListView_Features.Items(1).Selected = True
             Assert.Null(Record.Exception(Sub() fe.try_to_calculate_area()))
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Deleted_boundaries_take_their_type_and_points_with_them()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            two_features(False)
+            feature_array(0).UBound_boundrys = 1
+            feature_array(0).set_boundry_name(1, "Boundry2")
+            feature_array(0).set_boundry_type(1, e_boundry_type.feature)
+            feature_array(0)(0)(1).UBound_points = 0
+            feature_array(0)(0)(1)(0).segment = e_feature_point_type.feature
+            feature_array(0)(0)(1)(0).index = 1
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            fe.Button_Delete_Boundary.PerformClick()
+            Assert.Equal(e_boundry_type.feature, feature_array(0).get_boundry_type(0))
+            Assert.Equal("Feature", fe.ListView_Boundrys.Items(0).SubItems(1).Text)
+
+            ' With the last one gone, a new boundary starts with no points.
+            fe.ListView_Boundrys.Items(0).Selected = True
+            fe.Button_Delete_Boundary.PerformClick()
+            fe.Button_New_from_Points.PerformClick()
+            Assert.Equal(-1, feature_array(0)(0)(0).UBound_points)
         Finally
             close_all(fe, frm)
         End Try
