@@ -151,6 +151,24 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub Del_All_leaves_the_TIN_no_triangles()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            add_point(0, 0, 100) : add_point(0, 20, 100) : add_point(20, 20, 100)
+            add_TIN("TIN1", 0, 2)
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 3
+            fe.ListView_TIN.Items(0).Selected = True
+            fe.Button_TIN_del_all.PerformClick()
+            Assert.Equal(-1, TIN_array(0).U_bound_points)
+            Assert.Equal(-1, TIN_info_array(0).Ubound_triangle)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TIN_volume_between_two_planes_over_a_square()
         Dim frm As Main = start_main()
         Try
