@@ -200,6 +200,57 @@ Public Class TinTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TIN_volume_to_a_plane_through_a_triangle()
+        Dim frm As Main = start_main()
+        Try
+            ' Triangles of 50 square units that the plane at 103 cuts halfway up: one with a single
+            ' vertex above it, one with a single vertex below it.
+            add_point(0, 0, 100) : add_point(0, 10, 100) : add_point(10, 0, 106)
+            add_point(0, 0, 106) : add_point(0, 10, 106) : add_point(10, 0, 100)
+            add_TIN("Up", 0, 2)
+            add_TIN("Down", 3, 5)
+            frm.set_menu_and_buttons()
+            frm.menu_TIN_Volume.PerformClick()
+            frm.RB_single_TIN.Checked = True
+            frm.CB_single_TIN.SelectedIndex = 0
+            frm.TextBox_TIN_elev.Text = "103"
+            ' A pyramid of 12.5 * 3 / 3 above; 50 * (103 - 102) net below, so 62.5 fill.
+            Assert.Equal(12.5, Val(frm.Label155.Text), 2)
+            Assert.Equal(62.5, Val(frm.Label157.Text), 2)
+            frm.CB_single_TIN.SelectedIndex = 1
+            Assert.Equal(62.5, Val(frm.Label155.Text), 2)
+            Assert.Equal(12.5, Val(frm.Label157.Text), 2)
+        Finally
+            frm.menu_TIN_Volume.PerformClick()
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_feature_raised_and_turned_by_zero_has_its_TIN_rebuilt()
+        Dim frm As Main = start_main()
+        Try
+            two_features(True)
+            add_TIN("TIN1", 0, 3)
+            frm.COGO = Main.e_cogo.rotate
+            frm.CB__Rotate.SelectedIndex = 1
+            frm.CB_Translate.Checked = True
+            frm.TextBox24.Text = "10"
+            frm.CB_Rotate.Checked = True
+            frm.clicked_point(System.Windows.Forms.MouseButtons.Left, 0, frm)
+            frm.Activate()
+            frm.RB_enter_degrees.Checked = True
+            frm.Angletextbox_Rotate.degree = 0
+            frm.TextBox22.Focus()
+            frm.Save_Button.PerformClick()
+            Assert.Equal(110.0, cs_array(2).elevation)
+            Assert.Equal(110.0, TIN_info_array(0).elev_max)
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Answers the next HatchDialog: notes the row it opened on, picks a row and closes it.
     ''' </summary>
