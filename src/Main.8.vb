@@ -425,10 +425,10 @@ Partial Public Class Main
                 ' A break draws the run collected so far and restarts numbering. The next point's
                 ' ReDim Preserve then shrinks the array back to one element.
                 If bdy(p).segment = e_feature_point_type.line_break Then
-                    num = -1
-                    If feature_object_array.Length > 0 Then
+                    If num > 0 Then
                         nav.DrawLines(b, feature_object_array)
                     End If
+                    num = -1
 
                 ElseIf bdy(p).segment = e_feature_point_type.point Then
 
