@@ -1133,7 +1133,7 @@ curve:
         set_explore_enable()
     End Sub
 
-    Private Sub CB_Vertex_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_3D_Line.CheckedChanged
+    Private Sub CB_3D_Line_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_3D_Line.CheckedChanged
         set_explore_enable()
     End Sub
 

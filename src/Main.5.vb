@@ -215,7 +215,7 @@ Partial Public Class Main
         open_luf(My.Settings.LUF1)
     End Sub
 
-    Private Sub meun_luf2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_luf2.Click
+    Private Sub menu_luf2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_luf2.Click
         open_luf(My.Settings.LUF2)
 
     End Sub
@@ -540,7 +540,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub menu_Contours_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_ContourView.Click
+    Private Sub menu_ContourView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_ContourView.Click
         If contour_view_form Is Nothing Then
             menu_ContourView.Checked = True
             TB_ContourView.Checked = True
@@ -838,7 +838,7 @@ Partial Public Class Main
     ''' Unlike the other tools, checking TIN volume leaves TIN_in_use as it is, and TIN_in_use is
     ''' cleared only when the tool is switched off.
     ''' </summary>
-    Private Sub menu_TIN_Volumn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_TIN_Volume.Click
+    Private Sub menu_TIN_Volume_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_TIN_Volume.Click
         menu_TIN_Volume.Checked = Not menu_TIN_Volume.Checked
 
         If menu_TIN_Volume.Checked = True Then

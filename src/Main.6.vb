@@ -50,7 +50,7 @@ Partial Public Class Main
         test = act.DialogResult
     End Sub
 
-    Private Sub menu_Contacts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_Support.Click
+    Private Sub menu_Support_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menu_Support.Click
         Contacts.ShowDialog()
     End Sub
 
@@ -126,7 +126,7 @@ Partial Public Class Main
     End Sub
 
     ' toolbar contour button
-    Private Sub TB_Contour_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_ContourView.Click
+    Private Sub TB_ContourView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_ContourView.Click
         menu_ContourView.PerformClick()
     End Sub
 
@@ -241,7 +241,7 @@ Partial Public Class Main
     End Sub
 
     ' toolbar tin volume button
-    Private Sub TB_TIN_volumn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_TIN_volume.Click
+    Private Sub TB_TIN_volume_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_TIN_volume.Click
         menu_TIN_Volume.PerformClick()
     End Sub
 
