@@ -94,9 +94,9 @@ Public Class Angletextbox
             Dim h As integer
             Dim m As Integer
             Dim s As integer
-            Dim ned As Integer
-            Dim sex As Integer
-            Dim ned2 As Integer
+            Dim degree_pos As Integer
+            Dim minute_pos As Integer
+            Dim second_pos As Integer
             Select Case job.angle_type
                 Case e_directiontype.Bearing
                     Me.handle_entry(txt.Substring(0, 1))
@@ -122,17 +122,17 @@ Public Class Angletextbox
                         Me.handle_entry(txt.Substring(i, 1))
                     Next
                 Case e_directiontype.HMS
-                    ned = txt.IndexOf(Chr(176))
-                    For i = 1 To ned - 1
+                    degree_pos = txt.IndexOf(Chr(176))
+                    For i = 1 To degree_pos - 1
                         Me.handle_entry(txt.Substring(i, 1))
                     Next
                     Me.handle_entry(" ")
-                    sex = txt.IndexOf("'")
-                    For i = ned + 2 To sex - 1
+                    minute_pos = txt.IndexOf("'")
+                    For i = degree_pos + 2 To minute_pos - 1
                         Me.handle_entry(txt.Substring(i, 1))
                     Next
-                    ned2 = txt.IndexOf(""""c)
-                    For i = sex + 2 To ned2 - 1
+                    second_pos = txt.IndexOf(""""c)
+                    For i = minute_pos + 2 To second_pos - 1
                         Me.handle_entry(txt.Substring(i, 1))
                     Next
             End Select

@@ -83,8 +83,8 @@ Partial Public Class Main
 
         ' Yes and No both let the form close; there is no choice to cancel closing.
         If file_status = e_file_status.open_dirty Then
-            Dim ew As MsgBoxResult = MsgBox("Do you want to save " & job.name, MsgBoxStyle.YesNo, "Current work is not Saved")
-            If ew = MsgBoxResult.Yes Then
+            Dim answer As MsgBoxResult = MsgBox("Do you want to save " & job.name, MsgBoxStyle.YesNo, "Current work is not Saved")
+            If answer = MsgBoxResult.Yes Then
                 menu_Save.PerformClick()
             End If
         End If
@@ -161,19 +161,19 @@ Partial Public Class Main
             HelpProvider1.HelpNamespace = help_file
         End If
 
-        Dim mycase As String = Command()
-        If mycase = "" Then
+        Dim command_line As String = Command()
+        If command_line = "" Then
             'No file- do not auto open
             file_status = e_file_status.none
         Else
             ' One pair of enclosing quotes is dropped; "C:\jobs\a.cs" in quotes becomes
             ' C:\jobs\a.cs, and an argument without them is used as it is.
-            If mycase.Length >= 2 AndAlso mycase.StartsWith("""") AndAlso mycase.EndsWith("""") Then
-                mycase = mycase.Substring(1, mycase.Length - 2)
+            If command_line.Length >= 2 AndAlso command_line.StartsWith("""") AndAlso command_line.EndsWith("""") Then
+                command_line = command_line.Substring(1, command_line.Length - 2)
             End If
 
             ' On failure the job is reset to an empty, unnamed one with no file open.
-            Dim ac As Boolean = cs_read(e_IO_task.use_passed, mycase)
+            Dim ac As Boolean = cs_read(e_IO_task.use_passed, command_line)
             If ac = False Then
                 'reset file
                 job.name = ""
@@ -309,8 +309,8 @@ Partial Public Class Main
         ' In demo mode unsaved changes are dropped without a prompt.
         If job.Activation_Level <> e_activation.demo Then
             If file_status = e_file_status.open_dirty Then
-                Dim ew As MsgBoxResult = MsgBox("Do you want to save " & job.name, MsgBoxStyle.YesNo, "Current work is not Saved")
-                If ew = MsgBoxResult.Yes Then
+                Dim answer As MsgBoxResult = MsgBox("Do you want to save " & job.name, MsgBoxStyle.YesNo, "Current work is not Saved")
+                If answer = MsgBoxResult.Yes Then
                     'Save changes to original file
                     menu_Save.PerformClick()
 
@@ -431,8 +431,8 @@ Partial Public Class Main
         ' In demo mode unsaved changes are dropped without a prompt.
         If job.Activation_Level <> e_activation.demo Then
             If file_status = e_file_status.open_dirty Then
-                Dim ew As MsgBoxResult = MsgBox("Do you want to save " & job.name, MsgBoxStyle.YesNo, "Current work is not Saved")
-                If ew = MsgBoxResult.Yes Then
+                Dim answer As MsgBoxResult = MsgBox("Do you want to save " & job.name, MsgBoxStyle.YesNo, "Current work is not Saved")
+                If answer = MsgBoxResult.Yes Then
                     'Save changes to original file
                     menu_Save.PerformClick()
 

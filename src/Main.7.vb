@@ -481,7 +481,7 @@ Partial Public Class Main
 
     Sub scan_boundrys_for_selected(ByVal n_0 As Integer, ByVal n_1 As Integer, ByVal n_2 As Integer, ByVal n_3 As Integer)
 
-        Dim nk As Integer, fnum As Integer, ubound As Integer
+        Dim node_count As Integer, feature_index As Integer, ubound As Integer
         Select Case n_0
             Case 3
                 'BUILD ARRAY OF BOUNDRYS THAT HAVE BEEN SELECTED
@@ -490,24 +490,24 @@ Partial Public Class Main
                 If n_3 <> -1 Then
                     If TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).Nodes(n_3).BackColor = Color.PowderBlue Then Exit Sub
                 ElseIf n_2 <> -1 Then
-                    fnum = sync_array(3, n_1)
-                    nk = TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).GetNodeCount(False)
-                    For x = 0 To nk - 1
+                    feature_index = sync_array(3, n_1)
+                    node_count = TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).GetNodeCount(False)
+                    For x = 0 To node_count - 1
                         scan_boundrys_for_selected(n_0, n_1, n_2, x)
                     Next
                     If TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).BackColor = Color.PowderBlue Then
-                        If feature_array(fnum).get_boundry_type(n_2) = e_boundry_type.line_curve Then
+                        If feature_array(feature_index).get_boundry_type(n_2) = e_boundry_type.line_curve Then
                             aerial_boundry_array.UBound += 1
                             ubound = aerial_boundry_array.UBound
-                            aerial_boundry_array(ubound).feature = fnum
+                            aerial_boundry_array(ubound).feature = feature_index
                             aerial_boundry_array(ubound).section = 0
                             aerial_boundry_array(ubound).boundry = n_2
                             '--------------------------------------------
                         End If
                     End If
                 ElseIf n_1 <> -1 Then
-                    nk = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
-                    For x = 0 To nk - 1
+                    node_count = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
+                    For x = 0 To node_count - 1
                         scan_boundrys_for_selected(n_0, n_1, x, -1)
                     Next
                 End If
@@ -522,24 +522,24 @@ Partial Public Class Main
                 ElseIf n_2 <> -1 Then
                     ' Group 8 uses tin_sync_array, indexed by child position alone, instead of
                     ' sync_array.
-                    fnum = tin_sync_array(n_1)
-                    nk = TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).GetNodeCount(False)
-                    For x = 0 To nk - 1
+                    feature_index = tin_sync_array(n_1)
+                    node_count = TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).GetNodeCount(False)
+                    For x = 0 To node_count - 1
                         scan_boundrys_for_selected(n_0, n_1, n_2, x)
                     Next
                     If TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).BackColor = Color.PowderBlue Then
-                        If feature_array(fnum).get_boundry_type(n_2) = e_boundry_type.line_curve Then
+                        If feature_array(feature_index).get_boundry_type(n_2) = e_boundry_type.line_curve Then
                             TIN_aerial_boundry_array.UBound += 1
                             ubound = TIN_aerial_boundry_array.UBound
-                            TIN_aerial_boundry_array(ubound).feature = fnum
+                            TIN_aerial_boundry_array(ubound).feature = feature_index
                             TIN_aerial_boundry_array(ubound).section = 0
                             TIN_aerial_boundry_array(ubound).boundry = n_2
                             '-------------------------------------------
                         End If
                     End If
                 ElseIf n_1 <> -1 Then
-                    nk = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
-                    For x = 0 To nk - 1
+                    node_count = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
+                    For x = 0 To node_count - 1
                         scan_boundrys_for_selected(n_0, n_1, x, -1)
                     Next
                 End If
@@ -549,21 +549,21 @@ Partial Public Class Main
                 ElseIf n_2 <> -1 Then
                     ' sync_array(group, child index) gives the feature_array index behind a
                     ' feature node.
-                    fnum = sync_array(n_0, n_1)
-                    nk = TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).GetNodeCount(False)
-                    For x = 0 To nk - 1
+                    feature_index = sync_array(n_0, n_1)
+                    node_count = TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).GetNodeCount(False)
+                    For x = 0 To node_count - 1
                         scan_boundrys_for_selected(n_0, n_1, n_2, x)
                     Next
                     If TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).BackColor = Color.PowderBlue Then
                         ' The child index n_2 is stored as the boundary number, so the level-2
                         ' children must be in the same order as the feature's boundaries. Only
                         ' line_curve boundaries are added, and section is always 0.
-                        If feature_array(fnum).get_boundry_type(n_2) = e_boundry_type.line_curve Then
+                        If feature_array(feature_index).get_boundry_type(n_2) = e_boundry_type.line_curve Then
                             ' Entries are appended after the current UBound. Callers set UBound to
                             ' -1 before a full rescan, or the same boundaries are listed twice.
                             profile_boundry_array.UBound += 1
                             ubound = profile_boundry_array.UBound
-                            profile_boundry_array(ubound).feature = fnum
+                            profile_boundry_array(ubound).feature = feature_index
                             profile_boundry_array(ubound).section = 0
                             profile_boundry_array(ubound).boundry = n_2
                             '--------------------------------------------
@@ -571,8 +571,8 @@ Partial Public Class Main
                         End If
                     End If
                 ElseIf n_1 <> -1 Then
-                    nk = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
-                    For x = 0 To nk - 1
+                    node_count = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
+                    For x = 0 To node_count - 1
                         scan_boundrys_for_selected(n_0, n_1, x, -1)
                     Next
                 End If

@@ -346,10 +346,10 @@ Partial Public Class Main
             Case -1
                 Exit Sub
             Case 0
-                Dim nv As Integer = Panel1.Height / 2
-                Dim eh As Integer = Panel1.Width / 2
-                nav.DrawLine(b, eh, nv - 1, eh, nv + 1)
-                nav.DrawLine(b, eh - 1, nv, eh + 1, nv)
+                Dim center_y As Integer = Panel1.Height / 2
+                Dim center_x As Integer = Panel1.Width / 2
+                nav.DrawLine(b, center_x, center_y - 1, center_x, center_y + 1)
+                nav.DrawLine(b, center_x - 1, center_y, center_x + 1, center_y)
                 Exit Sub
         End Select
 
@@ -567,10 +567,10 @@ Partial Public Class Main
                 Case -1
                     Exit Sub
                 Case 0
-                    Dim nv As Integer = Panel1.Height / 2
-                    Dim eh As Integer = Panel1.Width / 2
-                    nav_high.DrawLine(b, eh, nv - 1, eh, nv + 1)
-                    nav_high.DrawLine(b, eh - 1, nv, eh + 1, nv)
+                    Dim center_y As Integer = Panel1.Height / 2
+                    Dim center_x As Integer = Panel1.Width / 2
+                    nav_high.DrawLine(b, center_x, center_y - 1, center_x, center_y + 1)
+                    nav_high.DrawLine(b, center_x - 1, center_y, center_x + 1, center_y)
                     Exit Sub
             End Select
 
@@ -685,10 +685,10 @@ Partial Public Class Main
             Case -1
                 Exit Sub
             Case 0
-                Dim nv As Integer = Panel1.Height / 2
-                Dim eh As Integer = Panel1.Width / 2
-                nav.DrawLine(selectPen, eh, nv - 1, eh, nv + 1)
-                nav.DrawLine(selectPen, eh - 1, nv, eh + 1, nv)
+                Dim center_y As Integer = Panel1.Height / 2
+                Dim center_x As Integer = Panel1.Width / 2
+                nav.DrawLine(selectPen, center_x, center_y - 1, center_x, center_y + 1)
+                nav.DrawLine(selectPen, center_x - 1, center_y, center_x + 1, center_y)
                 Exit Sub
         End Select
 

@@ -27,7 +27,7 @@ Partial Public Class Main
 
         ' Static, so it keeps the form that received the previous point click across calls. It is
         ' separate from the form remembered by the coordinate overload.
-        Static bk As System.Windows.Forms.Form
+        Static last_point_form As System.Windows.Forms.Form
 
         ' Recorded before the early exit below, so the last click is known even when temporary
         ' mouse points take over.
@@ -44,11 +44,11 @@ Partial Public Class Main
             COGO_point(button, pt, frm, e_last_input.point)
         Else
 
-            If bk Is Nothing Then bk = frm
+            If last_point_form Is Nothing Then last_point_form = frm
 
             ' Forms are matched by Name here, not by reference, so two forms with the same Name
             ' count as one.
-            If bk.Name = frm.Name Then
+            If last_point_form.Name = frm.Name Then
 
                 Select Case COGO
                     Case e_cogo.none : Exit Select
@@ -78,10 +78,10 @@ Partial Public Class Main
             Else
                 ' Rebind first so the two calls below see matching forms and go through the Select
                 ' above instead of recursing again.
-                bk = frm
+                last_point_form = frm
                 ' A right click with index -1 ends the running command before the new form's click
                 ' is replayed.
-                clicked_point(MouseButtons.Right, -1, bk)
+                clicked_point(MouseButtons.Right, -1, last_point_form)
                 ' last_form equals frm at this point, since the right click above just set it.
                 clicked_point(button, pt, last_form)
             End If
@@ -105,7 +105,7 @@ Partial Public Class Main
 
         ' Remembers the form of the previous coordinate click. Compared by reference, unlike the
         ' Name match in the point overload.
-        Static bl As System.Windows.Forms.Form
+        Static last_coordinate_form As System.Windows.Forms.Form
 
         last_input = e_last_input.coordinate
         last_form = frm
@@ -113,11 +113,11 @@ Partial Public Class Main
         ' While the mouse is locked, coordinate clicks only play the sound and are dropped.
         If lock_mouse Then COGO_sound(-1, MouseButtons.Left) : Exit Sub
 
-        If bl Is Nothing Then bl = frm
+        If last_coordinate_form Is Nothing Then last_coordinate_form = frm
 
         ' Same form as the last click: reuse a nearby temporary point or add one, then pass its
         ' index to the command.
-        If bl Is frm Then
+        If last_coordinate_form Is frm Then
 
             If frm Is aerial_view_form Then
 
@@ -250,7 +250,7 @@ Partial Public Class Main
 
             ' The click came from another form. Rebind, then end any running multi-distance or
             ' area run with a right click and index -1 before starting over.
-            bl = frm
+            last_coordinate_form = frm
 
             Select Case COGO
                 Case e_cogo.multiple_distance : COGO_Multiple_Distance(MouseButtons.Right, -1, frm, e_last_input.point)
