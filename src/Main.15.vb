@@ -36,7 +36,7 @@ Partial Public Class Main
                         COGO_window() ' end the operation and run basic mouse
                     Else
                         COGO_clear() ' clear right mouse procedure
-                        clear_occupied_down() ' CS0 we must clear all selection here
+                        clear_occupied_down() ' we must clear all selection here
                         ' Forcing the state to False first lets the True assignment below find t_o
                         ' False and run the full layout. occupied must already hold pt by then,
                         ' because the setter reads cs_array(occupied).
@@ -57,7 +57,7 @@ Partial Public Class Main
                     If CB_Backsight.Text = "Point" And backsight = -1 Then
                         GroupBox17.Text = "Backsight to " & cs_array(pt).number ' change 0 to selected array element if we have more than one try to link this with cs2array changes
                         ' adding to t_backsite point but is does not go back to sync
-                        backsight = pt 'CS0
+                        backsight = pt
                         lock_mouse = True
                         t_backsight_valid = True
 
@@ -112,12 +112,12 @@ Partial Public Class Main
                 ' Only a change from False lays out the panel; a repeated True leaves it as it is.
                 Select Case t_o
                     Case False  ' Change from Not Valid to Valid
-                        t_o = True 'CS0
+                        t_o = True
                         GroupBox16.Text = "Transverse to " & CStr(job.next_number) 'by the time you get here next number will have the correct number
                         GroupBox16.Left = 13
                         GroupBox16.Top = 37
                         GroupBox16.Height = 365
-                        GroupBox16.Visible = True 'layout for occepied does not need ramping description is all CS0
+                        GroupBox16.Visible = True 'layout for occepied does not need ramping description is all
                         Clear_Button.Top = GroupBox16.Top + GroupBox16.Height + 5
                         Clear_Button.Visible = True
                         Label97.Text = cs_array(occupied).ToString
@@ -126,7 +126,7 @@ Partial Public Class Main
                         CB_Backsight.Items.Clear()
                         ' UBound -1 means no points and leaves the list empty. UBound 0 means one
                         ' point, so Point is offered only when there is another point to sight on.
-                        Select Case cs_array.UBound 'syncs all items on this combo box cascades to backsight as many entries as point counts CS0 working now
+                        Select Case cs_array.UBound 'syncs all items on this combo box cascades to backsight as many entries as point counts
                             Case Is = -1 'zero points so backsight must be none
                             Case Is = 0 ' one point so backsight shold be none but maybe articulate other options
                                 CB_Backsight.Items.Add("None")
@@ -158,15 +158,15 @@ Partial Public Class Main
 
                 ' backsight is -1 when nothing is picked, and indexing with -1 would fail.
                 If backsight <> -1 Then ' Not already clear
-                    selected_points(backsight) = False 'CS0
+                    selected_points(backsight) = False
                 End If
-                backsight = -1 'leave this here will break the code if left out, but is not any mor right CS22
+                backsight = -1 'leave this here will break the code if left out, but is not any mor right
 
                 Angletextbox_bs.clear()
                 Label98.Text = ""
                 t_foresight_valid = False
             ElseIf value = c_valid Then
-                Select Case t_b 'this case is tested CS0
+                Select Case t_b
                     Case False 'changing from invalid to valid
                         t_b = True
 
@@ -182,7 +182,7 @@ Partial Public Class Main
                                 ' backsight before it validates.
                                 cs_array.inverse.pair(occupied, backsight)
                                 t_back_az = cs_array.inverse.direction ' convert  to az 
-                                Label98.Text = "Direction " & convert_to_text(t_back_az, job.angle_type) ' set label CS0
+                                Label98.Text = "Direction " & convert_to_text(t_back_az, job.angle_type) ' set label
                         End Select
                         draw_to_here()
                         GroupBox18.Top = GroupBox17.Top + GroupBox17.Height
@@ -472,7 +472,7 @@ Partial Public Class Main
                     ' Direction lines are drawn 10000 long from the occupied point.
                     sel_line_dir_array(sel_line_dir_array.UBound).line(occupied, t_back_az, 10000, job.color.backsight)
                 Case "Point"
-                    selected_points(backsight) = True 'CS0 we are changing the color here
+                    selected_points(backsight) = True ' we are changing the color here
                     sel_line_array.UBound += 1
                     sel_line_array(sel_line_array.UBound).line(occupied, backsight, job.color.backsight, line_type.P_to_P_with_arrow)
             End Select
@@ -544,7 +544,6 @@ Partial Public Class Main
 
             Case "Point"
                 Label98.Visible = True
-                'CS0
                 Angletextbox_bs.Visible = False
 
                 GroupBox17.Height = 70
@@ -595,7 +594,7 @@ Partial Public Class Main
                 Angletextbox_fs.clear()
                 Angletextbox_fs.Visible = True
 
-                ' CS0 probably make special var to track this
+                ' probably make special var to track this
                 GroupBox18.Height = 90
                 t_foresight_valid = False
                 Angletextbox_fs.Focus()
@@ -875,7 +874,7 @@ Partial Public Class Main
                 ReDim Preserve points_in_box(cs_array.UBound)  ' if not we have a crash
                 sync_pointnumbers()
                 GroupBox16.Text = "Transverse to " & CStr(job.next_number)
-            Case e_save_action.overwrite 'CS0
+            Case e_save_action.overwrite
                 Dim i As Integer
                 ' Finds the existing point that carries next_number so its data is replaced in
                 ' place.
@@ -990,7 +989,7 @@ Partial Public Class Main
                                 ' The outside case takes the other side, so 60 becomes 300.
                                 c_da = 360 - c_acute
                             End If
-                            ' now fix this by reduncancy CS0
+                            ' now fix this by reduncancy
                             c_managing = True
                             ' angle_type is switched away from Bearing only for this one
                             ' assignment and is restored right after. c_managing stays True across
@@ -1039,7 +1038,7 @@ Partial Public Class Main
         c_point1 = -1
         c_point2 = -1
 
-        pc = -1 'CS0
+        pc = -1
         pi = -1
         pt = -1
         center = -1
