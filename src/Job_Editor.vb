@@ -51,8 +51,6 @@ Public Class Job_Editor
     ''' keeps the change handlers from marking the job dirty or refreshing views while it runs.
     ''' </summary>
     Public Sub load_job_pages()
-        Dim foo As Double
-
         loading = True
         TextBox1.Text = Globals.job.project_name
         ' Falls back to the ASCII short name; if both are empty, TextBox2 keeps whatever text it
@@ -70,15 +68,13 @@ Public Class Job_Editor
             Case e_unittype.Meters
                 RB_Meters.Checked = True
         End Select
-        foo = 1.3456789
         ' Previews a sample number with the job's decimal format string.
-        Label3.Text = Format(foo, "#." & Globals.job.dec_string)
+        Label3.Text = Format(1.3456789, "#." & Globals.job.dec_string)
         ' The list holds "0" to "6" in order, so the index equals the number of places; a
         ' dec_place outside 0-6 throws here.
         CB_Decimal_Place.SelectedIndex = Globals.job.dec_place
-        foo = 41.31
         ' Previews a sample angle of 41.31 in the current angle style.
-        Label4.Text = Angle.convert_to_text(foo, Globals.job.angle_type)
+        Label4.Text = Angle.convert_to_text(41.31, Globals.job.angle_type)
         Select Case Globals.job.angle_type
             Case e_directiontype.Bearing
                 ' Setting Text on a DropDownList selects the item with the same text, so these
