@@ -191,6 +191,46 @@ Public Class ImportTests
     End Sub
 
     ''' <summary>
+    ''' Rename in the export dialog: a cancelled rename keeps the proposed name, and a name chosen
+    ''' in a folder called rivers stays in that folder. Rename is clicked after the timer's tick,
+    ''' for Mono's timer does not tick again inside its own tick. The folder is kept and emptied
+    ''' first, for Mono's next file dialog opens in the folder used last.
+    ''' </summary>
+    <Fact>
+    Public Sub Export_rename_keeps_the_name_on_cancel_and_the_chosen_folder()
+        Dim frm As Main = show_main()
+        Dim rivers As String = IO.Path.Combine(IO.Path.GetTempPath(), "cs2_rivers")
+        IO.Directory.CreateDirectory(rivers)
+        For Each fn As String In IO.Directory.GetFiles(rivers)
+            IO.File.Delete(fn)
+        Next
+        Try
+            clear_job_variables()
+            cs_array.UBound = 0
+            cs_array(0).number = 1 : cs_array(0).north = 1000 : cs_array(0).east = 5000
+            job.Activation_Level = e_activation.full
+            job.ASCII_full_fn = IO.Path.Combine(rivers, "site ver3.ASC")
+            pending.Enqueue(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, ASCII_Export_location).Button_Rename.PerformClick)))
+            pending.Enqueue(TestMain.click("Cancel"))
+            pending.Enqueue(Sub(f) CType(f, ASCII_Export_location).Button_Save.PerformClick())
+            frm.menu_Export.PerformClick()
+            Assert.True(IO.File.Exists(IO.Path.Combine(rivers, "site ver4.ASC")))
+
+            pending.Enqueue(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, ASCII_Export_location).Button_Rename.PerformClick)))
+            pending.Enqueue(Sub(f)
+                                f.Controls.OfType(Of Windows.Forms.ComboBox)().First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = IO.Path.Combine(rivers, "plan.ASC")
+                                TestMain.click("Save")(f)
+                            End Sub)
+            pending.Enqueue(Sub(f) CType(f, ASCII_Export_location).Button_Save.PerformClick())
+            frm.menu_Export.PerformClick()
+            Assert.True(IO.File.Exists(IO.Path.Combine(rivers, "plan ver0.ASC")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(rivers, "plan.ASC")))
+        Finally
+            TestMain.close_main(frm)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' ImportSample.dxf: a polyline of 3 vertices on ROAD, a line and a point on FENCE. Each layer
     ''' is explored and kept in turn.
     ''' </summary>
