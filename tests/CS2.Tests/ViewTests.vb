@@ -151,6 +151,42 @@ Public Class ViewTests
     End Sub
 
     ''' <summary>
+    ''' An aerial boundary of the grid's points 1, break, 2, 4: the run of point 1 alone is no line,
+    ''' and the boundary is drawn in the box view and, by the All button, in the whole view. The box
+    ''' is made before the boundary is shown and the navigate panel is then turned off.
+    ''' </summary>
+    <Fact>
+    Public Sub A_boundary_broken_after_a_single_point_is_drawn_in_the_aerial_views()
+        Dim frm As Main = main_with_grid(2, 2)
+        Try
+            frm.menu_AerialView.PerformClick()
+            frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
+            center_box_north = 1005 : center_box_east = 5005
+            frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
+            frm.menu_Navigate.PerformClick()
+            feature_array.UBound = 0
+            feature_array(0).name = "F0"
+            feature_array(0).type = e_feature_type.aerial
+            feature_array(0).UBound_sections = 0
+            feature_array(0).UBound_boundrys = 0
+            Dim bd As c_boundry = feature_array(0)(0)(0)
+            bd.UBound_points = 3
+            bd(0).index = 0
+            bd(1).segment = e_feature_point_type.line_break
+            bd(2).index = 1
+            bd(3).index = 3
+            frm.load_features()
+            frm.parse_node(frm.TreeView1.Nodes(3).Nodes(0).Nodes(0))
+            frm.update_tree()
+            frm.refresh_views()
+            Assert.Equal(0, aerial_boundry_array.UBound)
+            aerial_view_form.tb_All.PerformClick()
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' No printer is installed here, so the page goes to a bitmap, for a printer that Mono's print
     ''' service is told of.
     ''' </summary>
