@@ -150,13 +150,13 @@ Module ASCII_File_IO
 
         ' Same versioning as the Rename button: Unnamed.asc becomes Unnamed ver0.ASC, and site
         ' ver3.ASC becomes site ver4.ASC.
-        If rootname.Contains(" ver") Then
-            index = rootname.IndexOf(" ver")
+        If rootname.Contains(" ver") AndAlso IsNumeric(rootname.Substring(rootname.LastIndexOf(" ver") + 4)) Then
+            index = rootname.LastIndexOf(" ver")
             ver_num = Val(rootname.Substring(index + 4, rootname.Length - index - 4))
             ver_num += 1
             rootname = full_fn.Substring(0, index)
-        ElseIf rootname.Contains("ver") Then
-            index = rootname.IndexOf("ver")
+        ElseIf rootname.Contains("ver") AndAlso IsNumeric(rootname.Substring(rootname.LastIndexOf("ver") + 3)) Then
+            index = rootname.LastIndexOf("ver")
             ver_num = Val(rootname.Substring(index + 3, rootname.Length - index - 3))
             ver_num += 1
             rootname = full_fn.Substring(0, index)
@@ -165,7 +165,7 @@ Module ASCII_File_IO
         full_fn = rootname + " ver" + ver_num.ToString + ".ASC"
 
         proposed_export_name = full_fn
-        index = proposed_export_name.IndexOf(" ver")
+        index = proposed_export_name.LastIndexOf(" ver")
         proposed_export_dc_name = proposed_export_name.Substring(0, index)
         proposed_export_dc_name = proposed_export_dc_name + ".ASC"
 
