@@ -172,16 +172,16 @@ Partial Public Class Aerial_View
     End Sub
 
     Private Sub Aerial_View_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
-        Static HH As Integer
-        Static WW As Integer
+        Static last_height As Integer
+        Static last_width As Integer
         ' A maximized window can raise SizeChanged again with no change in size, and the static
         ' last size filters out those repeats.
         If WindowState = FormWindowState.Maximized Then
-            If Me.Height = HH And Me.Width = WW Then
+            If Me.Height = last_height And Me.Width = last_width Then
                 Exit Sub
             Else
-                HH = Me.Height
-                WW = Me.Width
+                last_height = Me.Height
+                last_width = Me.Width
             End If
         End If
         If resizing Then

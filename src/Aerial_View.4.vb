@@ -376,28 +376,28 @@ Partial Public Class Aerial_View
             End If
         Next
 
-        Dim pt_count, boundry, feature As Integer
+        Dim section, boundry, feature As Integer
 
-        ' pt_count is never changed from 0, so every feature_array(feature)(pt_count)(boundry)
-        ' below reads the same boundary object that asdfasdfasdf holds for that entry.
-        pt_count = 0
-        Dim asdfasdfasdf As c_boundry
+        ' section is never changed from 0, so every feature_array(feature)(section)(boundry)
+        ' below reads the same boundary object that box_boundry holds for that entry.
+        section = 0
+        Dim box_boundry As c_boundry
         For i = 0 To Globals.aerial_boundry_array.UBound
             feature = Globals.aerial_boundry_array(i).feature
             boundry = Globals.aerial_boundry_array(i).boundry
             ' Entries whose boundary index is past the feature's last boundary are skipped.
             If Not boundry > Globals.feature_array(feature).UBound_boundrys Then
 
-                asdfasdfasdf = Globals.feature_array(feature)(0)(boundry)
+                box_boundry = Globals.feature_array(feature)(0)(boundry)
 
                 Dim line_break_found As Boolean = False
                 Dim point_array_cnt As Integer = -1
-                For p_count = 0 To asdfasdfasdf.UBound_points
+                For p_count = 0 To box_boundry.UBound_points
                     '*************************
                     p.Dispose()
-                    p = New Pen(asdfasdfasdf.color, asdfasdfasdf.pen_width)
+                    p = New Pen(box_boundry.color, box_boundry.pen_width)
                     '*************************
-                    If asdfasdfasdf(p_count).segment = e_feature_point_type.line_break Then
+                    If box_boundry(p_count).segment = e_feature_point_type.line_break Then
                         ' A line break starts a new polyline: the next point goes back to index 0,
                         ' and the ReDim Preserve there shrinks the array to that new run. Only the
                         ' run after the last break is still in points when the hatch fill runs.
@@ -405,15 +405,15 @@ Partial Public Class Aerial_View
                             aer_box.DrawLines(p, points)
                         End If
                         point_array_cnt = -1
-                    ElseIf asdfasdfasdf(p_count).segment = e_feature_point_type.point Then
-                        pbox_pts_CS_index = asdfasdfasdf(p_count).index
+                    ElseIf box_boundry(p_count).segment = e_feature_point_type.point Then
+                        pbox_pts_CS_index = box_boundry(p_count).index
                         n = CInt(n_0 + aerial_box_sf * (Globals.box_north_max - Globals.cs_array(pbox_pts_CS_index).north))
                         e = CInt(e_0 + aerial_box_sf * (Globals.cs_array(pbox_pts_CS_index).east - Globals.box_east_min))
                         point_array_cnt += 1
                         ReDim Preserve points(point_array_cnt)
                         points(point_array_cnt).X = e
                         points(point_array_cnt).Y = n
-                    ElseIf asdfasdfasdf(p_count).segment = e_feature_point_type.curve_CW Then
+                    ElseIf box_boundry(p_count).segment = e_feature_point_type.curve_CW Then
                         Dim center_east As Double ' ground coordinates
                         Dim center_north As Double
                         Dim pc_east As Double
@@ -421,7 +421,7 @@ Partial Public Class Aerial_View
                         Dim start_direction As Double
                         Dim radius As Double
 
-                        Dim i0 As Integer = asdfasdfasdf(p_count).index
+                        Dim i0 As Integer = box_boundry(p_count).index
                         center_east = Globals.cs_curves_array(i0).center.east
                         center_north = Globals.cs_curves_array(i0).center.north
                         pc_east = Globals.cs_curves_array(i0).pc.east
@@ -454,7 +454,7 @@ Partial Public Class Aerial_View
                             points(point_array_cnt).X = e0
                             points(point_array_cnt).Y = n0
                         Next
-                    ElseIf asdfasdfasdf(p_count).segment = e_feature_point_type.curve_CCW Then
+                    ElseIf box_boundry(p_count).segment = e_feature_point_type.curve_CCW Then
                         Dim center_east As Double ' ground coordinates
                         Dim center_north As Double
                         Dim pt_east As Double
@@ -462,7 +462,7 @@ Partial Public Class Aerial_View
                         Dim end_direction As Double
                         Dim radius As Double
 
-                        Dim i0 As Integer = asdfasdfasdf(p_count).index
+                        Dim i0 As Integer = box_boundry(p_count).index
                         center_east = Globals.cs_curves_array(i0).center.east
                         center_north = Globals.cs_curves_array(i0).center.north
                         pt_east = Globals.cs_curves_array(i0).pt.east
@@ -503,11 +503,11 @@ Partial Public Class Aerial_View
                 ' Hatching needs a closed boundary, a positive area and a hatch other than -1. The
                 ' fill uses the points from the last run only, on a transparent background, so the
                 ' lines underneath still show.
-                If Globals.feature_array(feature)(pt_count)(boundry).closed_boundry Then
-                    If Globals.feature_array(feature)(pt_count)(boundry).area > 0 Then
-                        If Globals.feature_array(feature)(pt_count)(boundry).hatch <> -1 Then
+                If Globals.feature_array(feature)(section)(boundry).closed_boundry Then
+                    If Globals.feature_array(feature)(section)(boundry).area > 0 Then
+                        If Globals.feature_array(feature)(section)(boundry).hatch <> -1 Then
                             ' The hatch value is cast straight to HatchStyle.
-                            hatchBrush = New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(pt_count)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(pt_count)(boundry).color, Color.Transparent)
+                            hatchBrush = New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(section)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(section)(boundry).color, Color.Transparent)
                             aer_box.FillPolygon(hatchBrush, points)
                         End If
                     End If
@@ -535,19 +535,19 @@ Partial Public Class Aerial_View
                     name = Globals.feature_array(feature).get_boundry_name(boundry)
 
                     aer_box.DrawString(name, legend_font, point_number_brush, legend_left, legend_top)
-                    If Globals.feature_array(feature)(pt_count)(boundry).closed_boundry Then
-                        If Globals.feature_array(feature)(pt_count)(boundry).hatch = -1 Then
-                            q = New Pen(Globals.feature_array(feature)(pt_count)(boundry).color, Globals.feature_array(feature)(pt_count)(boundry).pen_width)
+                    If Globals.feature_array(feature)(section)(boundry).closed_boundry Then
+                        If Globals.feature_array(feature)(section)(boundry).hatch = -1 Then
+                            q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
                             ' Offsets are in inches through DpiX/DpiY: the sample runs from 1.5 to
                             ' 2.5 inches right of the name, and the area text starts at 3 inches.
                             aer_box.DrawLine(q, CInt(legend_left + aer_box.DpiX * 1.5), CInt(legend_top + aer_box.DpiY * 0.1), CInt(legend_left + 2.5 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.1))
                         Else
-                            Dim hb As New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(pt_count)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(pt_count)(boundry).color, Color.Transparent)
+                            Dim hb As New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(section)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(section)(boundry).color, Color.Transparent)
                             aer_box.FillRectangle(hb, CInt(legend_left + aer_box.DpiX * 1.5), CInt(legend_top + aer_box.DpiY * 0.02), aer_box.DpiX, CInt(aer_box.DpiY * 0.1))
                         End If
                         ' dec_string supplies the decimal places. With "00", an area of 1234.567
                         ' shows as 1234.57.
-                        name = "Area = " & Format(Globals.feature_array(feature)(pt_count)(boundry).area, "#0." & Globals.job.dec_string)
+                        name = "Area = " & Format(Globals.feature_array(feature)(section)(boundry).area, "#0." & Globals.job.dec_string)
                         If Globals.job.units = e_unittype.Feet Then
                             name += " sq Feet"
                         Else
@@ -555,7 +555,7 @@ Partial Public Class Aerial_View
                         End If
                         aer_box.DrawString(name, legend_font, point_number_brush, CInt(legend_left + aer_box.DpiX * 3), CInt(legend_top))
                     Else
-                        q = New Pen(Globals.feature_array(feature)(pt_count)(boundry).color, Globals.feature_array(feature)(pt_count)(boundry).pen_width)
+                        q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
                         aer_box.DrawLine(q, CInt(legend_left + aer_box.DpiX * 1.5), CInt(legend_top + aer_box.DpiY * 0.1), CInt(legend_left + 2.5 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.1))
                     End If
 
@@ -574,16 +574,16 @@ Partial Public Class Aerial_View
                     name = Globals.feature_array(feature).get_boundry_name(boundry)
 
                     aer_box.DrawString(name, legend_font, point_number_brush, legend_left, legend_top)
-                    If Globals.feature_array(feature)(pt_count)(boundry).closed_boundry Then
-                        If Globals.feature_array(feature)(pt_count)(boundry).hatch = -1 Then
-                            q = New Pen(Globals.feature_array(feature)(pt_count)(boundry).color, Globals.feature_array(feature)(pt_count)(boundry).pen_width)
+                    If Globals.feature_array(feature)(section)(boundry).closed_boundry Then
+                        If Globals.feature_array(feature)(section)(boundry).hatch = -1 Then
+                            q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
                             aer_box.DrawLine(q, CInt(legend_left), CInt(legend_top + aer_box.DpiY * 0.2), CInt(legend_left + 1 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.2))
                         Else
-                            Dim hb As New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(pt_count)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(pt_count)(boundry).color, Color.Transparent)
+                            Dim hb As New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(section)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(section)(boundry).color, Color.Transparent)
                             aer_box.FillRectangle(hb, legend_left, CInt(legend_top + aer_box.DpiY * 0.2), aer_box.DpiX, CInt(aer_box.DpiY * 0.1))
                         End If
 
-                        name = "Area = " & Format(Globals.feature_array(feature)(pt_count)(boundry).area, "#0." & Globals.job.dec_string)
+                        name = "Area = " & Format(Globals.feature_array(feature)(section)(boundry).area, "#0." & Globals.job.dec_string)
                         If Globals.job.units = e_unittype.Feet Then
                             name += " sq Feet"
                         Else
@@ -595,7 +595,7 @@ Partial Public Class Aerial_View
                         ' DPI that is 67 and 24 pixels.
                         legend_top = legend_top + CInt(aer_box.DpiY * 0.45)
                     Else
-                        q = New Pen(Globals.feature_array(feature)(pt_count)(boundry).color, Globals.feature_array(feature)(pt_count)(boundry).pen_width)
+                        q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
                         aer_box.DrawLine(q, CInt(legend_left), CInt(legend_top + aer_box.DpiY * 0.2), CInt(legend_left + 1 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.2))
                     End If
 

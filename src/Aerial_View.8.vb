@@ -63,7 +63,7 @@ Partial Public Class Aerial_View
         Dim y As Int32
         Dim delta As Double
         Dim delta_2 As Double
-        Dim boundry_array As c_boundry
+        Dim print_boundry As c_boundry
         Dim temp_double As Double
         Dim half As Int32
         Dim quarter As Int32
@@ -561,25 +561,25 @@ Partial Public Class Aerial_View
             For i = 0 To Globals.aerial_boundry_array.UBound
                 s_f = Globals.aerial_boundry_array(i).feature
                 s_b = Globals.aerial_boundry_array(i).boundry
-                boundry_array = feature_array(s_f)(0)(s_b)
+                print_boundry = feature_array(s_f)(0)(s_b)
                 add_point = False
                 j = -1
 
 
-                For k = 0 To boundry_array.UBound_points
+                For k = 0 To print_boundry.UBound_points
                     ' A new pen is made for each point, from the boundary's color and width.
                     pn.Dispose()
-                    pn = New Pen(boundry_array.color, boundry_array.pen_width * p.DpiX / pen_width)
+                    pn = New Pen(print_boundry.color, print_boundry.pen_width * p.DpiX / pen_width)
                     ' A line_break ends the current run: it is drawn and j is reset, so the next
                     ' point shrinks v_p_array to one element and starts again.
-                    If boundry_array(k).segment = e_feature_point_type.line_break Then
+                    If print_boundry(k).segment = e_feature_point_type.line_break Then
                         If j > 0 Then
                             p.DrawLines(pn, v_p_array)
                         End If
                         j = -1
 
-                    ElseIf boundry_array(k).segment = e_feature_point_type.point Then
-                        p_f = boundry_array(k).index
+                    ElseIf print_boundry(k).segment = e_feature_point_type.point Then
+                        p_f = print_boundry(k).index
                         y_b = y_0 + (p_sf * (box_north_max - cs_array(p_f).north))
                         x_b = x_0 + (p_sf * (cs_array(p_f).east - box_east_min))
                         j = j + 1
@@ -588,8 +588,8 @@ Partial Public Class Aerial_View
                         ReDim Preserve v_p_array(j)
                         v_p_array(j).X = x_b
                         v_p_array(j).Y = y_b
-                    ElseIf boundry_array(k).segment = e_feature_point_type.curve_CW Then
-                        c_f = boundry_array(k).index
+                    ElseIf print_boundry(k).segment = e_feature_point_type.curve_CW Then
+                        c_f = print_boundry(k).index
                         center_x = cs_curves_array(c_f).center.east
                         center_y = cs_curves_array(c_f).center.north
                         start_x = cs_curves_array(c_f).pc.east
@@ -617,8 +617,8 @@ Partial Public Class Aerial_View
                             v_p_array(j).X = xb
                             v_p_array(j).Y = yb
                         Next
-                    ElseIf boundry_array(k).segment = e_feature_point_type.curve_CCW Then
-                        c_f = boundry_array(k).index
+                    ElseIf print_boundry(k).segment = e_feature_point_type.curve_CCW Then
+                        c_f = print_boundry(k).index
                         center_x = cs_curves_array(c_f).center.east
                         center_y = cs_curves_array(c_f).center.north
                         start_x = cs_curves_array(c_f).pt.east
@@ -1491,32 +1491,32 @@ Partial Public Class Aerial_View
                 s_f = Globals.aerial_boundry_array(i).feature
                 s_b = Globals.aerial_boundry_array(i).boundry
                 ' Boundary points are read through index 0, the same as in the box layout.
-                boundry_array = feature_array(s_f)(0)(s_b)
+                print_boundry = feature_array(s_f)(0)(s_b)
                 add_point = False
                 j = -1
 
 
-                For k = 0 To boundry_array.UBound_points
+                For k = 0 To print_boundry.UBound_points
                     pn.Dispose()
-                    pn = New Pen(boundry_array.color, boundry_array.pen_width * p.DpiX / pen_width)
+                    pn = New Pen(print_boundry.color, print_boundry.pen_width * p.DpiX / pen_width)
                     ' The run rules match the box layout: a break draws the run and the next point
                     ' starts a new array.
-                    If boundry_array(k).segment = e_feature_point_type.line_break Then
+                    If print_boundry(k).segment = e_feature_point_type.line_break Then
                         If j > 0 Then
                             p.DrawLines(pn, v_p_array)
                         End If
                         j = -1
 
-                    ElseIf boundry_array(k).segment = e_feature_point_type.point Then
-                        p_f = boundry_array(k).index
+                    ElseIf print_boundry(k).segment = e_feature_point_type.point Then
+                        p_f = print_boundry(k).index
                         y_b = y_0 + (p_sf * (north_max - cs_array(p_f).north))
                         x_b = x_0 + (p_sf * (cs_array(p_f).east - east_min))
                         j = j + 1
                         ReDim Preserve v_p_array(j)
                         v_p_array(j).X = x_b
                         v_p_array(j).Y = y_b
-                    ElseIf boundry_array(k).segment = e_feature_point_type.curve_CW Then
-                        c_f = boundry_array(k).index
+                    ElseIf print_boundry(k).segment = e_feature_point_type.curve_CW Then
+                        c_f = print_boundry(k).index
                         center_x = cs_curves_array(c_f).center.east
                         center_y = cs_curves_array(c_f).center.north
                         start_x = cs_curves_array(c_f).pc.east
@@ -1537,8 +1537,8 @@ Partial Public Class Aerial_View
                             v_p_array(j).X = xb
                             v_p_array(j).Y = yb
                         Next
-                    ElseIf boundry_array(k).segment = e_feature_point_type.curve_CCW Then
-                        c_f = boundry_array(k).index
+                    ElseIf print_boundry(k).segment = e_feature_point_type.curve_CCW Then
+                        c_f = print_boundry(k).index
                         center_x = cs_curves_array(c_f).center.east
                         center_y = cs_curves_array(c_f).center.north
                         start_x = cs_curves_array(c_f).pt.east
