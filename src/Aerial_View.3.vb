@@ -812,7 +812,7 @@ skip_select_draw:
                 ' The north arrow always sits at the top-right corner, one border in from the
                 ' form's outer width, with the N one text height down.
                 xs = Me.Width - border
-                y_s = CInt(border)
+                y_s = border
                 arrow_x = xs - textwidth
                 arrow_y = y_s + txt_height
 

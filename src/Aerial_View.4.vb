@@ -197,7 +197,7 @@ Partial Public Class Aerial_View
                             End If
                         End If
                         p1 = New Pen(Globals.sel_line_array(i0).color)
-                        g.DrawLine(p1, e0, CInt(n0), e, CInt(n))
+                        g.DrawLine(p1, e0, n0, e, n)
                     Next
                 End If
                 '***************************************************************************************************** end line segment test*
@@ -553,7 +553,7 @@ Partial Public Class Aerial_View
                         Else
                             name += " sq Meters"
                         End If
-                        aer_box.DrawString(name, legend_font, point_number_brush, CInt(legend_left + aer_box.DpiX * 3), CInt(legend_top))
+                        aer_box.DrawString(name, legend_font, point_number_brush, CInt(legend_left + aer_box.DpiX * 3), legend_top)
                     Else
                         q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
                         aer_box.DrawLine(q, CInt(legend_left + aer_box.DpiX * 1.5), CInt(legend_top + aer_box.DpiY * 0.1), CInt(legend_left + 2.5 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.1))
@@ -577,7 +577,7 @@ Partial Public Class Aerial_View
                     If Globals.feature_array(feature)(section)(boundry).closed_boundry Then
                         If Globals.feature_array(feature)(section)(boundry).hatch = -1 Then
                             q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
-                            aer_box.DrawLine(q, CInt(legend_left), CInt(legend_top + aer_box.DpiY * 0.2), CInt(legend_left + 1 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.2))
+                            aer_box.DrawLine(q, legend_left, CInt(legend_top + aer_box.DpiY * 0.2), CInt(legend_left + 1 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.2))
                         Else
                             Dim hb As New System.Drawing.Drawing2D.HatchBrush(CType(Globals.feature_array(feature)(section)(boundry).hatch, HatchStyle), Globals.feature_array(feature)(section)(boundry).color, Color.Transparent)
                             aer_box.FillRectangle(hb, legend_left, CInt(legend_top + aer_box.DpiY * 0.2), aer_box.DpiX, CInt(aer_box.DpiY * 0.1))
@@ -590,13 +590,13 @@ Partial Public Class Aerial_View
                             name += " sq Meters"
                         End If
 
-                        aer_box.DrawString(name, legend_font, point_number_brush, CInt(legend_left), CInt(legend_top + aer_box.DpiY * 0.3))
+                        aer_box.DrawString(name, legend_font, point_number_brush, legend_left, CInt(legend_top + aer_box.DpiY * 0.3))
                         ' A closed entry takes 0.45 + 0.25 inch and an open one 0.25 inch. At 96
                         ' DPI that is 67 and 24 pixels.
                         legend_top = legend_top + CInt(aer_box.DpiY * 0.45)
                     Else
                         q = New Pen(Globals.feature_array(feature)(section)(boundry).color, Globals.feature_array(feature)(section)(boundry).pen_width)
-                        aer_box.DrawLine(q, CInt(legend_left), CInt(legend_top + aer_box.DpiY * 0.2), CInt(legend_left + 1 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.2))
+                        aer_box.DrawLine(q, legend_left, CInt(legend_top + aer_box.DpiY * 0.2), CInt(legend_left + 1 * aer_box.DpiX), CInt(legend_top + aer_box.DpiY * 0.2))
                     End If
 
                     legend_top = legend_top + CInt(aer_box.DpiY * 0.25)
