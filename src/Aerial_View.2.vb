@@ -286,7 +286,7 @@ Partial Public Class Aerial_View
                 g.DrawImage(aer_box_bm, 0, 0)
             Else
                 If highlight_changed Or aer_box_points_bm Is Nothing Then 'highlight changed
-                    'fix deslection bug
+                    ' rebuilt from the background, so a deselected item loses its highlight
                     create_box_high_bitmap()
                     render_aer_box_high_image()
                     g.DrawImage(aer_box_points_bm, 0, 0)
