@@ -40,15 +40,15 @@ Partial Public Class Aerial_View
                     ' Only lines whose origin is aerial belong to this view.
                     If Globals.sel_line_dir_array(i0).origion = line_origion.aerial Then
                         angle_in_radians = Globals.sel_line_dir_array(i0).direction * Math.PI / 180
-                        ' A zero-length entry ends the loop, so no later direction line in the
-                        ' array is drawn either.
-                        If Globals.sel_line_dir_array(i0).length = 0 Then Exit For
+                        ' A zero-length entry is skipped; later direction lines are still drawn.
+                        If Globals.sel_line_dir_array(i0).length = 0 Then Continue For
                         ' One point has no extent to scale, so direction lines use a fixed
                         ' 10000-pixel length that runs off the form.
                         dir_line_end_east = j + CInt(Math.Sin(angle_in_radians) * 10000)
                         dir_line_end_north = k - CInt(Math.Cos(angle_in_radians) * 10000)
                         p1 = New Pen(Globals.sel_line_dir_array(i0).color)
                         g.DrawLine(p1, j, k, dir_line_end_east, dir_line_end_north)
+                        p1.Dispose()
                     End If
                 Next
             Case Else
@@ -198,6 +198,7 @@ Partial Public Class Aerial_View
                         End If
                         p1 = New Pen(Globals.sel_line_array(i0).color)
                         g.DrawLine(p1, e0, n0, e, n)
+                        p1.Dispose()
                     Next
                 End If
                 '***************************************************************************************************** end line segment test*
@@ -218,8 +219,8 @@ Partial Public Class Aerial_View
                             dir_line_start_east = CInt(e_0 + aerial_all_sf * (Globals.cs_array(Globals.sel_line_dir_array(i0).start_point).east - Globals.east_min))
                             dir_line_start_north = CInt(n_0 + aerial_all_sf * (Globals.north_max - Globals.cs_array(Globals.sel_line_dir_array(i0).start_point).north))
                             angle_in_radians = Globals.sel_line_dir_array(i0).direction * Math.PI / 180
-                            ' As above, a zero length stops the rest of the array from drawing.
-                            If Globals.sel_line_dir_array(i0).length = 0 Then Exit For
+                            ' As above, a zero-length entry is skipped.
+                            If Globals.sel_line_dir_array(i0).length = 0 Then Continue For
                             ' Sin gives east and Cos gives north for an azimuth measured clockwise
                             ' from north. North is subtracted because screen Y runs down. Example:
                             ' direction 90, length 50, sf 2 ends 100 pixels to the east on the
@@ -228,6 +229,7 @@ Partial Public Class Aerial_View
                             dir_line_end_north = dir_line_start_north - CInt(Math.Cos(angle_in_radians) * aerial_all_sf * Globals.sel_line_dir_array(i0).length)
                             p1 = New Pen(Globals.sel_line_dir_array(i0).color)
                             g.DrawLine(p1, dir_line_start_east, dir_line_start_north, dir_line_end_east, dir_line_end_north)
+                            p1.Dispose()
                             angle_in_radians = Globals.sel_line_dir_array(i0).direction - 180
                             draw_line_at_direction(g, Globals.sel_line_dir_array(i0).color, dir_line_end_east, dir_line_end_north, 8, angle_in_radians - 25, False)
                             draw_line_at_direction(g, Globals.sel_line_dir_array(i0).color, dir_line_end_east, dir_line_end_north, 8, angle_in_radians + 25, False)
