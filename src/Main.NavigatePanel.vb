@@ -124,6 +124,7 @@ Partial Public Class Main
 
     Sub draw_navigate_panel()
 
+        If g IsNot Nothing Then g.Dispose()
         g = Nothing
         ' Panel Graphics from CreateGraphics are not retained by the control. Anything drawn here
         ' is lost on repaint, which is why Paint redraws from the cached bitmaps.
@@ -273,6 +274,8 @@ Partial Public Class Main
 
     Sub create_nav_bitmap()
 
+        If nav IsNot Nothing Then nav.Dispose()
+        If nav_bm IsNot Nothing Then nav_bm.Dispose()
         nav_bm = Nothing
         ' Resized to the panel's current size on every rebuild. The format has no alpha channel.
         nav_bm = New Bitmap(Panel1.Width, Panel1.Height, Imaging.PixelFormat.Format32bppRgb)
@@ -526,6 +529,8 @@ Partial Public Class Main
 
     Sub create_high_bitmap()
 
+        If nav_high IsNot Nothing Then nav_high.Dispose()
+        If nav_high_bm IsNot Nothing Then nav_high_bm.Dispose()
         nav_high_bm = Nothing
         ' The highlights are drawn on a copy so that nav_bm stays unmarked and can be reused when
         ' the highlights change.
