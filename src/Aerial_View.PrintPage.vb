@@ -93,7 +93,7 @@ Partial Public Class Aerial_View
         Dim en_y_2 As Int32
         Dim angle_x As Double
         Dim angle_y As Double
-        Dim bool_1 As Boolean
+        Dim arc_from_point_2 As Boolean
         Dim arrow_x As Int32
         Dim arrow_y As Int32
         Dim arrow_center_x As Int32
@@ -1214,22 +1214,22 @@ Partial Public Class Aerial_View
                             temp_double = angle_y - angle_x
                             If temp_double < 0 Then temp_double = temp_double + 360
                             ' With inside, the swept angle is folded so it never exceeds 180, and
-                            ' bool_1 records which ray it starts from.
+                            ' arc_from_point_2 records which ray it starts from.
                             If Globals.dim_array(i).offset_dir = Dimension.e_dim_offset_dir.inside Then
                                 If temp_double > 180 Then
                                     temp_double = 360 - temp_double
-                                    bool_1 = False
+                                    arc_from_point_2 = False
                                 Else
-                                    bool_1 = True
+                                    arc_from_point_2 = True
                                 End If
                             ElseIf temp_double < 180 Then
-                                ' bool_1 False means the arc starts on the point-3 ray. Example:
+                                ' arc_from_point_2 False means the arc starts on the point-3 ray. Example:
                                 ' rays at 30 and 100 with a 290-degree sweep start at 100 and run
                                 ' to 390, which is the 30 ray.
                                 temp_double = 360 - temp_double
-                                bool_1 = False
+                                arc_from_point_2 = False
                             Else
-                                bool_1 = True
+                                arc_from_point_2 = True
                             End If
                             'store angle in text1
                             Select Case Globals.job.angle_type
@@ -1275,7 +1275,7 @@ Partial Public Class Aerial_View
                             End If
 
                             'get angle of line
-                            If bool_1 Then
+                            If arc_from_point_2 Then
                                 Globals.cs_array.inverse.pair(Globals.dim_array(i).point_1, Globals.dim_array(i).point_2)
                             Else
                                 Globals.cs_array.inverse.pair(Globals.dim_array(i).point_1, Globals.dim_array(i).point_3)
@@ -2060,20 +2060,20 @@ Partial Public Class Aerial_View
                             angle_y = Globals.cs_array.inverse.direction
                             temp_double = angle_y - angle_x
                             If temp_double < 0 Then temp_double = temp_double + 360
-                            ' inside keeps the swept angle at 180 or less, and bool_1 records
+                            ' inside keeps the swept angle at 180 or less, and arc_from_point_2 records
                             ' which ray the arc starts from.
                             If Globals.dim_array(i).offset_dir = Dimension.e_dim_offset_dir.inside Then
                                 If temp_double > 180 Then
                                     temp_double = 360 - temp_double
-                                    bool_1 = False
+                                    arc_from_point_2 = False
                                 Else
-                                    bool_1 = True
+                                    arc_from_point_2 = True
                                 End If
                             ElseIf temp_double < 180 Then
                                 temp_double = 360 - temp_double
-                                bool_1 = False
+                                arc_from_point_2 = False
                             Else
-                                bool_1 = True
+                                arc_from_point_2 = True
                             End If
                             'store angle in text1
                             Select Case Globals.job.angle_type
@@ -2116,7 +2116,7 @@ Partial Public Class Aerial_View
                             End If
 
                             'get angle of line
-                            If bool_1 Then
+                            If arc_from_point_2 Then
                                 Globals.cs_array.inverse.pair(Globals.dim_array(i).point_1, Globals.dim_array(i).point_2)
                             Else
                                 Globals.cs_array.inverse.pair(Globals.dim_array(i).point_1, Globals.dim_array(i).point_3)
