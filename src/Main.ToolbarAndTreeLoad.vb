@@ -756,20 +756,9 @@ Partial Public Class Main
         Dim number As Integer = 0
 
         number = feature_array(index).UBound_boundrys + 1
-        ' With no boundaries the child rows under that feature are removed and the routine
-        ' returns.
-        If number = 0 Then
-            If n_3 <> -1 Then
-                TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).Nodes(n_3).Nodes.Clear()
-            ElseIf n_2 <> -1 Then
-                TreeView1.Nodes(n_0).Nodes(n_1).Nodes(n_2).Nodes.Clear()
-            Else
-                TreeView1.Nodes(n_0).Nodes(n_1).Nodes.Clear()
-            End If
-            Exit Sub
-        End If
         ' -1 in n_2 or n_3 selects how deep the parent row sits. Only the two-level form writes
-        ' the boundary names; the deeper forms only set the number of child rows.
+        ' the boundary names; the deeper forms only set the number of child rows. With no
+        ' boundaries every child row is removed.
         If n_3 = -1 Then
             If n_2 = -1 Then
                 n1 = TreeView1.Nodes(n_0).Nodes(n_1).GetNodeCount(False)
