@@ -303,20 +303,17 @@ Partial Public Class Main
                     End If
                 Else
                     If RB_text_new.Checked = True Then
-                    dim_array(dim_array.UBound).form = Dimension.e_dim_form.profile
-                    dim_array(dim_array.UBound).current_feature = profile_view_form.current_feature
+                        dim_array(dim_array.UBound).current_feature = profile_view_form.current_feature
 
-                    Select Case profile_view_form.current_profile_type
-                        Case e_feature_type.profile_inverse
+                        Select Case profile_view_form.current_profile_type
+                            Case e_feature_type.profile_inverse
 
-                        Case e_feature_type.profile_plane
+                            Case e_feature_type.profile_plane
 
-                        Case e_feature_type.profile_stations
-                            dim_array(dim_array.UBound).station = profile_view_form.station_index
-                    End Select
-                    End If
+                            Case e_feature_type.profile_stations
+                                dim_array(dim_array.UBound).station = profile_view_form.station_index
+                        End Select
 
-                    If RB_text_new.Checked = True Then
                         index = profile_temp_array.UBound
                         dim_array(dim_array.UBound).form = Dimension.e_dim_form.profile
                         ' The profile position takes north and east from the profile view,
