@@ -805,8 +805,8 @@ Partial Public Class Main
         save_backsight = backsight
 
         ' Reads the preview in aerial_temp_array(0) and the elevation and comment boxes as they
-        ' stand.
-        t_save_new_point()
+        ' stand. A failed save has cleared the traverse, which stays cleared.
+        If t_save_new_point() = -1 Then Exit Sub
 
         ' Clearing the foresight also resets line1, line2 and the distance and elevation values
         ' for the next shot.
@@ -829,28 +829,34 @@ Partial Public Class Main
 
     Private Sub t_Save_Advance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles t_Save_Advance.Click
         Dim save_occupied As Integer
+        Dim saved As Integer
         save_occupied = occupied
-        t_save_new_point()
+        saved = t_save_new_point()
+        ' A failed save has cleared the traverse, which stays cleared.
+        If saved = -1 Then Exit Sub
 
         t_foresight_valid = False
 
         point_changed = True
 
         t_occupied_valid = False
-        ' After a save that appends, the new point is the last element. It becomes the occupied
-        ' point and the old occupied point becomes the backsight.
-        occupied = cs_array.UBound
+        ' The saved point, appended or overwritten, becomes the occupied point and the old
+        ' occupied point becomes the backsight.
+        occupied = saved
         t_occupied_valid = True
         backsight = save_occupied
         t_backsight_valid = True
     End Sub
 
-    Public Sub t_save_new_point()
+    ''' <summary>
+    ''' Returns the index of the saved point, or -1 when the save failed.
+    ''' </summary>
+    Public Function t_save_new_point() As Integer
         Select Case ok_to_save_point(job.next_number)
             ' On fail the Clear button resets the whole traverse instead of keeping partial state.
             Case e_save_action.fail ' must clear beter to be clear then start over
                 Clear_Button.PerformClick()
-                Exit Sub
+                Return -1
 
             Case e_save_action.save
                 'adding a node to the array we have to expand the array
@@ -874,6 +880,7 @@ Partial Public Class Main
                 ReDim Preserve points_in_box(cs_array.UBound)  ' if not we have a crash
                 sync_pointnumbers()
                 GroupBox16.Text = "Transverse to " & CStr(job.next_number)
+                Return i
             Case e_save_action.overwrite
                 Dim i As Integer
                 ' Finds the existing point that carries next_number so its data is replaced in
@@ -895,8 +902,9 @@ Partial Public Class Main
                 ReDim Preserve high_light_points(cs_array.UBound)
                 ReDim Preserve points_in_box(cs_array.UBound)  ' if not we have a crash
                 GroupBox16.Text = "Transverse to " & CStr(job.next_number)
+                Return i
         End Select
-    End Sub
+    End Function
 
 
 

@@ -203,6 +203,31 @@ Public Class CogoTests
     End Sub
 
     <Fact>
+    Public Sub Transverse_onto_a_used_number_is_cleared_when_refused_and_occupies_the_point_it_overwrites()
+        job.next_number = 2
+        Dim saves() As Button = {m.t_Save_Stay, m.t_Save_Advance, m.t_Save_Advance}
+        Dim answers() As String = {"No", "No", "Yes"}
+        For i As Integer = 0 To 2
+            m.COGO = Main.e_cogo.transverse
+            pick(0, 3)
+            m.Angletextbox_fs.degree = 90
+            m.Activate()
+            m.TextBox11.Text = "40"
+            m.t_Button_for_focus.Focus()
+            m.TextBox12.Text = "100"
+            m.t_Button_for_focus.Focus()
+            pending.Enqueue(click(answers(i)))
+            saves(i).PerformClick()
+            If answers(i) = "No" Then
+                Assert.False(m.Clear_Button.Visible)
+                assert_point(1, 2, 1000, 1100, 100)
+            End If
+        Next
+        assert_point(1, 2, 1000, 1040, 100)
+        Assert.Equal("Direction 270.00" & Chr(176), m.Label98.Text)
+    End Sub
+
+    <Fact>
     Public Sub Rotate_turns_every_point_and_curve_about_the_anchor_after_a_translation()
         cs_curves_array.UBound = 0
         cs_curves_array(0).center.north = 1000
