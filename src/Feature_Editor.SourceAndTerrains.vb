@@ -237,7 +237,8 @@ skipload:
                     End If
                 End If
 
-                If feature_array(s_f).type = e_feature_type.profile_inverse Then
+                ' The offset belongs to a boundary, so it is shown only while one is selected.
+                If feature_array(s_f).type = e_feature_type.profile_inverse And s_s <> -1 And s_b <> -1 Then
                     Label11.Visible = True
                     ' While the offset is being typed, the text box is not overwritten from the
                     ' stored value.

@@ -456,6 +456,27 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub An_inverse_profile_shows_no_offset_once_its_boundary_is_unselected()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            two_features(False)
+            feature_array(0).type = e_feature_type.profile_inverse
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            Assert.True(fe.TextBox9.Visible)
+            fe.ListView_Boundrys.Items(0).Selected = False
+            point_changed = True
+            frm.refresh_views()
+            Assert.False(fe.TextBox9.Visible)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Enter_on_the_edit_tab_puts_a_new_name_in_the_tree_at_once()
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
