@@ -557,6 +557,51 @@ Public Class TinTests
         End Try
     End Sub
 
+    Private Shared Function has_red(ByVal bm As Drawing.Bitmap) As Boolean
+        For x As Integer = 0 To bm.Width - 1
+            For y As Integer = 0 To bm.Height - 1
+                If bm.GetPixel(x, y).ToArgb = Drawing.Color.Red.ToArgb Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub Contour_view_draws_and_prints_a_shown_boundary_of_an_arc()
+        Dim frm As Main = start_main()
+        Dim page As New Drawing.Bitmap(850, 1100)
+        page.SetResolution(100, 100)
+        Try
+            add_square("Base", 100.5, 0.1)
+            ' A quarter circle of radius 30 about the centre, clockwise from north.
+            cs_curves_array.UBound = 0
+            Dim c As c_curve = cs_curves_array(0)
+            c.center.north = 50 : c.center.east = 50 : c.pc.north = 80 : c.pc.east = 50 : c.degree = 90
+            feature_array.UBound = 0
+            feature_array(0).UBound_sections = 0
+            feature_array(0).UBound_boundrys = 0
+            feature_array(0)(0)(0).color = Drawing.Color.Red
+            feature_array(0)(0)(0).UBound_points = 0
+            feature_array(0)(0)(0)(0).segment = e_feature_point_type.curve_CW
+            TIN_aerial_boundry_array.UBound = 0
+            TIN_aerial_boundry_array(0).feature = 0 : TIN_aerial_boundry_array(0).boundry = 0
+            Dim cv As Contour_View = contour_view(frm)
+            Assert.True(has_red(CType(GetType(Contour_View).GetField("contour_feature_bm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), Drawing.Bitmap)))
+            Dim doc As Drawing.Printing.PrintDocument = cv.PrintDocument1
+            Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
+            CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
+            GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
+            doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
+                GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
+            End Using
+            Assert.True(has_red(page))
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Contour_view_labels_the_index_contours_of_a_fractional_interval()
         Dim frm As Main = start_main()
