@@ -143,9 +143,9 @@ Partial Public Class Aerial_View
                                 j0 += 1
                             Next
                             ' p still holds the temp-color pen set above, so this boundary is
-                            ' drawn in the temp color. DrawLines needs at least two points, so the
-                            ' boundary must hold two or more.
-                            g.DrawLines(p, points)
+                            ' drawn in the temp color. DrawLines needs at least two points, so a
+                            ' boundary of fewer is not drawn.
+                            If j0 > 1 Then g.DrawLines(p, points)
                         End If
                     End If
                 End If

@@ -125,7 +125,7 @@ Partial Public Class Aerial_View
                                     points(point_count).Y = sy
                                     point_count += 1
                                 Next
-                                g.DrawLines(pn_sel, points)
+                                If point_count > 1 Then g.DrawLines(pn_sel, points)
                         End Select
                     End If
 

@@ -791,7 +791,8 @@ Partial Public Class Main
                 Next
 
                 selectPen = New Pen(job.color.temp)
-                g.DrawLines(selectPen, ppoints)
+                ' DrawLines needs two points, so a boundary of fewer is not drawn.
+                If j > 1 Then g.DrawLines(selectPen, ppoints)
             End If
         End If
 

@@ -186,6 +186,37 @@ Public Class ViewTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub An_inverse_profile_of_one_point_shown_in_the_profile_view_leaves_the_plan_views_drawn()
+        Dim frm As Main = main_with_grid(2, 2)
+        Try
+            frm.menu_AerialView.PerformClick()
+            frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
+            center_box_north = 1005 : center_box_east = 5005
+            frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
+            frm.menu_Navigate.PerformClick()
+            feature_array.UBound = 0
+            feature_array(0).name = "P0"
+            feature_array(0).type = e_feature_type.profile_inverse
+            feature_array(0).UBound_sections = 0
+            feature_array(0).UBound_boundrys = 0
+            feature_array(0)(0)(0).UBound_points = 0
+            frm.load_features()
+            frm.parse_node(frm.TreeView1.Nodes(5).Nodes(0).Nodes(0))
+            frm.update_tree()
+            frm.menu_ProfileView.PerformClick()
+            Assert.True(inverse_valid)
+            ' A point picked, as a COGO command marks it.
+            ReDim selected_points(cs_array.UBound)
+            frm.refresh_views()
+            frm.draw_navigate_panel()
+            aerial_view_form.tb_All.PerformClick()
+            aerial_view_form.tb_Box.PerformClick()
+        Finally
+            close_main(frm)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' No printer is installed here, so the page goes to a bitmap, for a printer that Mono's print
     ''' service is told of.
