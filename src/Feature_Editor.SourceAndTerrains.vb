@@ -10,8 +10,8 @@ Partial Public Class Feature_Editor
         Dim load_needed As Boolean = True
 
         ' A repeat of the same load type may skip the rebuild. All rebuilds only when an edit
-        ' point changed, Curves never rebuilds, Selected always rebuilds. Box is never recorded in
-        ' last_source_feature, so this check never skips a Box load.
+        ' point changed, Curves never rebuilds, Selected always rebuilds. Box has no case here, so
+        ' this check never skips a Box load.
         If current_load = last_load_feature Then 'same load as last time
             Select Case last_source_feature
                 Case e_feature_source.all
@@ -39,6 +39,7 @@ Partial Public Class Feature_Editor
         If RB_All.Checked Then last_source_feature = e_feature_source.all
         If RB_Curves.Checked Then last_source_feature = e_feature_source.curves
         If RB_Selected.Checked Then last_source_feature = e_feature_source.selected
+        If RB_Box.Checked Then last_source_feature = e_feature_source.box
 
         ProgressBar1.Visible = True
         ListView_Source.BeginUpdate()

@@ -477,6 +477,29 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub Going_back_from_Box_Points_to_All_Points_lists_all_the_points_again()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            two_features(False)
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.ListView_Boundrys.Items(0).Selected = True
+            Assert.Equal(4, fe.ListView_Source.Items.Count)
+            ' The navigate box holds the first point only.
+            calc_terrain_array()
+            points_in_box = New Boolean() {True, False, False, False}
+            fe.RB_Box.Checked = True
+            Assert.Equal(1, fe.ListView_Source.Items.Count)
+            fe.RB_All.Checked = True
+            Assert.Equal(4, fe.ListView_Source.Items.Count)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Enter_on_the_edit_tab_puts_a_new_name_in_the_tree_at_once()
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
