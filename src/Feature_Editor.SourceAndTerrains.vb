@@ -390,8 +390,8 @@ skipload:
         End If
         If ListView_Destination.Items.Count > 0 Then Button_Point_Remove.Enabled = True
 
-        ' Data is written back only when both a section and a boundary are selected.
-        If Not (s_s = -1 Or s_b = -1) Then
+        ' Data is written back only when a section is selected and, except for a plane, a boundary.
+        If s_s <> -1 And (s_b <> -1 Or current_load = e_current_load.plane) Then
             Select Case current_load
                 Case e_current_load.plane
                     If ListView_Destination.Items.Count = 0 Then
@@ -496,7 +496,7 @@ skipload:
             If feature_array(s_f).type = e_feature_type.profile_stations AndAlso s_s = -1 Then Exit Sub
 
             'calculate only for a properly set closed boundry
-            If feature_array(s_f).UBound_sections <> -1 AndAlso feature_array(s_f).section(s_s).UBound_boundrys <> -1 AndAlso feature_array(s_f).section(s_s).boundry(s_b).closed_boundry Then
+            If s_b <> -1 AndAlso feature_array(s_f).UBound_sections <> -1 AndAlso feature_array(s_f).section(s_s).UBound_boundrys <> -1 AndAlso feature_array(s_f).section(s_s).boundry(s_b).closed_boundry Then
 
                 'abort a calculation that is still running before starting another thread
                 If thread1 Is Nothing Then

@@ -500,6 +500,28 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub A_plane_set_before_any_boundary_is_selected_keeps_its_two_points()
+        Dim frm As Main = start_main()
+        Dim fe As New Feature_Editor
+        Try
+            two_features(False)
+            feature_array(0).type = e_feature_type.profile_plane
+            fe.Show()
+            fe.TabControl1.SelectedIndex = 1
+            fe.ListView_Features.Items(0).Selected = True
+            fe.Button_SetPlane.PerformClick()
+            fe.ListView_Source.Items(1).Selected = True
+            fe.ListView_Source.Items(2).Selected = True
+            fe.Button_Point_Add.PerformClick()
+            Assert.Equal(2, fe.ListView_Destination.Items.Count)
+            Assert.Equal(1, feature_array(0)(0).plane_0)
+            Assert.Equal(2, feature_array(0)(0).plane_1)
+        Finally
+            close_all(fe, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Enter_on_the_edit_tab_puts_a_new_name_in_the_tree_at_once()
         Dim frm As Main = start_main()
         Dim fe As New Feature_Editor
