@@ -2184,8 +2184,8 @@ Public Class Contour_View
 
                 End If
             Next
-            p.DrawLines(pen, pts)
-            If Edit_dialog.ok_to_calculate_area(l_feature, column, l_boundry) Then p.DrawLine(pen, pts(feature_segment), pts(0))
+            If feature_segment > 0 Then p.DrawLines(pen, pts)
+            If feature_segment > 0 And Edit_dialog.ok_to_calculate_area(l_feature, column, l_boundry) Then p.DrawLine(pen, pts(feature_segment), pts(0))
 
             ' Shade closed polys
 

@@ -624,12 +624,16 @@ Public Class TinTests
             c.center.north = 50 : c.center.east = 50 : c.pc.north = 80 : c.pc.east = 50 : c.degree = 90
             feature_array.UBound = 0
             feature_array(0).UBound_sections = 0
-            feature_array(0).UBound_boundrys = 0
+            feature_array(0).UBound_boundrys = 1
             feature_array(0)(0)(0).color = Drawing.Color.Red
             feature_array(0)(0)(0).UBound_points = 0
             feature_array(0)(0)(0)(0).segment = e_feature_point_type.curve_CW
-            TIN_aerial_boundry_array.UBound = 0
+            ' A second shown boundary holding a single point has no line to draw.
+            feature_array(0)(0)(1).UBound_points = 0
+            feature_array(0)(0)(1)(0).segment = e_feature_point_type.point
+            TIN_aerial_boundry_array.UBound = 1
             TIN_aerial_boundry_array(0).feature = 0 : TIN_aerial_boundry_array(0).boundry = 0
+            TIN_aerial_boundry_array(1).feature = 0 : TIN_aerial_boundry_array(1).boundry = 1
             Dim cv As Contour_View = contour_view(frm)
             Assert.True(has_red(CType(GetType(Contour_View).GetField("contour_feature_bm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), Drawing.Bitmap)))
             Dim doc As Drawing.Printing.PrintDocument = cv.PrintDocument1
