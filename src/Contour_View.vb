@@ -1754,7 +1754,7 @@ Public Class Contour_View
                     If selected_TINs Is Nothing Then
                         Continue For
                     End If
-                    If selected_TINs(index) Then
+                    If index < selected_TINs.Length AndAlso selected_TINs(index) Then
                         label = TIN_array(index).name
                         p.DrawString(label, font, brush, x_int, y_int)
                         pen = New Pen(TIN_array(index).color, TIN_array(index).line_width * p.DpiX / pen_divisor)
@@ -1862,7 +1862,7 @@ Public Class Contour_View
                 label_y = y_int
                 y_int = y_int + CInt(p.DpiY * 0.2)
                 For index = 0 To TIN_array.UBound
-                    If selected_TINs Is Nothing OrElse Not selected_TINs(index) Then Continue For
+                    If selected_TINs Is Nothing OrElse index >= selected_TINs.Length OrElse Not selected_TINs(index) Then Continue For
                     label = TIN_array(index).name
                     p.DrawString(label, font, brush, x_int, y_int)
                     pen = New Pen(TIN_array(index).color, TIN_array(index).line_width * p.DpiX / pen_divisor)
