@@ -643,8 +643,11 @@ Public Class Contour_View
         g = Me.CreateGraphics()
 
         ' The scale must be set before any layer renders, since every renderer maps through sf,
-        ' n_0, e_0, n_max and e_min.
+        ' n_0, e_0, n_max and e_min. A changed mapping (a point saved outside the extent, say)
+        ' leaves the TIN and contour layers stale, so it asks for a re-render.
+        Dim old_sf As Double = sf, old_n_max As Double = n_max, old_e_min As Double = e_min
         calc_sf()
+        If sf <> old_sf Or n_max <> old_n_max Or e_min <> old_e_min Then local_box_changed = True
 
         ' If size changes, create buffer bitmap
 

@@ -658,6 +658,34 @@ Public Class TinTests
     End Sub
 
     <Fact>
+    Public Sub Contour_view_redraws_its_contours_at_the_new_scale_when_a_point_widens_the_extent()
+        Dim frm As Main = start_main()
+        Try
+            add_square("Base", 100.5, 0.1)
+            Dim cv As Contour_View = contour_view(frm)
+            ' A point saved far north of the TIN, as a COGO save does: the view's scale shrinks.
+            add_point(300, 50, 100)
+            point_changed = True
+            frm.refresh_views()
+            Dim render As Threading.Thread = CType(GetType(Contour_View).GetField("thread1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), Threading.Thread)
+            If render IsNot Nothing Then render.Join()
+            Dim bm As Drawing.Bitmap = CType(GetType(Contour_View).GetField("redraw_bm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), Drawing.Bitmap)
+            ' The easternmost contour drawn, 110, lies at east 95: the mouse there reads it so.
+            Dim y As Integer = bm.Height - 10
+            Dim back As Integer = bm.GetPixel(bm.Width - 1, y).ToArgb
+            Dim last As Integer = -1
+            For x As Integer = 1 To bm.Width - 1
+                If bm.GetPixel(x, y).ToArgb <> back Then last = x
+            Next
+            mouse(cv, "OnMouseMove", last, y)
+            Assert.Equal(95, Val(frm.SS_East.Text), 0)
+            Assert.Equal(110, Val(frm.SS_Elev.Text), 0)
+        Finally
+            close_all(Nothing, frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Contour_view_labels_the_index_contours_of_a_fractional_interval()
         Dim frm As Main = start_main()
         Try
