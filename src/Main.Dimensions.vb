@@ -668,6 +668,8 @@ Partial Public Class Main
 			Next ptr
 			dim_array.UBound = dim_array.UBound - 1
 		End If
+		' The snapshot of the deleted entry is dropped, so a later restore_old_dimension does nothing.
+		old_dimension = Nothing
 		COGO_clear()
 		COGO_cleared = True
 		file_status = e_file_status.open_dirty

@@ -281,6 +281,28 @@ Public Class CogoTests
     End Sub
 
     <Fact>
+    Public Sub Dimension_deleted_in_edit_is_not_brought_back_by_a_later_clear()
+        m.COGO = Main.e_cogo.dimension
+        m.RB_dim_new.Checked = True
+        pick(0, 1)
+        m.RB_dim_type_line.Checked = True
+        m.Save_Button.PerformClick()
+        m.RB_dim_new.Checked = True
+        pick(2, 3)
+        m.RB_dim_type_line.Checked = True
+        m.Save_Button.PerformClick()
+        m.RB_dim_edit.Checked = True
+        pick(0, 1)
+        m.Button_dim_delete.PerformClick()
+        m.RB_dim_new.Checked = True
+        m.Clear_Button.PerformClick()
+        Assert.Equal(0, dim_array.UBound)
+        Assert.Equal(2, dim_array(0).point_1)
+        Assert.Equal(3, dim_array(0).point_2)
+        Assert.Equal(e_file_status.open_dirty, file_status)
+    End Sub
+
+    <Fact>
     Public Sub Angle_dimension_takes_the_vertex_and_both_arms()
         m.COGO = Main.e_cogo.angle_dimension
         m.RBa_dim_new.Checked = True
