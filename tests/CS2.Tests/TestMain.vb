@@ -69,6 +69,21 @@ Friend Module TestMain
         If pending.Count > 0 Then pending.Dequeue()(dlg) Else dlg.Close()
     End Sub
 
+    ''' <summary>
+    ''' Prints one page of doc onto page, a 100-dpi Letter sheet with half-inch margins. No printer
+    ''' is installed here, so Mono's print service is told of one named "page".
+    ''' </summary>
+    Friend Sub print_page(ByVal doc As Drawing.Printing.PrintDocument, ByVal page As Drawing.Bitmap)
+        Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
+        CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
+        GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
+        doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
+        Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
+            Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
+            GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
+        End Using
+    End Sub
+
     Friend Function click(ByVal button As String) As Action(Of Form)
         Return Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
     End Function

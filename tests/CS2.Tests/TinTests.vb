@@ -636,20 +636,12 @@ Public Class TinTests
             TIN_aerial_boundry_array(1).feature = 0 : TIN_aerial_boundry_array(1).boundry = 1
             Dim cv As Contour_View = contour_view(frm)
             Assert.True(has_red(CType(GetType(Contour_View).GetField("contour_feature_bm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cv), Drawing.Bitmap)))
-            Dim doc As Drawing.Printing.PrintDocument = cv.PrintDocument1
-            Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
-            CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
-            GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
-            doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
             For legend As Integer = 0 To 2
                 ' Then with the legend at the bottom and at the right, after a second TIN is added
                 ' past the end of selected_TINs.
                 If legend = 1 Then add_square("Second", 100.5, 0.1) : cv.tb_Legend.Checked = True
                 cv.tb_Right.Checked = (legend = 2) : cv.tb_Bottom.Checked = (legend <> 2)
-                Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
-                    Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
-                    GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
-                End Using
+                print_page(cv.PrintDocument1, page)
                 Assert.True(has_red(page))
             Next
         Finally

@@ -22,6 +22,17 @@ Public Class ViewTests
         Return frm
     End Function
 
+    ''' <summary>
+    ''' The aerial view open, with a navigate box about the grid's first cell and Navigate on.
+    ''' </summary>
+    Private Shared Sub aerial_with_box(ByVal frm As Main)
+        frm.menu_AerialView.PerformClick()
+        frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
+        center_box_north = 1005 : center_box_east = 5005
+        frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
+        frm.menu_Navigate.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub Refresh_clears_the_flags_and_redraws_each_open_view()
         Dim frm As Main = main_with_grid(2, 2)
@@ -159,11 +170,7 @@ Public Class ViewTests
     Public Sub A_boundary_broken_after_a_single_point_is_drawn_in_the_aerial_views()
         Dim frm As Main = main_with_grid(2, 2)
         Try
-            frm.menu_AerialView.PerformClick()
-            frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
-            center_box_north = 1005 : center_box_east = 5005
-            frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
-            frm.menu_Navigate.PerformClick()
+            aerial_with_box(frm)
             feature_array.UBound = 0
             feature_array(0).name = "F0"
             feature_array(0).type = e_feature_type.aerial
@@ -190,11 +197,7 @@ Public Class ViewTests
     Public Sub An_inverse_profile_of_one_point_shown_in_the_profile_view_leaves_the_plan_views_drawn()
         Dim frm As Main = main_with_grid(2, 2)
         Try
-            frm.menu_AerialView.PerformClick()
-            frm.draw_navigate_panel_box(Main.e_ba.new_box_mouse_pt)
-            center_box_north = 1005 : center_box_east = 5005
-            frm.draw_navigate_panel_box(Main.e_ba.new_box_coordinate_pt)
-            frm.menu_Navigate.PerformClick()
+            aerial_with_box(frm)
             feature_array.UBound = 0
             feature_array(0).name = "P0"
             feature_array(0).type = e_feature_type.profile_inverse
@@ -217,10 +220,6 @@ Public Class ViewTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' No printer is installed here, so the page goes to a bitmap, for a printer that Mono's print
-    ''' service is told of.
-    ''' </summary>
     <Fact>
     Public Sub Print_draws_the_aerial_page_with_a_cross_at_each_point()
         Dim frm As Main = main_with_grid(2, 3)
@@ -228,15 +227,7 @@ Public Class ViewTests
         page.SetResolution(100, 100)
         Try
             frm.menu_AerialView.PerformClick()
-            Dim doc As Drawing.Printing.PrintDocument = aerial_view_form.PrintDocument1
-            Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
-            CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
-            GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
-            doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
-            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
-                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
-                GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
-            End Using
+            print_page(aerial_view_form.PrintDocument1, page)
             ' Half-inch margins; 20 units east across 750 pixels: 37.5 pixels a unit, north up.
             For i As Integer = 0 To 5
                 Assert.Equal(Drawing.Color.Black.ToArgb, page.GetPixel(50 + 375 * (i Mod 3), 425 - 375 * (i \ 3)).ToArgb)
@@ -267,15 +258,7 @@ Public Class ViewTests
             frm.menu_AerialView.PerformClick()
             aerial_boundry_array.UBound = 0
             aerial_boundry_array(0).feature = 0 : aerial_boundry_array(0).boundry = 0
-            Dim doc As Drawing.Printing.PrintDocument = aerial_view_form.PrintDocument1
-            Dim service As Type = GetType(Drawing.Printing.PrinterSettings).Assembly.GetType("System.Drawing.Printing.PrintingServicesUnix")
-            CType(service.GetField("installed_printers", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collections.Hashtable)("page") = Nothing
-            GetType(Drawing.Printing.PrinterSettings).GetField("printer_name", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(doc.PrinterSettings, "page")
-            doc.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
-            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(page)
-                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), doc.DefaultPageSettings)
-                GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, New Object() {e})
-            End Using
+            print_page(aerial_view_form.PrintDocument1, page)
             Assert.Equal(Drawing.Color.Red.ToArgb, page.GetPixel(237, 50).ToArgb)
         Finally
             close_main(frm)
